@@ -1,0 +1,186 @@
+Imports System.IO
+
+Public Class ReportesTip1
+
+    Dim ex, ey As Integer
+    Dim Arrastre As Boolean
+
+    Private Sub Form44_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Panel2.Visible = False
+        ' Lets CrearReporteEnviar, which runs on a BackgroundWorker thread, show Panel2 and
+        ' disable the buttons without the cross-thread check throwing InvalidOperationException.
+        CheckForIllegalCrossThreadCalls = False
+    End Sub
+
+    Public Sub ReportPantalla()
+        ' ImprimirRPT takes the destination third (a label, file path or printer name), copies
+        ' fourth and the output mode last. The six field names, six quoted values and six "="
+        ' operators match by position, so all three lists must keep the same length and order.
+        Reportes.ImprimirRPT("0", Reportes.RepNombre, "Pantalla", "1", "NroUnico,NumeroD,TipoFac,TipoCom,TipoCxc,TipoCxp", "'" & Reportes.RepNroUnico & "','" & Reportes.RepNumeroD & "','" & Reportes.RepTipoFac & "','" & Reportes.RepTipoCom & "','" & Reportes.RepTipoCxC & "','" & Reportes.RepTipoCxP & "'", "=,=,=,=,=,=", "Screen")
+    End Sub
+
+    Public Sub ReportPdf()
+
+        With SaveFileDialog1
+            .FileName = Reportes.RepNombre & " Nro " & Reportes.RepNumeroD & ".pdf"
+            .Filter = "All files (*.PDF*)|*.PDF*"
+        End With
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
+            Dim RutaArchivoGson As String = SaveFileDialog1.FileName
+            Reportes.ImprimirRPT("0", Reportes.RepNombre, RutaArchivoGson, "1", "NroUnico,NumeroD,TipoFac,TipoCom,TipoCxC,TipoCxP", "'" & Reportes.RepNroUnico & "','" & Reportes.RepNumeroD & "','" & Reportes.RepTipoFac & "','" & Reportes.RepTipoCom & "','" & Reportes.RepTipoCxC & "','" & Reportes.RepTipoCxP & "'", "=,=,=,=,=,=", "PDF")
+            MsgBox("Documento Creado Satisfactoriamente", MsgBoxStyle.Information)
+        End If
+    End Sub
+
+    Public Sub CrearReporteEnviar()
+        Try
+            Panel2.Visible = True
+            ' Disabling the buttons stops a second Btn_Email click while BackgroundWorker1 is
+            ' busy, since RunWorkerAsync on a busy worker throws.
+            Btn_Email.Enabled = False : Btn_Pantalla.Enabled = False : Btn_Imprimir.Enabled = False : Btn_Pdf.Enabled = False : PictureBox4.Enabled = False
+            My.Computer.FileSystem.CreateDirectory(Reportes.RutReportEmail)
+            ' Every PDF left in the folder is removed first, so the File.Exists check in
+            ' RunWorkerCompleted only passes for a file made by this run.
+            For Each _FileADel As String In IO.Directory.GetFiles(Reportes.RutReportEmail, "*.pdf") : IO.File.Delete(_FileADel) : Next
+            ' No separator is added, so RutReportEmail must end with one. Example: "C:\Tmp\" &
+            ' "Factura" & " Nro " & "00125" & ".pdf" gives "C:\Tmp\Factura Nro 00125.pdf".
+            WhatsApp.Repor_Wha_Nom = Reportes.RutReportEmail & Reportes.RepNombre & " Nro " & Reportes.RepNumeroD & ".pdf"
+            Reportes.RutaPrimerDoc = Reportes.RutReportEmail & Reportes.RepNombre & " Nro " & Reportes.RepNumeroD & ".pdf"
+            Reportes.ImprimirRPT("0", Reportes.RepNombre, Reportes.RutaPrimerDoc, "1", "NroUnico,NumeroD,TipoFac,TipoCom,TipoCxC,TipoCxP", "'" & Reportes.RepNroUnico & "','" & Reportes.RepNumeroD & "','" & Reportes.RepTipoFac & "','" & Reportes.RepTipoCom & "','" & Reportes.RepTipoCxC & "','" & Reportes.RepTipoCxP & "'", "=,=,=,=,=,=", "PDF")
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Public Sub ReportImprimir()
+        Dim ImpresoraName As String = ""
+        Dim cantCopias As String = ""
+        With PrintDialog1
+            .AllowSomePages = True
+            .PrintToFile = True
+        End With
+        If PrintDialog1.ShowDialog() = DialogResult.OK Then
+            ImpresoraName = PrintDialog1.PrinterSettings.PrinterName
+            ' Copies is a Short, converted to String for ImprimirRPT.
+            cantCopias = PrintDialog1.PrinterSettings.Copies
+            Reportes.ImprimirRPT("0", Reportes.RepNombre, ImpresoraName, cantCopias, "NroUnico,NumeroD,TipoFac,TipoCom,TipoCxC,TipoCxP", "'" & Reportes.RepNroUnico & "','" & Reportes.RepNumeroD & "','" & Reportes.RepTipoFac & "','" & Reportes.RepTipoCom & "','" & Reportes.RepTipoCxC & "','" & Reportes.RepTipoCxP & "'", "=,=,=,=,=,=", "Printer")
+        End If
+    End Sub
+
+    Private Sub PictureBox4_Click(sender As Object, e As EventArgs) Handles PictureBox4.Click
+        Me.Close()
+    End Sub
+
+    Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
+        BackgroundWorker1.RunWorkerAsync()
+
+    End Sub
+
+    Private Sub Btn_Pantalla_Click(sender As Object, e As EventArgs) Handles Btn_Pantalla.Click
+        ReportPantalla()
+    End Sub
+
+    Private Sub Btn_Imprimir_Click(sender As Object, e As EventArgs) Handles Btn_Imprimir.Click
+        ReportImprimir()
+    End Sub
+
+    Private Sub Btn_Pdf_Click(sender As Object, e As EventArgs) Handles Btn_Pdf.Click
+        ReportPdf()
+    End Sub
+
+    Private Sub Btn_Email_MouseLeave(sender As Object, e As EventArgs) Handles Btn_Email.MouseLeave
+        Btn_Email.BorderStyle = BorderStyle.None
+    End Sub
+
+    Private Sub Btn_Email_MouseMove(sender As Object, e As MouseEventArgs) Handles Btn_Email.MouseMove
+        Btn_Email.BorderStyle = BorderStyle.FixedSingle
+    End Sub
+
+    Private Sub Btn_Pantalla_MouseLeave(sender As Object, e As EventArgs) Handles Btn_Pantalla.MouseLeave
+        Btn_Pantalla.BorderStyle = BorderStyle.None
+    End Sub
+
+    Private Sub Btn_Pantalla_MouseMove(sender As Object, e As MouseEventArgs) Handles Btn_Pantalla.MouseMove
+        Btn_Pantalla.BorderStyle = BorderStyle.FixedSingle
+    End Sub
+
+    Private Sub Btn_Imprimir_MouseLeave(sender As Object, e As EventArgs) Handles Btn_Imprimir.MouseLeave
+        Btn_Imprimir.BorderStyle = BorderStyle.None
+    End Sub
+
+    Private Sub Btn_Imprimir_MouseMove(sender As Object, e As MouseEventArgs) Handles Btn_Imprimir.MouseMove
+        Btn_Imprimir.BorderStyle = BorderStyle.FixedSingle
+    End Sub
+
+    Private Sub Btn_Pdf_MouseLeave(sender As Object, e As EventArgs) Handles Btn_Pdf.MouseLeave
+        Btn_Pdf.BorderStyle = BorderStyle.None
+    End Sub
+
+    Private Sub Btn_Pdf_MouseMove(sender As Object, e As MouseEventArgs) Handles Btn_Pdf.MouseMove
+        Btn_Pdf.BorderStyle = BorderStyle.FixedSingle
+    End Sub
+
+    Private Sub Btn_Whatsapp_MouseLeave(sender As Object, e As EventArgs) Handles Btn_Whatsapp.MouseLeave
+        Btn_Whatsapp.BorderStyle = BorderStyle.None
+    End Sub
+
+    Private Sub Btn_Whatsapp_MouseMove(sender As Object, e As MouseEventArgs) Handles Btn_Whatsapp.MouseMove
+        Btn_Whatsapp.BorderStyle = BorderStyle.FixedSingle
+    End Sub
+    '---------------------------------------------------------------------------------------
+    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+
+        CrearReporteEnviar()
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        ' The first active form in this order decides FiltroBusq2. If none is active, it keeps its
+        ' previous value.
+        If Utilitarios.FormActivo(Form7) = "Activo" Then
+            FiltroBusq2 = "Proveedores"
+        ElseIf Utilitarios.FormActivo(Form9) = "Activo" Then
+            FiltroBusq2 = "Clientes"
+        ElseIf Utilitarios.FormActivo(Form17) = "Activo" Then
+            FiltroBusq2 = "Proveedores"
+        ElseIf Utilitarios.FormActivo(Form48) = "Activo" Then
+            FiltroBusq2 = "Clientes"
+        End If
+        Panel2.Visible = False
+        ' The buttons come back here, on the UI thread, whether the PDF was created or not.
+        Btn_Email.Enabled = True : Btn_Pantalla.Enabled = True : Btn_Imprimir.Enabled = True : Btn_Pdf.Enabled = True : PictureBox4.Enabled = True
+        If File.Exists(RutaPrimerDoc) = True Then
+            Report_Email.ShowDialog()
+            ' ShowDialog only hides the form when it returns, so Close ends it explicitly.
+            Report_Email.Close()
+        Else
+            MsgBox("Error al crear documento verifique e intente de nuevo ! ! !", MsgBoxStyle.Exclamation)
+        End If
+        Panel2.Refresh()
+    End Sub
+
+    Private Sub Btn_Whatsapp_Click(sender As Object, e As EventArgs) Handles Btn_Whatsapp.Click
+        BackgroundWorker2.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' Both workers run the same CrearReporteEnviar; only their completion handlers differ.
+    ''' </summary>
+    Private Sub BackgroundWorker2_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
+        CrearReporteEnviar()
+    End Sub
+
+    Private Sub BackgroundWorker2_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
+        Panel2.Visible = False
+        Btn_Email.Enabled = True : Btn_Pantalla.Enabled = True : Btn_Imprimir.Enabled = True : Btn_Pdf.Enabled = True : PictureBox4.Enabled = True
+        If File.Exists(RutaPrimerDoc) = True Then
+            ' This popup is hidden, not closed, while Form62 is open, and FormActual keeps its
+            ' reference.
+            FormActual = Me : Me.Hide()
+            Form62.ShowDialog() : Form62.Close()
+        Else
+            MsgBox("Error al crear documento verifique e intente de nuevo ! ! !", MsgBoxStyle.Exclamation)
+        End If
+        Panel2.Refresh()
+    End Sub
+
+End Class
