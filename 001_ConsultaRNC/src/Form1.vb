@@ -51,7 +51,7 @@ Public Class Form1
     End Sub
 
     Public Sub MostrarEmpresa()
-        Dim dt1 = MostrarConeXActiva(ConxSQL)
+        Dim dt1 = MostrarConeXActiva(New Propiedades With {.Cadena = ConxSQL})
         Dim dt = MostrarConexionesAPP()
 
         ' One row shows the active company as fixed text; several rows offer a choice.

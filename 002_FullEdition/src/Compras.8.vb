@@ -8,7 +8,6 @@ Module Compras
 
 
     '/////////////////////////////////////CXP EDO DE CTA//////////////////////
-    Public CodProv, TipoCxP, NroUnico, NumeroD, Notas1, Notas2, Notas3, Notas4, Notas5, Notas6, Notas7, Notas8, Notas9, Notas10 As String
 
     Sub ModificarNotaCreditoCompra()
         Conexion()

@@ -36,8 +36,8 @@ Module Encriptacion
 
 
     Public Function Encriptar(Input As String) As String
-        Dim byteData As Byte() = Encoding.ASCII.GetBytes("<TRIPLEDES_IV>")
-        Dim byteKey As Byte() = Convert.FromBase64String("<TRIPLEDES_KEY_BASE64>")
+        Dim byteData As Byte() = Encoding.ASCII.GetBytes(My.Settings.VectorEncrip)
+        Dim byteKey As Byte() = Convert.FromBase64String(My.Settings.ClaveEncrip)
         Dim ByteInput As Byte() = Encoding.UTF8.GetBytes(Input)
         Dim Proveedor As New TripleDESCryptoServiceProvider With
         {.Key = byteKey, .IV = byteData}
@@ -49,8 +49,8 @@ Module Encriptacion
     Public Function Desencriptar(Input As String) As String
         Try
 
-            Dim byteData As Byte() = Encoding.ASCII.GetBytes("<TRIPLEDES_IV>")
-            Dim byteKey As Byte() = Convert.FromBase64String("<TRIPLEDES_KEY_BASE64>")
+            Dim byteData As Byte() = Encoding.ASCII.GetBytes(My.Settings.VectorEncrip)
+            Dim byteKey As Byte() = Convert.FromBase64String(My.Settings.ClaveEncrip)
             Dim ByteInput As Byte() = Convert.FromBase64String(Input)
 
             Dim Proveedor As New TripleDESCryptoServiceProvider

@@ -489,12 +489,12 @@ Public Class Form25
 
                 'Si tiene instancia establecida usarla
                 Dim CadConVW As String
-                CadConVW = DataInstActual(0)("CadConexNom").ToString
+                CadConVW = DataInstActual.Rows(0)("CadConexNom").ToString
                 ' The instance name is saved to My.Settings only when the stored connection string
                 ' opens. If it does not open, nothing is shown and the grid is not refreshed.
                 If ImpuestosVZLA_ISLR.ConexionNom(CadConVW) Then
-                    My.Settings.InstAct = DataInstActual(0)("DesIstan").ToString
-                    ImpuestosVZLA_ISLR.Instancia = DataInstActual(0)("DesIstan").ToString
+                    My.Settings.InstAct = DataInstActual.Rows(0)("DesIstan").ToString
+                    ImpuestosVZLA_ISLR.Instancia = DataInstActual.Rows(0)("DesIstan").ToString
                     My.Settings.Save()
                     Form26.ShowDialog()
                     Form26.Close()

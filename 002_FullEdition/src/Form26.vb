@@ -108,9 +108,9 @@ Public Class Form26
         Dim Cod_Con As String
         Dim Tipos_Nom() As String
         If configAplicada.Rows.Count > 0 Then
-            TablaNivAso = configAplicada(0)("NivelAso").ToString
-            Cod_Nivasoc = configAplicada(0)("CodNivAso").ToString
-            Cod_Con = configAplicada(0)("CodCon").ToString
+            TablaNivAso = configAplicada.Rows(0)("NivelAso").ToString
+            Cod_Nivasoc = configAplicada.Rows(0)("CodNivAso").ToString
+            Cod_Con = configAplicada.Rows(0)("CodCon").ToString
             ' Setting SelectedValue in code does not raise SelectionChangeCommitted, so the level
             ' grid is refreshed explicitly before its rows are ticked.
             ComboBox2.SelectedValue = TablaNivAso
@@ -118,7 +118,7 @@ Public Class Form26
             TextBox1.Text = Cod_Con
             ' TipoNom holds the comma list written by CargarTableCONFIG. For example, "1,3"
             ' becomes {"1","3"}, and each part is matched against a row's TIPONOM.
-            Tipos_Nom = Split(configAplicada(0)("TipoNom").ToString, ",")
+            Tipos_Nom = Split(configAplicada.Rows(0)("TipoNom").ToString, ",")
             For x As Integer = 0 To Tipos_Nom.LongCount - 1
                 Dim cvalor As String = CType(Tipos_Nom(x), Char())
                 For Each row As DataGridViewRow In Nom.Rows()

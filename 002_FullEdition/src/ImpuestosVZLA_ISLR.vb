@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 ''' </summary>
 Module ImpuestosVZLA_ISLR
     Public Instancia As String
-    Public ConxSQLNOM As String = My.Settings.ConxSQLNOM
+    Public ConxSQLNOM As String = My.Settings.InstAct
     Public RIFN As String
     Public EmpresaN As String
     Public ConexNom As Boolean

@@ -1,0 +1,3 @@
+Public Class Bienvenida
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Cargos
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Form14
+
+End Class

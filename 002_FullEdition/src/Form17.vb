@@ -1,0 +1,3 @@
+Public Class Form17
+
+End Class

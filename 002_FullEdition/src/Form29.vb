@@ -1,0 +1,3 @@
+Public Class Form29
+
+End Class

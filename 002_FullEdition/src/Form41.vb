@@ -1,0 +1,3 @@
+Public Class Form41
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Form55
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Form58
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Form59
+
+End Class

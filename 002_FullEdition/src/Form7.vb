@@ -1,0 +1,3 @@
+Public Class Form7
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Report_Email
+
+End Class

@@ -1,0 +1,4 @@
+Module Reportes_Formatos
+    Sub CrearReportesBaseDatos()
+    End Sub
+End Module
