@@ -1,0 +1,71 @@
+' Shared setup of the tests: the connection to the SQL Server stand-in (started by tests/run.sh)
+' and a closer for the message boxes and dialogs that the program's code opens.
+Public Module Ambiente
+    Public ReadOnly PuertoSQL As String = If(Environment.GetEnvironmentVariable("SQL_PORT"), "14330")
+    Public ReadOnly CadenaPrueba As String = "Data Source=127.0.0.1," & PuertoSQL & "; initial catalog = EMPRESA; user id =sa; password =sa"
+
+    ''' <summary>Points the program's Conex module at the stand-in.</summary>
+    Public Sub UsarBaseDatos()
+        FullEdition.Conex.ConxSQL = CadenaPrueba
+    End Sub
+
+    ''' <summary>Runs SQL straight on the stand-in to lay out a test's data; values go as @p0, @p1…</summary>
+    Public Function Sql(Texto As String, ParamArray Valores() As Object) As Integer
+        Using Cnn As New SqlConnection(CadenaPrueba)
+            Cnn.Open()
+            Using Cmd As New SqlCommand(Texto, Cnn)
+                For I = 0 To Valores.Length - 1
+                    Cmd.Parameters.AddWithValue("@p" & I, If(Valores(I), DBNull.Value))
+                Next
+                Return Cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Reads a table from the stand-in.</summary>
+    Public Function Tabla(Texto As String, ParamArray Valores() As Object) As DataTable
+        Using Cnn As New SqlConnection(CadenaPrueba)
+            Using Cmd As New SqlCommand(Texto, Cnn)
+                For I = 0 To Valores.Length - 1
+                    Cmd.Parameters.AddWithValue("@p" & I, If(Valores(I), DBNull.Value))
+                Next
+                Dim Dt As New DataTable
+                Call New SqlDataAdapter(Cmd).Fill(Dt)
+                Return Dt
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Runs Accion; every modal window it opens is handed to AlAbrir (which answers it), and every
+    ''' message box is closed. Returns the texts of the message boxes in the order shown.
+    ''' </summary>
+    Public Function Dialogos(Accion As Action, Optional AlAbrir As Action(Of Form) = Nothing) As List(Of String)
+        Dim Textos As New List(Of String)
+        Dim Vistos As New HashSet(Of Form)
+        Dim Reloj As New Timer With {.Interval = 100}
+        AddHandler Reloj.Tick,
+            Sub()
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If Not F.Visible OrElse Not F.Modal OrElse Vistos.Contains(F) Then Continue For
+                    If F.GetType().Name = "MessageBoxForm" Then
+                        Dim Campo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        Textos.Add(If(Campo Is Nothing, F.Text, CStr(Campo.GetValue(F))))
+                        Vistos.Add(F)
+                        F.Close()
+                    ElseIf AlAbrir IsNot Nothing Then
+                        Vistos.Add(F)
+                        AlAbrir(F)
+                    End If
+                Next
+            End Sub
+        Reloj.Start()
+        Try
+            Accion()
+        Finally
+            Reloj.Stop()
+            Reloj.Dispose()
+        End Try
+        Return Textos
+    End Function
+End Module
