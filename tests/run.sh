@@ -1,0 +1,22 @@
+#!/bin/bash
+# Builds everything, starts the SQL Server stand-in and the local SMTP server, runs all tests under Xvfb and
+# prints "N passed, N failed". MariaDB and sshd, when the tests need them, are started by .ci/run.
+set -u
+cd "$(dirname "$0")/.."
+dotnet build FullEdition.sln -nologo -v q -clp:ErrorsOnly || exit 1
+work=$(mktemp -d /tmp/fulledition-tests.XXXX)
+mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$work/empresa.db" 14330 > "$work/sqlserver.log" 2>&1 &
+pids=$!
+/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$work/correo" > "$work/smtp.log" 2>&1 &
+pids="$pids $!"
+sleep 3
+export SQL_PORT=14330 SMTP_PORT=2525 MAILDIR="$work/correo" XDG_DATA_HOME="$work/xdg"
+xvfb-run -a dotnet test tests/Tests.vbproj --no-build --logger "trx;LogFileName=results.trx" --results-directory "$work/tr"
+rc=$?
+kill $pids 2>/dev/null
+python3 - "$work/tr/results.trx" <<'PY'
+import sys,re
+d=dict(re.findall(r'(\w+)="(\d+)"',re.search(r'<Counters ([^>]*)/>',open(sys.argv[1]).read()).group(1)))
+print(f"{d['passed']} passed, {d['failed']} failed")
+PY
+exit $rc
