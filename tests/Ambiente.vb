@@ -1,5 +1,7 @@
 ' Shared setup of the tests: the connection to the SQL Server stand-in (started by tests/run.sh)
 ' and a closer for the message boxes and dialogs that the program's code opens.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Module Ambiente
     Public ReadOnly PuertoSQL As String = If(Environment.GetEnvironmentVariable("SQL_PORT"), "14330")
     Public ReadOnly CadenaPrueba As String = "Data Source=127.0.0.1," & PuertoSQL & "; initial catalog = EMPRESA; user id =sa; password =sa"
@@ -7,6 +9,13 @@ Public Module Ambiente
     ''' <summary>Points the program's Conex module at the stand-in.</summary>
     Public Sub UsarBaseDatos()
         FullEdition.Conex.ConxSQL = CadenaPrueba
+    End Sub
+
+    ''' <summary>Leaves exactly one company row (SACONF), as the accounting system has, and points Conex at it.</summary>
+    Public Sub Empresa()
+        UsarBaseDatos()
+        Sql("DELETE FROM SACONF")
+        Sql("INSERT INTO SACONF(CodSucu, Descrip, RIF, NroSerial, KeySerial, IdVersion, MesCurso, Pais) VALUES('00000', 'EMPRESA DE PRUEBA', 'J-000', 'SERIAL-PRUEBA', 'KEY', 9000601, @p0, 'Venezuela')", Format(Today, "yyyyMM"))
     End Sub
 
     ''' <summary>Runs SQL straight on the stand-in to lay out a test's data; values go as @p0, @p1…</summary>

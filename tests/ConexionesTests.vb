@@ -27,3 +27,32 @@ Public Class ConexionesTests
         Assert.Equal("Data Source=A", FullEdition.Conex.MostrarConexEstatus1().Rows(0)("CadConex"))
     End Sub
 End Class
+
+' Issue 3: the program's Conex code against the SQL Server stand-in.
+Public Class ConexionSqlTests
+
+    <Fact>
+    Public Sub Conexion_abre_y_MostrarSACONF_devuelve_la_empresa()
+        Ambiente.Empresa()
+        Assert.True(FullEdition.Conex.Conexion())
+        Dim Dt = FullEdition.Conex.MostrarSACONF()
+        Assert.Equal(1, Dt.Rows.Count)
+        Assert.Equal("SERIAL-PRUEBA", Dt.Rows(0)("NroSerial"))
+    End Sub
+
+    <Fact>
+    Public Sub CadConexDLL_arma_la_conexion_del_archivo_y_halla_FULLEDITION()
+        Ambiente.Empresa()
+        If File.Exists(FullEdition.Conex.Dir_ConexApp) Then File.Delete(FullEdition.Conex.Dir_ConexApp)
+        FullEdition.Conex.CrearDirectorioConexiones()
+        Dim Dt = FullEdition.Conex.MostrarConexiones()
+        Dt.Rows.Add("Empresa de prueba", "127.0.0.1," & Ambiente.PuertoSQL, "EMPRESA", "sa", "sa", "", "Venezuela", "FULLEDITION", "1")
+        FullEdition.Conex.GuardarTablaEnTxT(Dt)
+
+        Dim Cadena = FullEdition.Conex.CadConexDLL()
+        Assert.Equal("Data Source=127.0.0.1," & Ambiente.PuertoSQL & "; initial catalog = EMPRESA; user id =sa; password =sa", Cadena)
+        Assert.Equal(Cadena, FullEdition.Conex.ConxSQL)
+        Assert.Equal("SERIAL-PRUEBA", FullEdition.My.MySettings.Default.LicenSaintClient)
+        Assert.Equal(9000601, FullEdition.My.MySettings.Default.VerSaint)
+    End Sub
+End Class
