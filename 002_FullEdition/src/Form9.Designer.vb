@@ -20,163 +20,445 @@ Partial Class Form9
     'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.Button1 = New System.Windows.Forms.Button()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.DateTimePicker2 = New System.Windows.Forms.DateTimePicker()
+        Me.Button2 = New System.Windows.Forms.Button()
         Me.EdoCuenta = New System.Windows.Forms.DataGridView()
         Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.Button3 = New System.Windows.Forms.Button()
+        Me.Button4 = New System.Windows.Forms.Button()
+        Me.Button5 = New System.Windows.Forms.Button()
+        Me.Button6 = New System.Windows.Forms.Button()
+        Me.Button7 = New System.Windows.Forms.Button()
+        Me.Label3 = New System.Windows.Forms.Label()
         Me.TextBox3 = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
         Me.TextBox4 = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
         Me.TextBox5 = New System.Windows.Forms.TextBox()
+        Me.Label6 = New System.Windows.Forms.Label()
         Me.TextBox6 = New System.Windows.Forms.TextBox()
+        Me.Label7 = New System.Windows.Forms.Label()
         Me.TextBox7 = New System.Windows.Forms.TextBox()
+        Me.Label8 = New System.Windows.Forms.Label()
         Me.TextBox8 = New System.Windows.Forms.TextBox()
+        Me.Label9 = New System.Windows.Forms.Label()
         Me.TextBox9 = New System.Windows.Forms.TextBox()
+        Me.Label10 = New System.Windows.Forms.Label()
         Me.TextBox10 = New System.Windows.Forms.TextBox()
+        Me.ComboBox2 = New System.Windows.Forms.ComboBox()
+        Me.Label11 = New System.Windows.Forms.Label()
         Me.DateTimePicker3 = New System.Windows.Forms.DateTimePicker()
-        Me.DateTimePicker4 = New System.Windows.Forms.DateTimePicker()
         Me.DateTimePicker5 = New System.Windows.Forms.DateTimePicker()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.DateTimePicker4 = New System.Windows.Forms.DateTimePicker()
         Me.DateTimePicker6 = New System.Windows.Forms.DateTimePicker()
-        Me.DateTimePicker7 = New System.Windows.Forms.DateTimePicker()
+        Me.Label13 = New System.Windows.Forms.Label()
         Me.DateTimePicker8 = New System.Windows.Forms.DateTimePicker()
+        Me.DateTimePicker7 = New System.Windows.Forms.DateTimePicker()
         Me.SuspendLayout()
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(12, 15)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(50, 20)
+        Me.Label1.Text = "Cliente"
+        Me.Controls.Add(Me.Label1)
+        '
+        'TextBox1
+        '
+        Me.TextBox1.Location = New System.Drawing.Point(62, 12)
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(100, 22)
+        Me.Controls.Add(Me.TextBox1)
+        '
+        'Button1
+        '
+        Me.Button1.Location = New System.Drawing.Point(164, 11)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(30, 24)
+        Me.Button1.Text = "..."
+        Me.Controls.Add(Me.Button1)
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(198, 15)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(220, 20)
+        Me.Label2.Text = ""
+        Me.Controls.Add(Me.Label2)
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1.Location = New System.Drawing.Point(420, 12)
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(90, 22)
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Controls.Add(Me.ComboBox1)
+        '
+        'TextBox2
+        '
+        Me.TextBox2.Location = New System.Drawing.Point(514, 12)
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox2.Size = New System.Drawing.Size(130, 22)
+        Me.Controls.Add(Me.TextBox2)
+        '
+        'CheckBox1
+        '
+        Me.CheckBox1.Location = New System.Drawing.Point(650, 13)
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Size = New System.Drawing.Size(70, 20)
+        Me.CheckBox1.Text = "Fechas"
+        Me.Controls.Add(Me.CheckBox1)
+        '
+        'DateTimePicker1
+        '
+        Me.DateTimePicker1.Location = New System.Drawing.Point(722, 12)
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Size = New System.Drawing.Size(95, 22)
+        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.Controls.Add(Me.DateTimePicker1)
+        '
+        'DateTimePicker2
+        '
+        Me.DateTimePicker2.Location = New System.Drawing.Point(820, 12)
+        Me.DateTimePicker2.Name = "DateTimePicker2"
+        Me.DateTimePicker2.Size = New System.Drawing.Size(95, 22)
+        Me.DateTimePicker2.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.Controls.Add(Me.DateTimePicker2)
+        '
+        'Button2
+        '
+        Me.Button2.Location = New System.Drawing.Point(920, 11)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(68, 24)
+        Me.Button2.Text = "Buscar"
+        Me.Controls.Add(Me.Button2)
         '
         'EdoCuenta
         '
-        Me.EdoCuenta.Location = New System.Drawing.Point(12, 12)
+        Me.EdoCuenta.Location = New System.Drawing.Point(12, 42)
         Me.EdoCuenta.Name = "EdoCuenta"
-        Me.EdoCuenta.Size = New System.Drawing.Size(560, 200)
+        Me.EdoCuenta.Size = New System.Drawing.Size(976, 260)
+        Me.EdoCuenta.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.EdoCuenta.MultiSelect = True
+        Me.EdoCuenta.ReadOnly = True
+        Me.EdoCuenta.AllowUserToAddRows = False
+        Me.EdoCuenta.AllowUserToDeleteRows = False
         Me.Controls.Add(Me.EdoCuenta)
         '
         'Panel1
         '
-        Me.Panel1.Location = New System.Drawing.Point(12, 222)
+        Me.Panel1.Location = New System.Drawing.Point(12, 306)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(560, 30)
+        Me.Panel1.Size = New System.Drawing.Size(976, 32)
         Me.Controls.Add(Me.Panel1)
+        '
+        'Button3
+        '
+        Me.Button3.Location = New System.Drawing.Point(0, 3)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(110, 26)
+        Me.Button3.Text = "Eliminar"
+        Me.Panel1.Controls.Add(Me.Button3)
+        '
+        'Button4
+        '
+        Me.Button4.Location = New System.Drawing.Point(115, 3)
+        Me.Button4.Name = "Button4"
+        Me.Button4.Size = New System.Drawing.Size(110, 26)
+        Me.Button4.Text = "Modificar"
+        Me.Panel1.Controls.Add(Me.Button4)
+        '
+        'Button5
+        '
+        Me.Button5.Location = New System.Drawing.Point(230, 3)
+        Me.Button5.Name = "Button5"
+        Me.Button5.Size = New System.Drawing.Size(110, 26)
+        Me.Button5.Text = "Anular"
+        Me.Panel1.Controls.Add(Me.Button5)
+        '
+        'Button6
+        '
+        Me.Button6.Location = New System.Drawing.Point(345, 3)
+        Me.Button6.Name = "Button6"
+        Me.Button6.Size = New System.Drawing.Size(120, 26)
+        Me.Button6.Text = "Liberar factura"
+        Me.Panel1.Controls.Add(Me.Button6)
+        '
+        'Button7
+        '
+        Me.Button7.Location = New System.Drawing.Point(470, 3)
+        Me.Button7.Name = "Button7"
+        Me.Button7.Size = New System.Drawing.Size(130, 26)
+        Me.Button7.Text = "Imprimir / Enviar"
+        Me.Panel1.Controls.Add(Me.Button7)
+        '
+        'Label3
+        '
+        Me.Label3.Location = New System.Drawing.Point(12, 351)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(110, 20)
+        Me.Label3.Text = "Documento"
+        Me.Controls.Add(Me.Label3)
         '
         'TextBox3
         '
-        Me.TextBox3.Location = New System.Drawing.Point(12, 258)
+        Me.TextBox3.Location = New System.Drawing.Point(127, 348)
         Me.TextBox3.Name = "TextBox3"
-        Me.TextBox3.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox3.Size = New System.Drawing.Size(250, 22)
         Me.Controls.Add(Me.TextBox3)
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(12, 379)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(110, 20)
+        Me.Label4.Text = "Nuevo número"
+        Me.Controls.Add(Me.Label4)
         '
         'TextBox4
         '
-        Me.TextBox4.Location = New System.Drawing.Point(12, 286)
+        Me.TextBox4.Location = New System.Drawing.Point(127, 376)
         Me.TextBox4.Name = "TextBox4"
-        Me.TextBox4.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox4.Size = New System.Drawing.Size(250, 22)
         Me.Controls.Add(Me.TextBox4)
+        '
+        'Label5
+        '
+        Me.Label5.Location = New System.Drawing.Point(12, 407)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(110, 20)
+        Me.Label5.Text = "Nro. control"
+        Me.Controls.Add(Me.Label5)
         '
         'TextBox5
         '
-        Me.TextBox5.Location = New System.Drawing.Point(12, 314)
+        Me.TextBox5.Location = New System.Drawing.Point(127, 404)
         Me.TextBox5.Name = "TextBox5"
-        Me.TextBox5.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox5.Size = New System.Drawing.Size(250, 22)
         Me.Controls.Add(Me.TextBox5)
+        '
+        'Label6
+        '
+        Me.Label6.Location = New System.Drawing.Point(12, 435)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(110, 20)
+        Me.Label6.Text = "Orden de compra"
+        Me.Controls.Add(Me.Label6)
         '
         'TextBox6
         '
-        Me.TextBox6.Location = New System.Drawing.Point(12, 342)
+        Me.TextBox6.Location = New System.Drawing.Point(127, 432)
         Me.TextBox6.Name = "TextBox6"
-        Me.TextBox6.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox6.Size = New System.Drawing.Size(250, 22)
         Me.Controls.Add(Me.TextBox6)
+        '
+        'Label7
+        '
+        Me.Label7.Location = New System.Drawing.Point(12, 463)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(110, 20)
+        Me.Label7.Text = "Operación"
+        Me.Controls.Add(Me.Label7)
         '
         'TextBox7
         '
-        Me.TextBox7.Location = New System.Drawing.Point(12, 370)
+        Me.TextBox7.Location = New System.Drawing.Point(127, 460)
         Me.TextBox7.Name = "TextBox7"
-        Me.TextBox7.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox7.Size = New System.Drawing.Size(250, 22)
         Me.Controls.Add(Me.TextBox7)
+        '
+        'Label8
+        '
+        Me.Label8.Location = New System.Drawing.Point(500, 351)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(110, 20)
+        Me.Label8.Text = "Vendedor"
+        Me.Controls.Add(Me.Label8)
         '
         'TextBox8
         '
-        Me.TextBox8.Location = New System.Drawing.Point(12, 398)
+        Me.TextBox8.Location = New System.Drawing.Point(615, 348)
         Me.TextBox8.Name = "TextBox8"
-        Me.TextBox8.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox8.Size = New System.Drawing.Size(60, 22)
         Me.Controls.Add(Me.TextBox8)
+        '
+        'Label9
+        '
+        Me.Label9.Location = New System.Drawing.Point(500, 379)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(110, 20)
+        Me.Label9.Text = "Usuario"
+        Me.Controls.Add(Me.Label9)
         '
         'TextBox9
         '
-        Me.TextBox9.Location = New System.Drawing.Point(12, 426)
+        Me.TextBox9.Location = New System.Drawing.Point(615, 376)
         Me.TextBox9.Name = "TextBox9"
-        Me.TextBox9.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox9.Size = New System.Drawing.Size(60, 22)
         Me.Controls.Add(Me.TextBox9)
+        '
+        'Label10
+        '
+        Me.Label10.Location = New System.Drawing.Point(500, 407)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(110, 20)
+        Me.Label10.Text = "Anulación"
+        Me.Controls.Add(Me.Label10)
         '
         'TextBox10
         '
-        Me.TextBox10.Location = New System.Drawing.Point(12, 454)
+        Me.TextBox10.Location = New System.Drawing.Point(615, 404)
         Me.TextBox10.Name = "TextBox10"
-        Me.TextBox10.Size = New System.Drawing.Size(200, 22)
+        Me.TextBox10.Size = New System.Drawing.Size(60, 22)
         Me.Controls.Add(Me.TextBox10)
+        '
+        'ComboBox2
+        '
+        Me.ComboBox2.Location = New System.Drawing.Point(680, 404)
+        Me.ComboBox2.Name = "ComboBox2"
+        Me.ComboBox2.Size = New System.Drawing.Size(300, 22)
+        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Controls.Add(Me.ComboBox2)
+        '
+        'Label11
+        '
+        Me.Label11.Location = New System.Drawing.Point(500, 435)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(110, 20)
+        Me.Label11.Text = "Emisión"
+        Me.Controls.Add(Me.Label11)
         '
         'DateTimePicker3
         '
-        Me.DateTimePicker3.Location = New System.Drawing.Point(12, 482)
+        Me.DateTimePicker3.Location = New System.Drawing.Point(615, 432)
         Me.DateTimePicker3.Name = "DateTimePicker3"
-        Me.DateTimePicker3.Size = New System.Drawing.Size(200, 22)
+        Me.DateTimePicker3.Size = New System.Drawing.Size(100, 22)
+        Me.DateTimePicker3.Format = System.Windows.Forms.DateTimePickerFormat.Short
         Me.Controls.Add(Me.DateTimePicker3)
-        '
-        'DateTimePicker4
-        '
-        Me.DateTimePicker4.Location = New System.Drawing.Point(12, 510)
-        Me.DateTimePicker4.Name = "DateTimePicker4"
-        Me.DateTimePicker4.Size = New System.Drawing.Size(200, 22)
-        Me.Controls.Add(Me.DateTimePicker4)
         '
         'DateTimePicker5
         '
-        Me.DateTimePicker5.Location = New System.Drawing.Point(12, 538)
+        Me.DateTimePicker5.Location = New System.Drawing.Point(720, 432)
         Me.DateTimePicker5.Name = "DateTimePicker5"
-        Me.DateTimePicker5.Size = New System.Drawing.Size(200, 22)
+        Me.DateTimePicker5.Size = New System.Drawing.Size(90, 22)
+        Me.DateTimePicker5.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.DateTimePicker5.ShowUpDown = True
         Me.Controls.Add(Me.DateTimePicker5)
+        '
+        'Label12
+        '
+        Me.Label12.Location = New System.Drawing.Point(500, 463)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(110, 20)
+        Me.Label12.Text = "Ingreso"
+        Me.Controls.Add(Me.Label12)
+        '
+        'DateTimePicker4
+        '
+        Me.DateTimePicker4.Location = New System.Drawing.Point(615, 460)
+        Me.DateTimePicker4.Name = "DateTimePicker4"
+        Me.DateTimePicker4.Size = New System.Drawing.Size(100, 22)
+        Me.DateTimePicker4.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.Controls.Add(Me.DateTimePicker4)
         '
         'DateTimePicker6
         '
-        Me.DateTimePicker6.Location = New System.Drawing.Point(12, 566)
+        Me.DateTimePicker6.Location = New System.Drawing.Point(720, 460)
         Me.DateTimePicker6.Name = "DateTimePicker6"
-        Me.DateTimePicker6.Size = New System.Drawing.Size(200, 22)
+        Me.DateTimePicker6.Size = New System.Drawing.Size(90, 22)
+        Me.DateTimePicker6.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.DateTimePicker6.ShowUpDown = True
         Me.Controls.Add(Me.DateTimePicker6)
         '
-        'DateTimePicker7
+        'Label13
         '
-        Me.DateTimePicker7.Location = New System.Drawing.Point(12, 594)
-        Me.DateTimePicker7.Name = "DateTimePicker7"
-        Me.DateTimePicker7.Size = New System.Drawing.Size(200, 22)
-        Me.Controls.Add(Me.DateTimePicker7)
+        Me.Label13.Location = New System.Drawing.Point(500, 491)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(110, 20)
+        Me.Label13.Text = "Vencimiento"
+        Me.Controls.Add(Me.Label13)
         '
         'DateTimePicker8
         '
-        Me.DateTimePicker8.Location = New System.Drawing.Point(12, 622)
+        Me.DateTimePicker8.Location = New System.Drawing.Point(615, 488)
         Me.DateTimePicker8.Name = "DateTimePicker8"
-        Me.DateTimePicker8.Size = New System.Drawing.Size(200, 22)
+        Me.DateTimePicker8.Size = New System.Drawing.Size(100, 22)
+        Me.DateTimePicker8.Format = System.Windows.Forms.DateTimePickerFormat.Short
         Me.Controls.Add(Me.DateTimePicker8)
+        '
+        'DateTimePicker7
+        '
+        Me.DateTimePicker7.Location = New System.Drawing.Point(720, 488)
+        Me.DateTimePicker7.Name = "DateTimePicker7"
+        Me.DateTimePicker7.Size = New System.Drawing.Size(90, 22)
+        Me.DateTimePicker7.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.DateTimePicker7.ShowUpDown = True
+        Me.Controls.Add(Me.DateTimePicker7)
         '
         'Form9
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(600, 670)
+        Me.ClientSize = New System.Drawing.Size(1000, 520)
         Me.Name = "Form9"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Ventas CXC"
+        Me.Text = "Ventas CXC - Estado de cuenta de clientes"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
 
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DateTimePicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents EdoCuenta As System.Windows.Forms.DataGridView
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents TextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents DateTimePicker3 As System.Windows.Forms.DateTimePicker
-    Friend WithEvents DateTimePicker4 As System.Windows.Forms.DateTimePicker
     Friend WithEvents DateTimePicker5 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents DateTimePicker4 As System.Windows.Forms.DateTimePicker
     Friend WithEvents DateTimePicker6 As System.Windows.Forms.DateTimePicker
-    Friend WithEvents DateTimePicker7 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents DateTimePicker8 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DateTimePicker7 As System.Windows.Forms.DateTimePicker
 End Class
