@@ -1,0 +1,125 @@
+Imports FullEdition
+' Issue 7: customer statement (Form9), payment split (Form10), sales documents (Form48) and the pickers Form38/Form41.
+Public Class VentasTests
+    ' User VTAUSR has level 78 (SData2 char 193 = "7", SData1 char 77 = "8"): module 10 question 7 (Liberar) and
+    ' module 11 question 1 (Guardar) answer yes, module 10 questions 1/2 (Eliminar) answer no.
+    Sub New()
+        Ambiente.UsarBaseDatos()
+        Ambiente.Sql("DELETE FROM SSUSRS WHERE CodUsua='VTAUSR'")
+        Ambiente.Sql("INSERT INTO SSUSRS (CodUsua, Descrip, SData1, SData2) VALUES ('VTAUSR','VENTAS',@p0,@p1)", New String("x"c, 76) & "8", New String("x"c, 192) & "7")
+        Ambiente.Sql("DELETE FROM FullPreMod WHERE CodNivel=78")
+        Ambiente.Sql("INSERT INTO FullPreMod (CodNivel,CodMod,CodPre,Resp,Clave) VALUES (78,10,7,1,0),(78,10,1,0,0),(78,10,2,0,0),(78,11,1,1,0)")
+        FullEdition.My.MySettings.Default.CodUsua = "VTAUSR"
+        FullEdition.My.MySettings.Default.MesCurso = Now.ToString("yyyyMM")
+    End Sub
+
+    Private Shared Sub Factura(CodClie As String, NumeroD As String, Optional NumeroR As String = "", Optional Total As Decimal = 100)
+        Ambiente.Sql("INSERT INTO SAFACT (TipoFac,NumeroD,CodClie,Descrip,NumeroR,FechaE,FechaI,FechaV,Monto,MtoTax,MtoTotal,Contado,Credito,FromTran) " &
+                     "VALUES ('A',@p0,@p1,'CLIENTE VENTAS',@p2,@p3,@p3,@p3,@p4,0,@p4,0,@p4,1)", NumeroD, CodClie, NumeroR, Now, Total)
+    End Sub
+
+    Private Shared Sub Cxc(CodClie As String, NumeroD As String)
+        Ambiente.Sql("INSERT INTO SAACXC (CodClie,TipoCxc,NumeroD,Document,FechaE,Monto,MontoNeto,Saldo,FromTran) VALUES (@p0,10,@p1,'FACT',@p2,100,100,100,0)", CodClie, NumeroD, Now)
+    End Sub
+
+    Private Shared Function Estado(CodClie As String) As Form9
+        Dim F = FullEdition.My.MyProject.Forms.Form9
+        F.Show()
+        F.TextBox1.Text = CodClie
+        F.Button2.PerformClick()
+        Application.DoEvents()
+        Return F
+    End Function
+
+    <Fact>
+    Public Sub Form9_muestra_el_estado_de_cuenta_del_cliente()
+        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip) VALUES ('V9C1','CLIENTE NUEVE')")
+        Ambiente.Sql("INSERT INTO SAACXC (CodClie,TipoCxc,NumeroD,Document,FechaE,Monto,MontoNeto,Saldo) VALUES ('V9C1','10','V9F1','FACT V9F1',@p0,100,100,100),('V9C1','41','V9R1','PAGO',@p0,40,40,0)", Now)
+        Dim F = Estado("V9C1")
+        Assert.Equal(2, F.EdoCuenta.Rows.Count)
+        Dim Tipos = F.EdoCuenta.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("TipoDoc").Value)).OrderBy(Function(t) t).ToList()
+        Assert.Equal({"FAC", "PAG"}, Tipos)
+        Assert.Equal("CLIENTE NUEVE", F.EdoCuenta.Rows(0).Cells("DesClie").Value)
+        F.EdoCuenta.CurrentCell = F.EdoCuenta.Rows(1).Cells("NumeroD")
+        Assert.Equal(CStr(F.EdoCuenta.Rows(1).Cells("NumeroD").Value), F.TextBox4.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Form9_Liberar_factura_limpia_NumeroR_de_la_factura_elegida()
+        Factura("V9C2", "V9F2", "NC77") : Cxc("V9C2", "V9F2")
+        Factura("V9C2", "V9F3", "NC78") : Cxc("V9C2", "V9F3")
+        Dim F = Estado("V9C2")
+        Dim Fila = F.EdoCuenta.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("NumeroD").Value) = "V9F2")
+        F.EdoCuenta.CurrentCell = Fila.Cells("NumeroD")
+        Dim Textos = Ambiente.Dialogos(Sub() F.Button6.PerformClick())
+        Assert.Contains("Se libero factura con Exito", Textos)
+        Assert.Equal("", Ambiente.Tabla("SELECT NumeroR FROM SAFACT WHERE NumeroD='V9F2'").Rows(0)(0))
+        Assert.Equal("NC78", Ambiente.Tabla("SELECT NumeroR FROM SAFACT WHERE NumeroD='V9F3'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub Form9_Eliminar_rechazado_por_permiso_no_borra()
+        Factura("V9C3", "V9F4") : Cxc("V9C3", "V9F4")
+        Dim F = Estado("V9C3")
+        F.EdoCuenta.CurrentCell = F.EdoCuenta.Rows(0).Cells("NumeroD")
+        Dim Textos = Ambiente.Dialogos(Sub() F.Button3.PerformClick())
+        Assert.Equal({"No tiene permiso para esta operación"}, Textos)
+        Assert.Equal(1, Ambiente.Tabla("SELECT * FROM SAFACT WHERE NumeroD='V9F4'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Form9_elige_la_rutina_por_tipo_de_documento()
+        Dim F = FullEdition.My.MyProject.Forms.Form9
+        Assert.Equal("BorrarPagVenta", F.SubBorrar("PAG").Method.Name)
+        Assert.Equal("BorrarNotaCreditoVentaDev", F.SubBorrar("N/C DEV").Method.Name)
+        Assert.Equal("ModificarNotaCreditoAdminVenta", F.SubModificar("N/C ADM").Method.Name)
+        Assert.Equal("ModificarAjustesVenta", F.SubModificar("AJU").Method.Name)
+        Assert.Null(F.SubBorrar("vPAG"))
+        Assert.Null(F.SubModificar("DevRetIVA"))
+    End Sub
+
+    ' On the stand-in MostrarSafactPago finds nothing (its "@Fdesde + ' 00:00'" is an addition in SQLite), so the
+    ' grid gets the same columns read straight from SAFACT; ModificarSafactInstr is one procedural batch
+    ' (BEGIN TRANSACTION, DECLARE, IF, EXEC ... OUTPUT) that the stand-in refuses: the test ends when it is sent.
+    <Fact>
+    Public Sub Form10_reparte_el_pago_y_lo_envia_a_ModificarSafactInstr()
+        Factura("V10C1", "V10F1")
+        Dim F = FullEdition.My.MyProject.Forms.Form10
+        F.Show()
+        F.TextBox1.Text = "V10F1"
+        F.Button1.PerformClick()
+        F.Fact.DataSource = Ambiente.Tabla("SELECT 'FAC' TipoDoc,FechaE,NumeroD,NumeroF,Descrip,MtoTotal,Contado,Credito,CancelA,CancelE,CancelC,CancelT,TipoFac,CodClie FROM SAFACT WHERE NumeroD='V10F1'")
+        Application.DoEvents()
+        Assert.Equal(1, F.Fact.Rows.Count)
+        Assert.Equal("V10F1", F.Label9.Text)
+        Assert.Equal("A", F.Label10.Text)
+        F.TextBox5.Text = "40"
+        Assert.Equal(Format(40D, "0.00"), F.Label13.Text)
+        Assert.Equal(Format(60D, "0.00"), F.TextBox2.Text)
+        Dim Textos = Ambiente.Dialogos(Sub() F.Button2.PerformClick())
+        Assert.Contains(Textos, Function(t) t.Contains("BEGIN") AndAlso t.Contains("stand-in"))
+    End Sub
+
+    <Fact>
+    Public Sub Form41_devuelve_la_zona_elegida()
+        Ambiente.Sql("INSERT INTO SAZONA (CodZona, Descrip) VALUES ('Z41A','ZONA UNO'),('Z41B','ZONA DOS')")
+        Utilitarios.BotonPres = "Zonas"
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form41.ShowDialog(),
+                          Sub(f)
+                              Dim P = CType(f, Form41)
+                              P.TextBox1.Text = "Z41B"
+                              P.Button1.PerformClick()
+                          End Sub)
+        Assert.Equal("Z41B|ZONA DOS", Clientes.Seleccion)
+        Assert.Equal("", Utilitarios.BotonPres)
+    End Sub
+
+    <Fact>
+    Public Sub Form38_devuelve_el_contribuyente_consultado()
+        ApiDGII.API_RNC_DET.RNC = "131999999"
+        ApiDGII.API_RNC_DET.NOMBRE_SOCIAL = "EMPRESA DE PRUEBA"
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form38.ShowDialog(),
+                          Sub(f) CType(f, Form38).Button1.PerformClick())
+        Assert.Equal("131999999|EMPRESA DE PRUEBA", Clientes.Seleccion)
+    End Sub
+End Class
