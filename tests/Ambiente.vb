@@ -64,7 +64,8 @@ Public Module Ambiente
                         F.Close()
                     ElseIf AlAbrir IsNot Nothing Then
                         Vistos.Add(F)
-                        AlAbrir(F)
+                        ' Later, from the window's own loop, so a message box that the answer opens is closed too.
+                        F.BeginInvoke(Sub() AlAbrir(F))
                     End If
                 Next
             End Sub
