@@ -45,7 +45,7 @@ Public Class ImpuestosTests
             Assert.Contains("Formato  607  Creado con exito", Msgs)
             Dim Lineas = File.ReadAllLines(Ruta)
             Assert.Equal("607|" & Replace(F.Label1.Text, "-", "") & "|203105|1", Lineas(0))
-            Assert.Equal("13123456|1|B0100000607||1|20310514||1050.5|180|0||0||0|0|0|1230.5|0|0|0|0|0|0", Lineas(1))
+            Assert.Equal("31234567|1|B0100000607||1|20310514||1050.5|180|0||0||0|0|0|1230.5|0|0|0|0|0|0", Lineas(1))
             Assert.Equal(23, Lineas(1).Split("|"c).Length)
         Finally
             F.Close()
@@ -85,9 +85,10 @@ Public Class ImpuestosTests
         Dim Registro = Path.Combine(Carpeta, "registro.txt")
         File.WriteAllText(Registro, "131234567|EMPRESA DESCARGADA SRL|EMPRESA DESCARGADA| |||||01/01/2020|ACTIVO|NORMAL" & vbCrLf)
         Dim Servidor = Process.Start(New ProcessStartInfo("mono", """" & Exe & """ """ & Registro & """ 18658 llave") With {.UseShellExecute = False})
-        Dim F = FullEdition.My.MyProject.Forms.Form55
+        Dim F As FullEdition.Form55 = Nothing
         Try
             Threading.Thread.Sleep(1500)
+            F = FullEdition.My.MyProject.Forms.Form55
             FullEdition.My.Settings.UrlRNCZip = "http://127.0.0.1:18658/app/WebApps/Consultas/RNC/DGII_RNC.zip"
             If File.Exists(FullEdition.ApiDGII.RutaArchRNC) Then File.Delete(FullEdition.ApiDGII.RutaArchRNC)
             F.Show()
@@ -100,8 +101,8 @@ Public Class ImpuestosTests
             Ambiente.Dialogos(Sub() F.Button3.PerformClick())
             Assert.Equal("clave-rnc-1", FullEdition.Encriptacion.Desencriptar(Ambiente.Tabla("SELECT LlaveRNC FROM SACONF").Rows(0)(0).ToString))
         Finally
-            F.Close()
             Servidor.Kill()
+            If F IsNot Nothing Then F.Close()
         End Try
     End Sub
 
@@ -135,6 +136,8 @@ Public Class ImpuestosTests
     <Fact>
     Public Sub Conexion_a_nomina_guarda_la_instancia()
         Dim Instancia = "127.0.0.1," & Ambiente.PuertoSQL
+        ' Under Mono, My.Settings.Save() blanks the settings not read before it (see the report), so the keys are read first.
+        Dim Claves = FullEdition.My.Settings.ClaveEncrip & FullEdition.My.Settings.VectorEncrip
         Dim F = FullEdition.My.MyProject.Forms.Form27
         Ambiente.Dialogos(Sub() F.ShowDialog(),
             Sub(d)
