@@ -87,7 +87,14 @@ Public Class ImpuestosTests
         Dim Servidor = Process.Start(New ProcessStartInfo("mono", """" & Exe & """ """ & Registro & """ 18658 llave") With {.UseShellExecute = False})
         Dim F As FullEdition.Form55 = Nothing
         Try
-            Threading.Thread.Sleep(1500)
+            For I = 1 To 50 ' until the stand-in listens
+                Try
+                    Using C As New Net.Sockets.TcpClient("127.0.0.1", 18658) : End Using
+                    Exit For
+                Catch
+                    Threading.Thread.Sleep(200)
+                End Try
+            Next
             F = FullEdition.My.MyProject.Forms.Form55
             FullEdition.My.Settings.UrlRNCZip = "http://127.0.0.1:18658/app/WebApps/Consultas/RNC/DGII_RNC.zip"
             If File.Exists(FullEdition.ApiDGII.RutaArchRNC) Then File.Delete(FullEdition.ApiDGII.RutaArchRNC)
@@ -96,7 +103,11 @@ Public Class ImpuestosTests
             Assert.Contains("Tarea finalizada con éxito", F.Label1.Text)
             Assert.Contains("131234567|EMPRESA DESCARGADA SRL", File.ReadAllText(FullEdition.ApiDGII.RutaArchRNC))
             Assert.StartsWith("RNC Valido", FullEdition.ApiDGII.ConsultaMasiva_RNC("131234567"))
-            ' The RNC service key: stored encrypted in SACONF.
+            ' The RNC service key: stored encrypted in SACONF. Under Mono an earlier My.Settings.Save() (Form27) can leave the
+            ' encryption settings blank in memory, so their defaults are put back first.
+            For Each N In {"ClaveEncrip", "VectorEncrip"}
+                FullEdition.My.Settings(N) = FullEdition.My.Settings.Properties(N).DefaultValue
+            Next
             F.TextBox1.Text = "clave-rnc-1"
             Ambiente.Dialogos(Sub() F.Button3.PerformClick())
             Assert.Equal("clave-rnc-1", FullEdition.Encriptacion.Desencriptar(Ambiente.Tabla("SELECT LlaveRNC FROM SACONF").Rows(0)(0).ToString))
@@ -113,13 +124,14 @@ Public Class ImpuestosTests
             Console.WriteLine("Descarga_NCF_por_SFTP: omitida, SSHD_PORT no está definido (sshd de prueba no disponible)")
             Return
         End If
-        File.WriteAllText(Path.Combine(Casa, "ARCHIVO_SUPLIDORES_E.txt"), "131234567|EMPRESA NCF|B01|1|500|20391231" & vbCrLf)
+        File.WriteAllText(Path.Combine(Casa, "ARCHIVO_SUPLIDORES_E.txt"), "131234567|EMPRESA NCF|B01|00000001|00000500|20391231" & vbCrLf)
         ' Host key fingerprint in the form "ssh-ed25519 255 <SHA-256 base64>".
         Dim Pub = File.ReadAllText("/etc/ssh/ssh_host_ed25519_key.pub").Split(" "c)
         Dim Huella = Convert.ToBase64String(SHA256.Create().ComputeHash(Convert.FromBase64String(Pub(1)))).TrimEnd("="c)
         FullEdition.My.Settings.DGII_HostKey = "ssh-ed25519 255 " & Huella
         FullEdition.My.Settings.DGII_SERVER = If(Puerto = "22", "127.0.0.1", "127.0.0.1:" & Puerto)
         FullEdition.ApiDGII.DGII_SERVER = FullEdition.My.Settings.DGII_SERVER
+        FullEdition.My.Settings.DGII_USER = "usuario_sftp"
         FullEdition.ApiDGII.DGII_USER = FullEdition.My.Settings.DGII_USER
         If File.Exists(FullEdition.ApiDGII.RutaArchNCF) Then File.Delete(FullEdition.ApiDGII.RutaArchNCF)
         Dim F = FullEdition.My.MyProject.Forms.Form55
@@ -127,6 +139,7 @@ Public Class ImpuestosTests
             F.Show()
             F.Button2.PerformClick()
             Assert.Equal("100% de descarga Completada . . .", F.Label1.Text)
+            FullEdition.Utilitarios.Configuracion_Regional_Personalizado()
             Assert.StartsWith("NCF Valido", FullEdition.ApiDGII.ConsultaMasiva_NCF("131234567", "B0100000007", "20310101"))
         Finally
             F.Close()
@@ -136,8 +149,6 @@ Public Class ImpuestosTests
     <Fact>
     Public Sub Conexion_a_nomina_guarda_la_instancia()
         Dim Instancia = "127.0.0.1," & Ambiente.PuertoSQL
-        ' Under Mono, My.Settings.Save() blanks the settings not read before it (see the report), so the keys are read first.
-        Dim Claves = FullEdition.My.Settings.ClaveEncrip & FullEdition.My.Settings.VectorEncrip
         Dim F = FullEdition.My.MyProject.Forms.Form27
         Ambiente.Dialogos(Sub() F.ShowDialog(),
             Sub(d)
