@@ -16,6 +16,8 @@ Public Class Form1
         ServicePointManager.Expect100Continue = False
 
         Conex.Txt_Conex = CadConexDLL()
+        ' CadConexDLL saves the connection in FullEdition's settings; this program reads its own.
+        My.Settings.ConxSQL = Conex.Txt_Conex
 
         Apagar()
 

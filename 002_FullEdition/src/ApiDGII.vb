@@ -19,8 +19,8 @@ Module ApiDGII
     Public LlaveRNC As String = "<LLAVE_RNC>"
     Public RutaArchRNC As String = "C:\DMX\DGII_RNC.TXT"
     Public RutaArchNCF As String = "C:\DMX\DGII_NCF.TXT"
-    Public DGII_SERVER As String = "files.dgii.gov.do"
-    Public DGII_USER As String = "usuario_sftp"
+    Public DGII_SERVER As String = My.Settings.DGII_SERVER
+    Public DGII_USER As String = My.Settings.DGII_USER
     Public DGII_PASSW As String = "<DGII_PASSWORD>"
 
     ''' <summary>
@@ -89,7 +89,7 @@ Module ApiDGII
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
 
-            Dim request As WebRequest = WebRequest.Create("https://api.indexa.do/api/rnc/rnc?rnc=" + RNC_F)
+            Dim request As WebRequest = WebRequest.Create(My.Settings.UrlApiRNC + RNC_F)
 
             'Obtienes Cabecera para poner Llave Dgii
             request.Headers.Add("x-access-token: " + LLAVE)
@@ -611,7 +611,7 @@ Module ApiDGII
                 .UserName = DGII_USER
                 .Password = DGII_PASSW
                 ' The session opens only if the server presents this host key.
-                .SshHostKeyFingerprint = "ssh-dss 1024 JDp8/Ipli/c88pRZzqr6Fobv7JktdLhuFmEY31WlbAg"
+                .SshHostKeyFingerprint = My.Settings.DGII_HostKey
             End With
 
             Using session As New WinSCP.Session
@@ -665,7 +665,7 @@ Module ApiDGII
                     .HostName = DGII_SERVER
                     .UserName = DGII_USER
                     .Password = DGII_PASSW
-                    .SshHostKeyFingerprint = "ssh-dss 1024 JDp8/Ipli/c88pRZzqr6Fobv7JktdLhuFmEY31WlbAg"
+                    .SshHostKeyFingerprint = My.Settings.DGII_HostKey
                 End With
 
                 Dim transferOptions As New WinSCP.TransferOptions
@@ -732,7 +732,7 @@ Module ApiDGII
 
             Dim DownloadBufLen As Integer
 
-            Req = New System.Uri("https://www.dgii.gov.do/app/WebApps/Consultas/RNC/DGII_RNC.zip")
+            Req = New System.Uri(My.Settings.UrlRNCZip)
             ' The zip is a temporary file: an old copy is removed before the download and it
             ' is deleted again after extraction.
             ArchZipFiles = "C:\DMX\DGII_RNC.zip"
