@@ -55,11 +55,14 @@ Public Class ConsultaTests
 
     ' The connections file that ConsultaRNC's Form1 reads, with one company of the given status.
     Private Shared Sub Conexiones(Status As String)
-        FullEdition.Conex.CrearDirectorioConexiones()
-        Dim Dt = FullEdition.Conex.MostrarConexiones()
-        Dt.Rows.Clear()
-        Dt.Rows.Add("Empresa RNC", "127.0.0.1," & Ambiente.PuertoSQL, "EMPRESA", "sa", "sa", Ambiente.CadenaPrueba, "República Dominicana", "FULLEDITION", Status)
-        FullEdition.Conex.GuardarTablaEnTxT(Dt)
+        If File.Exists(FullEdition.Conex.Dir_ConexApp) Then File.Delete(FullEdition.Conex.Dir_ConexApp)
+        Assert.Empty(Ambiente.Dialogos(
+            Sub()
+                FullEdition.Conex.CrearDirectorioConexiones()
+                Dim Dt = FullEdition.Conex.MostrarConexiones()
+                Dt.Rows.Add("Empresa RNC", "127.0.0.1," & Ambiente.PuertoSQL, "EMPRESA", "sa", "sa", Ambiente.CadenaPrueba, "República Dominicana", "FULLEDITION", Status)
+                FullEdition.Conex.GuardarTablaEnTxT(Dt)
+            End Sub))
     End Sub
 
     ' Signs in through Form1 as a user of a level with module 31 allowed; returns the Form2 it opens.
