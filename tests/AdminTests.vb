@@ -1,0 +1,168 @@
+' Issue 9: administration screens (permissions, working month, factor, settings, positions, bank dialogs).
+Public Class AdminTests
+    Private Const Usuario As String = "ADM47" ' level 47: SData2 char 193 = "4", SData1 char 77 = "7"
+
+    Sub New()
+        Ambiente.UsarBaseDatos()
+        Ambiente.Sql("INSERT INTO SACONF(CodSucu, MesCurso) SELECT '00000', '202401' WHERE NOT EXISTS (SELECT 1 FROM SACONF)")
+        Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2) SELECT @p0, 'Admin prueba', @p1, @p2 WHERE NOT EXISTS (SELECT 1 FROM SSUSRS WHERE CodUsua=@p0)",
+                     Usuario, New String("0"c, 76) & "7", New String("0"c, 192) & "4")
+        If Ambiente.Tabla("SELECT name FROM sysobjects WHERE name='SP_FULLPREMOD'").Rows.Count = 0 Then
+            Ambiente.Dialogos(Sub() FullEdition.Permisologia.Crear_SP_FULLPREMOD())
+        End If
+        FullEdition.My.Settings.CodUsua = Usuario
+    End Sub
+
+    Private Sub Permitir(CodMod As Integer, CodPre As Integer, Optional Resp As Integer = 1)
+        Ambiente.Sql("DELETE FROM FullPreMod WHERE CodNivel=47 AND CodMod=@p0 AND CodPre=@p1", CodMod, CodPre)
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES (47, @p0, @p1, @p2, 0)", CodMod, CodPre, Resp)
+    End Sub
+
+    ' Clicks once the dialog's own loop runs again, so message boxes that the click opens are closed too.
+    Private Shared Sub Pulsar(f As Form, Boton As Button, Optional Luego As Action = Nothing)
+        f.BeginInvoke(Sub()
+                          Boton.PerformClick()
+                          If Luego IsNot Nothing Then Luego()
+                          f.Close()
+                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Form20_muestra_las_respuestas_guardadas_del_nivel()
+        Ambiente.Sql("INSERT INTO FullMod(Descrip, CodPadre) VALUES ('Modulo admin 20', 3)")
+        Dim CodMod = Ambiente.Tabla("SELECT CodMod FROM FullMod WHERE Descrip='Modulo admin 20'").Rows(0)(0).ToString
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES (52, @p0, 1, 1, 0), (52, @p0, 2, 0, 0)", CodMod)
+        FullEdition.Usuarios.CodNivel = "52" : FullEdition.Usuarios.DesNivel = "Prueba"
+        FullEdition.Permisologia.DesMod = "Modulo admin 20"
+        Dim Marcas As New List(Of String)
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form20.ShowDialog(),
+            Sub(f)
+                For Each Fila As DataGridViewRow In CType(f, FullEdition.Form20).Preguntas.Rows
+                    Marcas.Add(Fila.Cells("CodPre").Value.ToString & "=" & Fila.Cells("SI/NO").Value.ToString)
+                Next
+                f.Close()
+            End Sub)
+        Assert.Equal(CodMod, FullEdition.Permisologia.CodModPer)
+        Assert.Equal({"1=True", "2=False"}, Marcas.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Form14_guarda_y_muestra_el_mes_de_trabajo()
+        Dim Antes = Ambiente.Tabla("SELECT MesCurso FROM SACONF").Rows(0)(0)
+        Permitir(13, 1)
+        Dim Texto As String = ""
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form14.ShowDialog(),
+            Sub(f)
+                Dim F14 = CType(f, FullEdition.Form14)
+                F14.DateTimePicker1.Value = New Date(2031, 7, 15)
+                Pulsar(f, F14.Button1, Sub() Texto = F14.Label1.Text)
+            End Sub)
+        Assert.Equal("JULIO 2031", Texto)
+        Assert.Equal("203107", Ambiente.Tabla("SELECT MesCurso FROM SACONF").Rows(0)(0).ToString)
+        Assert.Equal("203107", FullEdition.My.Settings.MesCurso)
+        Ambiente.Sql("UPDATE SACONF SET MesCurso=@p0", Antes)
+    End Sub
+
+    <Fact>
+    Public Sub Form14_sin_permiso_no_cambia_el_mes()
+        Permitir(13, 1, 0)
+        Dim Antes = Ambiente.Tabla("SELECT MesCurso FROM SACONF").Rows(0)(0).ToString
+        Dim Textos = Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form14.ShowDialog(),
+            Sub(f)
+                CType(f, FullEdition.Form14).DateTimePicker1.Value = New Date(2032, 1, 1)
+                Pulsar(f, CType(f, FullEdition.Form14).Button1)
+            End Sub)
+        Assert.Contains("No tiene permiso para cambiar el mes de trabajo", Textos)
+        Assert.Equal(Antes, Ambiente.Tabla("SELECT MesCurso FROM SACONF").Rows(0)(0).ToString)
+    End Sub
+
+    <Fact>
+    Public Sub Form45_guarda_la_tasa_de_la_moneda()
+        Ambiente.Sql("INSERT INTO SATARJ(CodTarj, Descrip, TipoIns, Activo, Monto) VALUES ('ADM45', 'Dolar prueba', 0, 1, 1)")
+        Permitir(29, 1)
+        Dim Textos = Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form45.ShowDialog(),
+            Sub(f)
+                Dim F45 = CType(f, FullEdition.Form45)
+                For Each Fila As DataGridViewRow In F45.Monedas.Rows
+                    If Fila.Cells("CodTarj").Value.ToString = "ADM45" Then Fila.Cells("Monto").Value = 36.5D
+                Next
+                F45.TextBox1.Text = "36,5" : F45.TextBox3.Text = "36,5"
+                Pulsar(f, F45.Button1)
+            End Sub)
+        Assert.Contains("Factor actualizado", Textos)
+        Assert.Equal(36.5, CDbl(Ambiente.Tabla("SELECT Monto FROM SATARJ WHERE CodTarj='ADM45'").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Form64_guarda_y_vuelve_a_mostrar_el_correo_de_la_empresa()
+        Permitir(28, 1)
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form64.ShowDialog(),
+            Sub(f)
+                Dim F64 = CType(f, FullEdition.Form64)
+                F64.TextBox1.Text = "127.0.0.1" : F64.TextBox2.Text = "2525" : F64.TextBox3.Text = "empresa@prueba.com"
+                F64.TextBox4.Text = "clave1" : F64.TextBox5.Text = "Empresa" : F64.CheckBox1.Checked = True
+                Pulsar(f, F64.Button1)
+            End Sub)
+        Dim Leido As String = ""
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form64.ShowDialog(),
+            Sub(f)
+                Dim F64 = CType(f, FullEdition.Form64)
+                Leido = String.Join("|", F64.TextBox1.Text, F64.TextBox2.Text, F64.TextBox3.Text, F64.TextBox4.Text, F64.TextBox5.Text, F64.CheckBox1.Checked)
+                f.Close()
+            End Sub)
+        Assert.Equal("127.0.0.1|2525|empresa@prueba.com|clave1|Empresa|True", Leido)
+        Assert.NotEqual("clave1", Ambiente.Tabla("SELECT IMailPWD FROM SACONF").Rows(0)(0).ToString)
+    End Sub
+
+    <Fact>
+    Public Sub Form29_muestra_las_redes_guardadas()
+        If Ambiente.Tabla("SELECT * FROM FullRedSocial").Rows.Count = 0 Then
+            Ambiente.Sql("INSERT INTO FullRedSocial(FaceBook, Twitter, Instagram, PagWeb) VALUES ('fb/empresa', 'tw/empresa', 'ig/empresa', 'www.empresa.com')")
+        End If
+        Dim Fila = Ambiente.Tabla("SELECT * FROM FullRedSocial").Rows(0)
+        Dim Leido As String = ""
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form29.ShowDialog(),
+            Sub(f)
+                Dim F29 = CType(f, FullEdition.Form29)
+                Leido = String.Join("|", F29.TextBox1.Text, F29.TextBox2.Text, F29.TextBox3.Text, F29.TextBox4.Text)
+                f.Close()
+            End Sub)
+        Assert.Equal(String.Join("|", Fila("FaceBook"), Fila("Instagram"), Fila("Twitter"), Fila("PagWeb")), Leido)
+    End Sub
+
+    <Fact>
+    Public Sub Cargos_devuelve_el_cargo_buscado()
+        Ambiente.Sql("INSERT INTO FullCargos(CodCargo, Descrip) VALUES ('ADM1', 'Primero'), ('ADM2', 'Cargo de prueba')")
+        FullEdition.Utilitarios.BotonPres = "Cargos" : FullEdition.Utilitarios.FiltroBusq = "ADM2"
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Cargos.ShowDialog(),
+                          Sub(f) CType(f, FullEdition.Cargos).Button1.PerformClick())
+        Assert.Equal("ADM2|Cargo de prueba", FullEdition.Clientes.Seleccion)
+        FullEdition.Clientes.Seleccion = ""
+    End Sub
+
+    <Fact>
+    Public Sub Form58_Aceptar_entrega_fecha_y_tipo_de_operacion()
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form58.ShowDialog(),
+            Sub(f)
+                Dim F58 = CType(f, FullEdition.Form58)
+                F58.DateTimePicker1.Value = New Date(2030, 5, 9)
+                F58.TextBox1.Text = "OPADM"
+                F58.Button1.PerformClick()
+            End Sub)
+        Assert.Equal("SI", FullEdition.Utilitarios.BotonPres)
+        Assert.Equal("20300509", FullEdition.Ventas.FechaE)
+        Assert.Equal("OPADM", FullEdition.Maestro_SAOPER.CodOper)
+        FullEdition.Utilitarios.BotonPres = ""
+    End Sub
+
+    <Fact>
+    Public Sub RespPreguntaMesCurso_pregunta_la_siguiente_fuera_del_mes_en_curso()
+        Permitir(90, 1, 1)
+        Permitir(90, 2, 0)
+        Dim Antes = FullEdition.My.Settings.MesCurso
+        FullEdition.My.Settings.MesCurso = "203001"
+        Assert.Equal("Si", FullEdition.Permisologia.RespPreguntaMesCurso(90, 1, "203001"))
+        Assert.Equal("2", FullEdition.Permisologia.RespPreguntaMesCurso(90, 1, "202912"))
+        FullEdition.My.Settings.MesCurso = Antes
+    End Sub
+End Class
