@@ -41,7 +41,8 @@ Public Class Form42
     Sub SelecionarProv()
         Dim Fila As DataGridViewRow = DatosProv.CurrentRow
         If Fila Is Nothing Then Exit Sub
-        PictureBox2.Image = MostrarImagenesSQL(Fila.Cells("Imagen").Value)
+        ' The picture is read from the bound row: a grid may make no column of a binary field.
+        PictureBox2.Image = MostrarImagenesSQL(CType(Fila.DataBoundItem, DataRowView)("Imagen"))
         TextBox2.Text = CStr(Fila.Cells("CodProv").FormattedValue)
         TextBox3.Text = CStr(Fila.Cells("Descrip").FormattedValue)
         TextBox4.Text = CStr(Fila.Cells("ID3").FormattedValue)
@@ -171,10 +172,14 @@ Public Class Form42
             End If
         End If
         If Not IsNumeric(TextBox7.Text) Then TextBox7.Text = "0"
-        If BotonP = "Nuevo" Then
+        ' Edit mode ends before saving, so a message box taking the focus from TextBox2 does not
+        ' check the code again.
+        Dim Boton As String = BotonP
+        BotonP = ""
+        If Boton = "Nuevo" Then
             CrearProveedorNuevo()
             InsertarRegAudi("Nuevo proveedor creado " & TextBox2.Text & " " & TextBox3.Text, TextBox2.Text, "", "", "Proveedores")
-        ElseIf BotonP = "Modificar" AndAlso DatosProv.CurrentRow IsNot Nothing Then
+        ElseIf Boton = "Modificar" AndAlso DatosProv.CurrentRow IsNot Nothing Then
             ' The update is keyed by the loaded code; the rename to TextBox2's code runs after it.
             Dim ValProv As String = CStr(DatosProv.CurrentRow.Cells("CodProv").FormattedValue)
             ModificarProveedor(ValProv, PictureBox2.Image)
@@ -184,7 +189,6 @@ Public Class Form42
         Dim PosAct As String = TextBox2.Text
         FiltrarProveedores()
         PosicionarFilaDG_1("CodProv", PosAct, DatosProv)
-        BotonP = ""
         CambProv = 0
     End Sub
 
