@@ -115,3 +115,6 @@ CREATE VIEW VW_ADM_RETIVA_TXT_SOLDANEX_FE AS SELECT RETE.FechaE AS FechaR, PROV.
  CASE WHEN length(RETE.NumeroD) > 8 THEN CAST(substr(RETE.NumeroD, 7, 8) AS INTEGER) ELSE RETE.NumeroD END AS Reten, strftime('%Y%m', RETE.FechaE) AS Periodo,
  RETE.NroUnico, RETE.CodProv, PROV.Email, CASE WHEN RETE.TipoCxP = 81 THEN 1 ELSE -1 END AS Signo
  FROM SAACXP RETE LEFT JOIN SAACXP FACT ON FACT.NroUnico = RETE.NroRegi LEFT JOIN SAPROV PROV ON PROV.CodProv = RETE.CodProv WHERE RETE.TipoCxP IN (81, 82);
+-- Supplier pictures and supplier extra data (Proveedores.MostrarProveedores / GuardarImagenProveedor / BorrarProveedor).
+CREATE TABLE IF NOT EXISTS SAIPRV(CodProv VARCHAR(60), Imagen IMAGE);
+CREATE TABLE IF NOT EXISTS SAEPRV(CodProv VARCHAR(60));
