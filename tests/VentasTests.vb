@@ -78,8 +78,7 @@ Public Class VentasTests
         Assert.Null(F.SubModificar("DevRetIVA"))
     End Sub
 
-    ' On the stand-in MostrarSafactPago finds nothing (its "@Fdesde + ' 00:00'" is an addition in SQLite), so the
-    ' grid gets the same columns read straight from SAFACT; ModificarSafactInstr is one procedural batch
+    ' ModificarSafactInstr is one procedural batch
     ' (BEGIN TRANSACTION, DECLARE, IF, EXEC ... OUTPUT) that the stand-in refuses: the test ends when it is sent.
     <Fact>
     Public Sub Form10_reparte_el_pago_y_lo_envia_a_ModificarSafactInstr()
@@ -88,7 +87,6 @@ Public Class VentasTests
         F.Show()
         F.TextBox1.Text = "V10F1"
         F.Button1.PerformClick()
-        F.Fact.DataSource = Ambiente.Tabla("SELECT 'FAC' TipoDoc,FechaE,NumeroD,NumeroF,Descrip,MtoTotal,Contado,Credito,CancelA,CancelE,CancelC,CancelT,TipoFac,CodClie FROM SAFACT WHERE NumeroD='V10F1'")
         Application.DoEvents()
         Assert.Equal(1, F.Fact.Rows.Count)
         Assert.Equal("V10F1", F.Label9.Text)

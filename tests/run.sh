@@ -9,9 +9,12 @@ mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$work/empresa.db" 14330 > "$
 pids=$!
 /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$work/correo" > "$work/smtp.log" 2>&1 &
 pids="$pids $!"
+disp=90; while [ -e /tmp/.X$disp-lock ]; do disp=$((disp+1)); done
+Xvfb :$disp -screen 0 1280x1024x24 -nolisten tcp > "$work/xvfb.log" 2>&1 &
+pids="$pids $!"
 sleep 3
-export SQL_PORT=14330 SMTP_PORT=2525 MAILDIR="$work/correo" XDG_DATA_HOME="$work/xdg"
-xvfb-run -a dotnet test tests/Tests.vbproj --no-build --logger "trx;LogFileName=results.trx" --results-directory "$work/tr"
+export DISPLAY=:$disp SQL_PORT=14330 SMTP_PORT=2525 MAILDIR="$work/correo" XDG_DATA_HOME="$work/xdg"
+dotnet test tests/Tests.vbproj --no-build --logger "trx;LogFileName=results.trx" --results-directory "$work/tr"
 rc=$?
 kill $pids 2>/dev/null
 python3 - "$work/tr/results.trx" <<'PY'

@@ -333,6 +333,13 @@ Class Engine
             s = s.Substring(0, m.Index) & "CAST(" & s.Substring(m.Index + m.Length, e - m.Index - m.Length) & " AS " & t & s.Substring(e2)
             m = cv.Match(s)
         End While
+        ' "+" beside a string literal joins text in T-SQL; SQLite joins with "||". Literals are skipped whole.
+        Dim src As String = s
+        s = Regex.Replace(src, "'(?:[^']|'')*'|\+", Function(x As Match)
+                                                          If x.Value <> "+" Then Return x.Value
+                                                          Dim antes As String = src.Substring(0, x.Index).TrimEnd(), despues As String = src.Substring(x.Index + 1).TrimStart()
+                                                          Return If(antes.EndsWith("'") OrElse despues.StartsWith("'") OrElse despues.StartsWith("N'"), "||", "+")
+                                                      End Function)
         Dim ms As MatchCollection = Regex.Matches(s, "(?i)\bSELECT\s+(DISTINCT\s+)?TOP\s*\(?\s*(\d+)\s*\)?\s+")
         For i As Integer = ms.Count - 1 To 0 Step -1
             Dim e As Integer = ScopeEnd(s, ms(i).Index + ms(i).Length, False)
