@@ -12,7 +12,7 @@ Module ConexNube
 
         Try
             System.Net.ServicePointManager.Expect100Continue = False
-            cnnMysql = New MySqlConnection("server=cloud.example; Database=<DATABASE>; user id=<USER>; password=<PASSWORD>; port=3306;")
+            cnnMysql = New MySqlConnection(My.Settings.ConexNube)
             cnnMysql.Open()
             Conectado1 = 1
             Return True
