@@ -68,6 +68,7 @@ Partial Class Form62
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(490, 13)
         Me.Label3.Text = ""
+        Me.Label3.UseMnemonic = False
         Me.Controls.Add(Me.Label3)
         '
         'Label4
@@ -84,6 +85,7 @@ Partial Class Form62
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(490, 13)
         Me.Label5.Text = ""
+        Me.Label5.UseMnemonic = False
         Me.Controls.Add(Me.Label5)
         '
         'Button1

@@ -129,6 +129,7 @@ Partial Class Report_Email
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(490, 13)
         Me.Label7.Text = ""
+        Me.Label7.UseMnemonic = False
         Me.Controls.Add(Me.Label7)
         '
         'Label8
