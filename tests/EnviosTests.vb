@@ -125,10 +125,6 @@ Public Class EnviosTests
     <NubeFact>
     Public Sub La_instalacion_registra_cliente_y_licencia_en_la_nube()
         ConEmpresa()
-        ' Region tables read by Conex.MostrarRegionesSaconf (also proposed for stubs/SqlServer/schema.sql).
-        For Each T In {"SAPAIS(Pais", "SAESTADO(Estado", "SACIUDAD(Ciudad", "SAMUNICIPIO(Municipio"}
-            Sql("CREATE TABLE IF NOT EXISTS " & T & " VARCHAR(60), Descrip VARCHAR(250))")
-        Next
         Dim Cadena = "server=127.0.0.1; Database=" & Environment.GetEnvironmentVariable("NUBE_DB") & "; user id=" & Environment.GetEnvironmentVariable("NUBE_USER") & "; password=" & Environment.GetEnvironmentVariable("NUBE_PASS") & "; port=3306;"
         FullEdition.My.MySettings.Default.ConexNube = Cadena
         FullEdition.My.MySettings.Default.Serial = "SER" & Clave
