@@ -56,7 +56,6 @@ Public Class Form2
         My.Settings.ConxSQL = Cadena
         My.Settings.PaisAct = ComboBox1.Text
         My.Settings.LicenSaintClient = dt.Rows(0)("NroSerial").ToString
-        My.Settings.Save()
 
         Button2.Enabled = False
         Programar(ProgressBar1, Label1, Panel1)

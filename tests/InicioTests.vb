@@ -1,0 +1,149 @@
+' Issue 4: FullEdition's start: sign-in (Form1), main menu (Form5), connections (Form2/Form3),
+' supervisor prompt (Form28) and the Usuarios module.
+Imports FullEdition
+
+Public Class InicioTests
+
+    ''' <summary>Stores a user as Form4's Guardar does: its boxes filled, then ModificarInsertRegUser.</summary>
+    Private Shared Sub GuardarUsuario(Cod As String, Clave As String, Optional Nivel As String = "")
+        Ambiente.UsarBaseDatos()
+        Dim F = FullEdition.My.MyProject.Forms.Form4
+        F.TextB_User.Text = Cod
+        F.TextB_Nomb.Text = "Usuario " & Cod
+        F.TextB_Clav1.Text = Clave
+        F.TextB_Clav2.Text = Clave
+        F.TextB_Preg1.Text = "Color favorito"
+        F.TextB_Preg2.Text = "azul"
+        F.TextB_Telf.Text = "0414-555"
+        F.CheckBox1.Checked = True
+        Usuarios.ModificarInsertRegUser()
+        If Nivel <> "" Then Usuarios.ModificarNivelUser(Cod, Nivel)
+    End Sub
+
+    ''' <summary>A fresh connections file holding the stand-in, saved as Programar does while Form2 is open.</summary>
+    Private Shared Sub GuardarConexion()
+        Ambiente.UsarBaseDatos()
+        Ambiente.Sql("INSERT INTO SACONF(CodSucu, NroSerial, IdVersion) SELECT '00000', 'S-1', 9000601 WHERE NOT EXISTS (SELECT 1 FROM SACONF)")
+        If File.Exists(Conex.Dir_ConexApp) Then File.Delete(Conex.Dir_ConexApp)
+        Conex.CrearDirectorioConexiones()
+        Dim F2 = FullEdition.My.MyProject.Forms.Form2
+        F2.Show()
+        F2.TextBox1.Text = "127.0.0.1," & Ambiente.PuertoSQL
+        F2.TextBox2.Text = "EMPRESA"
+        F2.TextBox3.Text = "sa"
+        F2.TextBox4.Text = "sa"
+        F2.TextBox5.Text = "Empresa Inicio"
+        F2.ComboBox1.Text = "República Dominicana"
+        Conex.InsertarRegConex()
+        F2.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Usuario_guardado_se_lee_en_Form4_y_firma_en_Form1()
+        GuardarUsuario("INI1", "clave1")
+        ' Where Form4 reads them back (0-based SData3[174], SData1[32] = first letters of the password; SData3[156] "0" = active).
+        Dim R = Ambiente.Tabla("SELECT SUBSTRING(SData3,175,1) || SUBSTRING(SData1,33,1) || SUBSTRING(SData3,157,1) FROM SSUSRS WHERE CodUsua='INI1'")
+        Assert.Equal("cl0", R.Rows(0)(0))
+
+        Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
+        Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 130)")
+        GuardarConexion()
+        Dim F1 = FullEdition.My.MyProject.Forms.Form1
+        F1.Show()
+        Assert.Equal("Empresa Inicio", F1.Label4.Text)
+        F1.TextBox1.Text = "INI1" : F1.TextBox2.Text = "mala"
+        Assert.Equal({"Contraseña Invalida"}, Ambiente.Dialogos(Sub() F1.Acceder()))
+        F1.TextBox1.Text = "NOEXISTE" : F1.TextBox2.Text = "clave1"
+        Assert.Equal({"Usuario No Existe"}, Ambiente.Dialogos(Sub() F1.Acceder()))
+        F1.TextBox1.Text = "INI1" : F1.TextBox2.Text = "clave1"
+        Assert.Empty(Ambiente.Dialogos(Sub() F1.Acceder()))
+        Assert.Equal("INI1", FullEdition.My.Settings.CodUsua)
+        Assert.Equal("Usuario INI1", FullEdition.My.Settings.DesUsua)
+        Assert.Equal("0414-555", FullEdition.My.Settings.TlfUsua)
+        Assert.True(FullEdition.My.MyProject.Forms.Form5.Visible)
+        FullEdition.My.MyProject.Forms.Form5.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Usuario_inactivo_no_firma()
+        GuardarUsuario("INI5", "clave5")
+        FullEdition.My.MyProject.Forms.Form4.CheckBox1.Checked = False
+        Usuarios.ModificarInsertRegUser()
+        Assert.Equal(3, Usuarios.ConsultarUsuario("INI5", "clave5"))
+    End Sub
+
+    <Fact>
+    Public Sub Entrada_del_menu_se_niega_sin_permiso_y_abre_con_el()
+        GuardarUsuario("INI2", "clave2", "47")
+        Ambiente.Sql("INSERT INTO FullMod(CodMod, Descrip, CodPadre) SELECT 6, 'Conexión', 0 WHERE NOT EXISTS (SELECT 1 FROM FullMod WHERE CodMod=6)")
+        Ambiente.Sql("INSERT INTO FullPerMod(CodNivel, CodMod, Resp) VALUES(47, 6, 0)")
+        FullEdition.My.Settings.CodUsua = "INI2"
+        Dim F5 = FullEdition.My.MyProject.Forms.Form5
+        F5.Show()
+        Dim Item = F5.MenuSistema.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "Conexiones")
+
+        Assert.Equal({"Permiso no autorizado a este modulo consulte a su Supervisor"}, Ambiente.Dialogos(Sub() Item.PerformClick()))
+        Assert.True(F5.Visible)
+
+        Ambiente.Sql("UPDATE FullPerMod SET Resp=1 WHERE CodNivel=47 AND CodMod=6")
+        Ambiente.Dialogos(Sub() Item.PerformClick())
+        Dim F3 = FullEdition.My.MyProject.Forms.Form3
+        Assert.True(F3.Visible)
+        Assert.False(F5.Visible)
+        F3.Close()
+        Assert.True(F5.Visible)
+        F5.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Conexion_de_Form2_aparece_en_Form3_y_se_selecciona()
+        GuardarConexion()
+        Dim F2 = FullEdition.My.MyProject.Forms.Form2
+        F2.Show()
+        F2.TextBox1.Text = "127.0.0.1" : F2.TextBox2.Text = "OTRA" : F2.TextBox3.Text = "sa" : F2.TextBox5.Text = "Otra"
+        ' Without a validated channel nothing is installed.
+        Assert.Equal({"Debe validar el ID del Canal Integrador"}, Ambiente.Dialogos(Sub() F2.Button2.PerformClick()))
+        F2.Close()
+
+        Dim F3 = FullEdition.My.MyProject.Forms.Form3
+        F3.Show()
+        Assert.Equal(1, F3.Conexiones.Rows.Count)
+        Assert.Equal("Empresa Inicio", F3.Conexiones.Rows(0).Cells("Descrip").Value)
+        Assert.Equal("República Dominicana", F3.Conexiones.Rows(0).Cells("Pais").Value)
+        Assert.False(F3.Conexiones.Columns("CadConex").Visible)
+
+        F3.Conexiones.Rows(0).Selected = True
+        Ambiente.Dialogos(Sub() F3.Button1.PerformClick())
+        Assert.Equal(Ambiente.CadenaPrueba, Conex.ConxSQL)
+        Assert.Equal("República Dominicana", Conex.PaisAct)
+        Dim F1 = FullEdition.My.MyProject.Forms.Form1
+        Assert.True(F1.Visible)
+        Assert.Equal("Empresa Inicio", F1.Label4.Text)
+        F1.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Form28_autoriza_con_la_clave_de_un_supervisor()
+        GuardarUsuario("INI3", "clave3", "48")
+        GuardarUsuario("INI4", "clave4", "49")
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(48, 17, 1, 1, 1)")
+        Ambiente.Sql("INSERT INTO FullClavMod(CodNivel, CodMod, CodPre, CodNivAs) VALUES(48, 17, 1, 49)")
+        FullEdition.My.Settings.CodUsua = "INI3"
+        Permisologia.CodMod = "17"
+        Dim Resp As String = ""
+        Dim Responder = Sub(Usuario As String, Clave As String)
+                            Ambiente.Dialogos(Sub() Resp = Permisologia.RespPreguntaOtros(1),
+                                Sub(f)
+                                    CType(f, Form28).TextBox1.Text = Usuario
+                                    CType(f, Form28).TextBox2.Text = Clave
+                                    CType(f, Form28).Button1.PerformClick()
+                                End Sub)
+                        End Sub
+        Responder("INI4", "clave4")
+        Assert.Equal("Si", Resp)
+        ' A valid user whose level may not authorize: "0".
+        Responder("INI3", "clave3")
+        Assert.Equal("No", Resp)
+        Assert.Equal("0", Permisologia.Autorizado)
+    End Sub
+End Class
