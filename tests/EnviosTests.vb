@@ -131,13 +131,15 @@ Public Class EnviosTests
         FullEdition.ApiSaintWeb.Api_Rif = "J" & Clave
         FullEdition.ApiSaintWeb.Api_DescripEmp = "EMPRESA NUBE"
         Dim F2 = FullEdition.My.MyProject.Forms.Form2
-        F2.ComboBox1.Text = "Venezuela" : F2.TextBox2.Text = "EMPRESA" : F2.TextBox6.Text = "CANAL" & Clave : F2.Label20.Text = "Consultor"
+        F2.Show()
+        F2.ComboBox1.SelectedItem = "Venezuela" : F2.TextBox2.Text = "EMPRESA" : F2.TextBox6.Text = "CANAL" & Clave : F2.Label20.Text = "Consultor"
 
         Dim Textos = Dialogos(Sub()
                                   FullEdition.ConexNube.InsertarClienteNube()
                                   FullEdition.ConexNube.InsertarRegConexNube()
                                   FullEdition.ConexNube.InsertarRegConexNube()
                               End Sub)
+        F2.Close()
         Assert.Empty(Textos)
 
         Dim Serial = CStr(Tabla("SELECT NroSerial FROM SACONF").Rows(0)(0))
