@@ -207,7 +207,7 @@ Public Class Form1
     End Sub
 
     Private Sub BtnConex_Click(sender As Object, e As EventArgs) Handles BtnConex.Click
-        Dim Ruta As String = Application.StartupPath & "\FullEdition.exe"
+        Dim Ruta As String = System.IO.Path.Combine(Application.StartupPath, "FullEdition.exe")
         If System.IO.File.Exists(Ruta) Then
             Process.Start(Ruta)
             Me.Close()
