@@ -44,6 +44,15 @@ Public Class InicioTests
         ' Where Form4 reads them back (0-based SData3[174], SData1[32] = first letters of the password; SData3[156] "0" = active).
         Dim R = Ambiente.Tabla("SELECT SUBSTRING(SData3,175,1) || SUBSTRING(SData1,33,1) || SUBSTRING(SData3,157,1) FROM SSUSRS WHERE CodUsua='INI1'")
         Assert.Equal("cl0", R.Rows(0)(0))
+        ' Form4 reads the user back from the grid row (SData packing, inactive flag inverted into CheckBox1).
+        Dim F4 = FullEdition.My.MyProject.Forms.Form4
+        F4.Show()
+        F4.TextBox1.Text = "INI1"
+        F4.FiltrarUsuarios()
+        F4.DataUser.CurrentCell = F4.DataUser.Rows(0).Cells(0)
+        Assert.Equal({"INI1", "clave1", "Color favorito", "azul"}, {F4.TextB_User.Text, F4.TextB_Clav1.Text, F4.TextB_Preg1.Text, F4.TextB_Preg2.Text})
+        Assert.True(F4.CheckBox1.Checked)
+        F4.Hide()
 
         Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
         Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 130)")

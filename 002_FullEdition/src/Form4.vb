@@ -177,8 +177,8 @@ Public Class Form4
                     CheckBox1.Checked = CBool(Activo)
                     ComboBox1.SelectedValue = CStr(.Cells("CodNivl").FormattedValue)
                     ComboBox2.SelectedValue = If(CStr(.Cells("CodVend").FormattedValue) = "", "0", CStr(.Cells("CodVend").FormattedValue))
-                    PictureBox3.Image = MostrarImagenesSQL(.Cells("ImgFirma").Value)
-                    PictureBox4.Image = MostrarImagenesSQL(.Cells("ImgUsua").Value)
+                    PictureBox3.Image = MostrarImagenesSQL(.DataBoundItem("ImgFirma"))
+                    PictureBox4.Image = MostrarImagenesSQL(.DataBoundItem("ImgUsua"))
                     Apagar()
                 End With
             End If

@@ -168,7 +168,7 @@ Public Class Form40
         Dim currentRow As DataGridViewRow = DatosClie.CurrentRow
 
         If currentRow IsNot Nothing Then
-            PictureBox2.Image = MostrarImagenesSQL(currentRow.Cells("Imagen").Value)
+            PictureBox2.Image = MostrarImagenesSQL(currentRow.DataBoundItem("Imagen"))
             TextBox2.Text = currentRow.Cells("CodClie").FormattedValue
             TextBox3.Text = currentRow.Cells("Descrip").FormattedValue
             TextBox4.Text = currentRow.Cells("ID3").FormattedValue
