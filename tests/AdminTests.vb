@@ -5,8 +5,8 @@ Public Class AdminTests
     Sub New()
         Ambiente.UsarBaseDatos()
         Ambiente.Sql("INSERT INTO SACONF(CodSucu, MesCurso) SELECT '00000', '202401' WHERE NOT EXISTS (SELECT 1 FROM SACONF)")
-        Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2) SELECT @p0, 'Admin prueba', @p1, @p2 WHERE NOT EXISTS (SELECT 1 FROM SSUSRS WHERE CodUsua=@p0)",
-                     Usuario, New String("0"c, 76) & "7", New String("0"c, 192) & "4")
+        Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2, SData3) SELECT @p0, 'Admin prueba', @p1, @p2, @p3 WHERE NOT EXISTS (SELECT 1 FROM SSUSRS WHERE CodUsua=@p0)",
+                     Usuario, (New String("0"c, 76) & "7").PadRight(250), (New String("0"c, 192) & "4").PadRight(250), New String("0"c, 250))
         If Ambiente.Tabla("SELECT name FROM sysobjects WHERE name='SP_FULLPREMOD'").Rows.Count = 0 Then
             Ambiente.Dialogos(Sub() FullEdition.Permisologia.Crear_SP_FULLPREMOD())
         End If

@@ -14,7 +14,7 @@ Xvfb :$disp -screen 0 1280x1024x24 -nolisten tcp > "$work/xvfb.log" 2>&1 &
 pids="$pids $!"
 sleep 3
 export DISPLAY=:$disp SQL_PORT=14330 SMTP_PORT=2525 MAILDIR="$work/correo" XDG_DATA_HOME="$work/xdg"
-dotnet test tests/Tests.vbproj --no-build --logger "trx;LogFileName=results.trx" --results-directory "$work/tr"
+dotnet test tests/Tests.vbproj --no-build ${TEST_FILTER:+--filter "$TEST_FILTER"} --logger "trx;LogFileName=results.trx" --results-directory "$work/tr"
 rc=$?
 kill $pids 2>/dev/null
 python3 - "$work/tr/results.trx" <<'PY'

@@ -94,30 +94,6 @@ Public Class Form17
         Next
     End Sub
 
-    Function Permitido(ByVal Pregunta As Integer, ByVal Accion As String) As Boolean
-        Dim Mes As String = My.Settings.MesCurso
-        For Each Fila As DataGridViewRow In EdoCuenta.SelectedRows
-            If IsDate(Fila.Cells("FechaE").Value) AndAlso Format(CDate(Fila.Cells("FechaE").Value), "yyyyMM") <> My.Settings.MesCurso Then
-                Mes = Format(CDate(Fila.Cells("FechaE").Value), "yyyyMM")
-            End If
-        Next
-        Dim Resp As String = RespPreguntaOtros(Pregunta)
-        If Resp = "Si" Then
-            Autorizado = "2"
-            Resp = RespPreguntaMesCurso(CInt(CodMod), 4, Mes)
-            Accion &= If(Mes = My.Settings.MesCurso, " del mes en curso", " de otros meses")
-        End If
-        If Resp = "Si" Then
-            Autorizado = "2"
-            Return True
-        ElseIf Autorizado = "0" Then
-            Autorizado = "2"
-            MsgBox("El nivel de este Usuario no permite autorizar cambios", MsgBoxStyle.Critical)
-        Else
-            MsgBox("No tiene permiso para " & Accion, MsgBoxStyle.Critical)
-        End If
-        Return False
-    End Function
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Dim Fila As DataGridViewRow = EdoCuenta.CurrentRow
@@ -125,7 +101,7 @@ Public Class Form17
         Dim Borrar As Action = SubEliminar(CStr(Fila.Cells("TipoDoc").Value))
         If Borrar Is Nothing Then
             MsgBox("Este tipo de documento no se puede eliminar", MsgBoxStyle.Exclamation)
-        ElseIf Permitido(1, "eliminar documentos") Then
+        ElseIf PermitidoDocumentos(EdoCuenta, 1, "eliminar documentos") Then
             If MsgBox("¿Eliminar los documentos seleccionados?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
             Borrar()
             MostrarDocumentos()
@@ -133,7 +109,7 @@ Public Class Form17
     End Sub
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        If EdoCuenta.CurrentRow IsNot Nothing AndAlso Permitido(2, "modificar documentos") Then
+        If EdoCuenta.CurrentRow IsNot Nothing AndAlso PermitidoDocumentos(EdoCuenta, 2, "modificar documentos") Then
             ModificarDocCompra()
             MostrarDocumentos()
         End If
@@ -141,7 +117,7 @@ Public Class Form17
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Dim Fila As DataGridViewRow = EdoCuenta.CurrentRow
-        If Fila Is Nothing OrElse Not Permitido(3, "cambiar el proveedor de documentos") Then Exit Sub
+        If Fila Is Nothing OrElse Not PermitidoDocumentos(EdoCuenta, 3, "cambiar el proveedor de documentos") Then Exit Sub
         Dim Datos() As String = Elegir("Proveedores")
         If Datos IsNot Nothing Then
             CambiarProveedorDocCompras(CStr(Fila.Cells("CodProv").Value), Datos(0), CStr(Fila.Cells("NumeroD").Value), CStr(Fila.Cells("TipoCom").Value))

@@ -117,34 +117,6 @@ Public Class Form7
         Return Nothing
     End Function
 
-    ''' <summary>
-    ''' Asks question n of the module, then the working-month rule for the selected documents (one
-    ''' outside My.Settings.MesCurso makes it ask question 5 instead of 4).
-    ''' </summary>
-    Function Permitido(ByVal Pregunta As Integer, ByVal Accion As String) As Boolean
-        Dim Mes As String = My.Settings.MesCurso
-        For Each Fila As DataGridViewRow In EdoCuenta.SelectedRows
-            If IsDate(Fila.Cells("FechaE").Value) AndAlso Format(CDate(Fila.Cells("FechaE").Value), "yyyyMM") <> My.Settings.MesCurso Then
-                Mes = Format(CDate(Fila.Cells("FechaE").Value), "yyyyMM")
-            End If
-        Next
-        Dim Resp As String = RespPreguntaOtros(Pregunta)
-        If Resp = "Si" Then
-            Autorizado = "2"
-            Resp = RespPreguntaMesCurso(CInt(CodMod), 4, Mes)
-            Accion &= If(Mes = My.Settings.MesCurso, " del mes en curso", " de otros meses")
-        End If
-        If Resp = "Si" Then
-            Autorizado = "2"
-            Return True
-        ElseIf Autorizado = "0" Then
-            Autorizado = "2"
-            MsgBox("El nivel de este Usuario no permite autorizar cambios", MsgBoxStyle.Critical)
-        Else
-            MsgBox("No tiene permiso para " & Accion, MsgBoxStyle.Critical)
-        End If
-        Return False
-    End Function
 
     Sub Corregir(ByVal Accion As String, ByVal Pregunta As Integer)
         Dim Fila As DataGridViewRow = EdoCuenta.CurrentRow
@@ -152,7 +124,7 @@ Public Class Form7
         Dim Correccion As Action = SubCorreccion(Accion, CStr(Fila.Cells("TipoDoc").Value))
         If Correccion Is Nothing Then
             MsgBox("Este tipo de documento no se puede " & LCase(Accion), MsgBoxStyle.Exclamation)
-        ElseIf Permitido(Pregunta, LCase(Accion) & " documentos") Then
+        ElseIf PermitidoDocumentos(EdoCuenta, Pregunta, LCase(Accion) & " documentos") Then
             If Accion = "Eliminar" AndAlso MsgBox("¿Eliminar los documentos seleccionados?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
             Correccion()
             MostrarEdoCuenta()
@@ -169,7 +141,7 @@ Public Class Form7
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Dim Fila As DataGridViewRow = EdoCuenta.CurrentRow
-        If Fila Is Nothing OrElse Not Permitido(3, "cambiar el proveedor de documentos") Then Exit Sub
+        If Fila Is Nothing OrElse Not PermitidoDocumentos(EdoCuenta, 3, "cambiar el proveedor de documentos") Then Exit Sub
         Dim Datos() As String = Elegir("Proveedores")
         If Datos IsNot Nothing Then
             CambiarProveedor(CStr(Fila.Cells("CodProv").Value), Datos(0), CStr(Fila.Cells("NumeroD").Value))

@@ -1502,4 +1502,34 @@ UPDATE FullPreMod SET Clave=0 WHERE CodNivel=@CodNivel AND CodMod=@CodMod AND Co
     End Function
 
 
+
+    ''' <summary>
+    ''' Asks question n of the module (CodMod), then the working-month rule for the selected documents (one
+    ''' outside My.Settings.MesCurso makes it ask question 5 instead of 4).
+    ''' </summary>
+    Function PermitidoDocumentos(ByVal Documentos As DataGridView, ByVal Pregunta As Integer, ByVal Accion As String) As Boolean
+        Dim Mes As String = My.Settings.MesCurso
+        For Each Fila As DataGridViewRow In Documentos.SelectedRows
+            If IsDate(Fila.Cells("FechaE").Value) AndAlso Format(CDate(Fila.Cells("FechaE").Value), "yyyyMM") <> My.Settings.MesCurso Then
+                Mes = Format(CDate(Fila.Cells("FechaE").Value), "yyyyMM")
+            End If
+        Next
+        Dim Resp As String = RespPreguntaOtros(Pregunta)
+        If Resp = "Si" Then
+            Autorizado = "2"
+            Resp = RespPreguntaMesCurso(CInt(CodMod), 4, Mes)
+            Accion &= If(Mes = My.Settings.MesCurso, " del mes en curso", " de otros meses")
+        End If
+        If Resp = "Si" Then
+            Autorizado = "2"
+            Return True
+        ElseIf Autorizado = "0" Then
+            Autorizado = "2"
+            MsgBox("El nivel de este Usuario no permite autorizar cambios", MsgBoxStyle.Critical)
+        Else
+            MsgBox("No tiene permiso para " & Accion, MsgBoxStyle.Critical)
+        End If
+        Return False
+    End Function
+
 End Module
