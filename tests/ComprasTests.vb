@@ -10,8 +10,8 @@ Public Class ComprasTests
         FullEdition.My.MySettings.Default.MesCurso = "202612"
         If Preparado Then Return
         Preparado = True
-        Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2) VALUES ('C6USR', 'Usuario compras', @p0, @p1)",
-                     New String("0"c, 76) & "3", New String("0"c, 192) & "7")
+        Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2, SData3) VALUES ('C6USR', 'Usuario compras', @p0, @p1, @p0)",
+                     (New String("0"c, 76) & "3").PadRight(250), (New String("0"c, 192) & "7").PadRight(250))
         For Each P In {"8,1", "8,2", "8,3", "8,4", "9,1", "9,2", "9,3", "9,4", "9,5", "27,1", "27,2", "27,3"}
             Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES (73, " & P & ", 1, 0)")
         Next

@@ -10,7 +10,7 @@ Public Class ImpuestosTests
         Ambiente.UsarBaseDatos()
         ' User IMPU1 has level 73 (SData2 char 193 & SData1 char 77), which may answer question 1 of the tax modules.
         FullEdition.My.Settings.CodUsua = "IMPU1"
-        Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2) VALUES ('IMPU1', 'Impuestos', @p0, @p1)", New String(" "c, 76) & "3", New String(" "c, 192) & "7")
+        Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2, SData3) VALUES ('IMPU1', 'Impuestos', @p0, @p1, @p0)", (New String(" "c, 76) & "3").PadRight(250), (New String(" "c, 192) & "7").PadRight(250))
         For Each M In {20, 22, 23, 24}
             Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES (73, @p0, 1, 1, 0)", M)
         Next

@@ -6,7 +6,7 @@ Public Class VentasTests
     Sub New()
         Ambiente.UsarBaseDatos()
         Ambiente.Sql("DELETE FROM SSUSRS WHERE CodUsua='VTAUSR'")
-        Ambiente.Sql("INSERT INTO SSUSRS (CodUsua, Descrip, SData1, SData2) VALUES ('VTAUSR','VENTAS',@p0,@p1)", New String("x"c, 76) & "8", New String("x"c, 192) & "7")
+        Ambiente.Sql("INSERT INTO SSUSRS (CodUsua, Descrip, SData1, SData2, SData3) VALUES ('VTAUSR','VENTAS',@p0,@p1,@p0)", (New String("x"c, 76) & "8").PadRight(250), (New String("x"c, 192) & "7").PadRight(250))
         Ambiente.Sql("DELETE FROM FullPreMod WHERE CodNivel=78")
         Ambiente.Sql("INSERT INTO FullPreMod (CodNivel,CodMod,CodPre,Resp,Clave) VALUES (78,10,7,1,0),(78,10,1,0,0),(78,10,2,0,0),(78,11,1,1,0)")
         FullEdition.My.MySettings.Default.CodUsua = "VTAUSR"
