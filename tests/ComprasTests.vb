@@ -33,23 +33,6 @@ Public Class ComprasTests
         Fila.Selected = True
     End Sub
 
-    ''' <summary>The batch the SQL stand-in on SQL_PORT logged (its standard output) holding Texto.</summary>
-    Private Shared Function Lote(Texto As String) As String
-        For Each D In Directory.GetDirectories("/proc")
-            Dim Cmd As String = ""
-            Try
-                Cmd = File.ReadAllText(D & "/cmdline").Replace(ChrW(0), " ").TrimEnd()
-            Catch
-            End Try
-            If Cmd.Contains("SqlServer.exe") AndAlso Cmd.EndsWith(" " & Ambiente.PuertoSQL) AndAlso New FileInfo(D & "/fd/1").Length > 0 Then
-                Using R As New StreamReader(New FileStream(D & "/fd/1", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-                    Return Split(R.ReadToEnd(), "--- conn").LastOrDefault(Function(B) B.Contains(Texto))
-                End Using
-            End If
-        Next
-        Return Nothing
-    End Function
-
     <Fact>
     Public Sub El_estado_de_cuenta_muestra_los_documentos_del_proveedor()
         Proveedor("C6P1")
@@ -111,7 +94,7 @@ Public Class ComprasTests
             Dim Textos = Ambiente.Dialogos(Sub() F.Button4.PerformClick())
             Assert.DoesNotContain(Textos, Function(T) T.Contains("No tiene permiso"))
             ' The sub's batch is procedural T-SQL, refused by the stand-in after it is logged.
-            Dim Batch = Lote("'C6A201N'")
+            Dim Batch = Ambiente.Lote("'C6A201N'")
             Assert.Contains("SET @TipoCxP='50'", Batch)
             Assert.Contains("@NumDocA = 'C6A201'", Batch)
             Assert.Contains("@NumReg = '60201'", Batch)
@@ -134,7 +117,7 @@ Public Class ComprasTests
             F.TextBox4.Text = "C6F301N"
             Dim Textos = Ambiente.Dialogos(Sub() F.Button4.PerformClick())
             Assert.Contains("No tiene permiso para modificar documentos de otros meses", Textos)
-            Assert.Null(Lote("'C6F301N'"))
+            Assert.Null(Ambiente.Lote("'C6F301N'"))
         Finally
             FullEdition.My.MyProject.Forms.Form7 = Nothing
         End Try
@@ -154,7 +137,7 @@ Public Class ComprasTests
             Assert.Equal(#12/20/2026#, F.DateTimePicker3.Value.Date)
             F.TextBox4.Text = "C6OC1N"
             Ambiente.Dialogos(Sub() F.Button4.PerformClick())
-            Dim Batch = Lote("'C6OC1N'")
+            Dim Batch = Ambiente.Lote("'C6OC1N'")
             Assert.Contains("UPDATE SACOMP SET", Batch)
             Assert.Contains("@NumDocA = 'C6OC1'", Batch)
             Assert.Contains("@TipoCom = 'L'", Batch)

@@ -120,4 +120,23 @@ Public Class VentasTests
                           Sub(f) CType(f, Form38).Button1.PerformClick())
         Assert.Equal("131999999|EMPRESA DE PRUEBA", Clientes.Seleccion)
     End Sub
+    <Fact>
+    Public Sub Form48_lista_los_documentos_y_Modificar_envia_sus_claves()
+        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip) VALUES ('V48C','CLIENTE 48')")
+        Ambiente.Sql("INSERT INTO SAFACT (TipoFac,NumeroD,CodClie,FechaE,FechaV,MtoTotal) VALUES ('E','V48P1','V48C',@p0,@p0,10)", Now)
+        Ambiente.Sql("INSERT INTO FullPreMod (CodNivel,CodMod,CodPre,Resp,Clave) VALUES (78,30,1,1,0)")
+        Dim F = FullEdition.My.MyProject.Forms.Form48
+        F.Show()
+        F.TextBox1.Text = "V48C"
+        F.Button2.PerformClick()
+        Assert.Equal("PED", CStr(Assert.Single(F.EdoCuenta.Rows.Cast(Of DataGridViewRow)).Cells("TipoDoc").Value))
+        F.EdoCuenta.CurrentCell = F.EdoCuenta.Rows(0).Cells("NumeroD")
+        F.TextBox4.Text = "V48P2"
+        Ambiente.Dialogos(Sub() F.Button3.PerformClick())
+        Dim Batch = Ambiente.Lote("'V48P2'")
+        Assert.Contains("UPDATE SAFACT SET", Batch)
+        Assert.Contains("'V48P1'", Batch)
+        F.Close()
+    End Sub
+
 End Class
