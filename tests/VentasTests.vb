@@ -42,6 +42,15 @@ Public Class VentasTests
         Assert.Equal("CLIENTE NUEVE", F.EdoCuenta.Rows(0).Cells("DesClie").Value)
         F.EdoCuenta.CurrentCell = F.EdoCuenta.Rows(1).Cells("NumeroD")
         Assert.Equal(CStr(F.EdoCuenta.Rows(1).Cells("NumeroD").Value), F.TextBox4.Text)
+        ' The date range ("Fechas") keeps only the documents inside it.
+        F.CheckBox1.Checked = True
+        F.DateTimePicker1.Value = Today.AddDays(-1) : F.DateTimePicker2.Value = Today.AddDays(1)
+        F.Button2.PerformClick()
+        Assert.Equal(2, F.EdoCuenta.Rows.Count)
+        F.DateTimePicker1.Value = Today.AddMonths(-2) : F.DateTimePicker2.Value = Today.AddMonths(-1)
+        F.Button2.PerformClick()
+        Assert.Equal(0, F.EdoCuenta.Rows.Count)
+        F.CheckBox1.Checked = False
     End Sub
 
     <Fact>

@@ -39,6 +39,7 @@ Class Engine
         Console.WriteLine("creating " & path & " from " & schema)
         Loading = True
         For Each chunk As String In Regex.Split(File.ReadAllText(schema), "(?im)^\s*GO\s*$")
+            chunk = Regex.Replace(chunk, "(?i)\b(DATETIME|DATE)\b(?!\s*\()", "$1 COLLATE FECHA")
             For Each r As Result In Run(chunk, New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase))
                 If r.ErrMsg IsNot Nothing Then Console.WriteLine("schema.sql: " & r.ErrMsg)
             Next

@@ -137,3 +137,13 @@ Class FnDateDiff
         Return CLng((y.Date - x.Date).TotalDays)
     End Function
 End Class
+
+' Dates are kept as 'yyyy-MM-dd HH:mm:ss' text, while the programs compare them with 'yyyyMMdd' text (SET DATEFORMAT
+' YMD): the date columns of schema.sql compare by their digits.
+<SqliteFunction(Name:="FECHA", FuncType:=FunctionType.Collation)>
+Class FnFecha
+    Inherits SqliteFunction
+    Public Overrides Function Compare(a As String, b As String) As Integer
+        Return String.CompareOrdinal(Regex.Replace(a, "\D", ""), Regex.Replace(b, "\D", ""))
+    End Function
+End Class
