@@ -5,9 +5,10 @@ set -u
 cd "$(dirname "$0")/.."
 dotnet build FullEdition.sln -nologo -v q -clp:ErrorsOnly || exit 1
 work=$(mktemp -d /tmp/fulledition-tests.XXXX)
-mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$work/empresa.db" 14330 > "$work/sqlserver.log" 2>&1 &
+SQL_PORT=${SQL_PORT:-14330} SMTP_PORT=${SMTP_PORT:-2525}
+mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$work/empresa.db" $SQL_PORT > "$work/sqlserver.log" 2>&1 &
 pids=$!
-/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$work/correo" > "$work/smtp.log" 2>&1 &
+/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:$SMTP_PORT -c aiosmtpd.handlers.Mailbox "$work/correo" > "$work/smtp.log" 2>&1 &
 pids="$pids $!"
 # A display of its own, taken only once its socket is there (a display still closing is skipped).
 disp=90
@@ -21,7 +22,7 @@ while :; do
 done
 pids="$pids $xpid"
 sleep 3
-export DISPLAY=:$disp SQL_PORT=14330 SMTP_PORT=2525 MAILDIR="$work/correo" XDG_DATA_HOME="$work/xdg"
+export DISPLAY=:$disp SQL_PORT SMTP_PORT MAILDIR="$work/correo" XDG_DATA_HOME="$work/xdg"
 dotnet test tests/Tests.vbproj --no-build ${TEST_FILTER:+--filter "$TEST_FILTER"} --logger "trx;LogFileName=results.trx" --results-directory "$work/tr"
 rc=$?
 kill $pids 2>/dev/null
