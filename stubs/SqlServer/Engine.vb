@@ -1,5 +1,6 @@
-' Stand-in for Microsoft SQL Server: runs the T-SQL batches received by Server.vb on one SQLite file
-' (Mono.Data.Sqlite), after the small rewrite in Engine.Rewrite; stored procedures of one SELECT live in sysprocs.
+' Stand-in for Microsoft SQL Server: keeps the databases in one SQLite file (Mono.Data.Sqlite). Interpreter runs each
+' batch; plain queries come here as SQLite text, finished by Rewrite; the catalog (sys.objects, INFORMATION_SCHEMA …)
+' is answered from SQLite's own, and the stand-in keeps its modules, databases, dump devices and linked servers.
 Class Result
     Public Cols As String(), Kinds As Integer(), Rows As New List(Of Object())
     Public Count As Long, Cmd As Integer, ErrNum As Integer, ErrMsg As String
@@ -15,20 +16,39 @@ End Class
 
 Class Engine
     Public Const KInt = 1, KBig = 2, KFloat = 3, KDate = 4, KBin = 5, KStr = 6, KLongStr = 7
+    Public Shared Current As Engine
     Private ReadOnly Con As SqliteConnection
-    Private Loading As Boolean ' schema.sql may create views
+    Private ReadOnly Interp As Interpreter
     Private Shared ReadOnly DateRe As New Regex("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d$")
+    ' The stand-in's own tables, and the catalog views of SQL Server built on them and on SQLite's catalog.
+    Private Shared ReadOnly Catalog As String() = {
+        "CREATE TABLE IF NOT EXISTS sysmodules(name TEXT COLLATE NOCASE PRIMARY KEY, type TEXT, tbl TEXT COLLATE NOCASE, events TEXT, body TEXT)",
+        "CREATE TABLE IF NOT EXISTS sysdatabases(name TEXT COLLATE NOCASE PRIMARY KEY, crdate TEXT COLLATE FECHA)",
+        "CREATE TABLE IF NOT EXISTS sysdevices(name TEXT COLLATE NOCASE PRIMARY KEY, phyname TEXT)",
+        "CREATE TABLE IF NOT EXISTS sysservers(srvname TEXT COLLATE NOCASE PRIMARY KEY, srvproduct TEXT, providername TEXT, datasource TEXT)",
+        "INSERT OR IGNORE INTO sysdatabases(name, crdate) VALUES ('master', GETDATE()), ('tempdb', GETDATE()), ('model', GETDATE()), ('msdb', GETDATE())",
+        "CREATE TEMP VIEW [sys.objects] AS SELECT name COLLATE NOCASE AS name, rowid AS object_id, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS type, CASE type WHEN 'table' THEN 'USER_TABLE' ELSE 'VIEW' END AS type_desc, 1 AS schema_id, 0 AS parent_object_id FROM main.sqlite_master WHERE type IN ('table', 'view') AND name NOT LIKE 'sys%' AND name NOT LIKE 'sqlite%' " &
+        "UNION ALL SELECT name, 1000000 + rowid, type, CASE type WHEN 'P' THEN 'SQL_STORED_PROCEDURE' WHEN 'FN' THEN 'SQL_SCALAR_FUNCTION' ELSE 'SQL_TRIGGER' END, 1, IFNULL((SELECT rowid FROM main.sqlite_master WHERE name = tbl), 0) FROM main.sysmodules " &
+        "UNION ALL SELECT name, 2000000 + rowid, 'U', 'USER_TABLE', 1, 0 FROM temp.sqlite_master WHERE type = 'table' AND name LIKE '#%'",
+        "CREATE TEMP VIEW sysobjects AS SELECT name, object_id AS id, type AS xtype, type, parent_object_id AS parent_obj FROM [sys.objects]",
+        "CREATE TEMP VIEW [sys.tables] AS SELECT * FROM [sys.objects] WHERE type = 'U'",
+        "CREATE TEMP VIEW [sys.columns] AS SELECT m.rowid AS object_id, p.name COLLATE NOCASE AS name, p.cid + 1 AS column_id, 1 - p.""notnull"" AS is_nullable FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table', 'view')",
+        "CREATE TEMP VIEW [INFORMATION_SCHEMA.TABLES] AS SELECT 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, CASE type WHEN 'U' THEN 'BASE TABLE' ELSE 'VIEW' END AS TABLE_TYPE FROM [sys.objects] WHERE type IN ('U', 'V')",
+        "CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT 'dbo' AS TABLE_SCHEMA, m.name COLLATE NOCASE AS TABLE_NAME, p.name COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, lower(rtrim(substr(p.type, 1, instr(p.type || '(', '(') - 1))) AS DATA_TYPE, CASE WHEN instr(p.type, '(') > 0 THEN CAST(substr(p.type, instr(p.type, '(') + 1) AS INTEGER) END AS CHARACTER_MAXIMUM_LENGTH, CASE p.""notnull"" WHEN 1 THEN 'NO' ELSE 'YES' END AS IS_NULLABLE, p.dflt_value AS COLUMN_DEFAULT " &
+        "FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table', 'view') AND m.name NOT LIKE 'sys%' AND m.name NOT LIKE 'sqlite%'",
+        "CREATE TEMP VIEW [sys.databases] AS SELECT name, rowid AS database_id, crdate AS create_date, 0 AS snapshot_isolation_state, 0 AS state FROM main.sysdatabases",
+        "CREATE TEMP VIEW [sys.servers] AS SELECT rowid AS server_id, srvname AS name, srvproduct AS product, providername AS provider, datasource AS data_source, 1 AS is_linked FROM main.sysservers"}
 
     Sub New(path As String)
         For Each t As Type In GetType(Engine).Assembly.GetTypes()
-            If t.IsSubclassOf(GetType(SqliteFunction)) Then SqliteFunction.RegisterFunction(t)
+            If t.IsSubclassOf(GetType(SqliteFunction)) AndAlso Not t.IsAbstract Then SqliteFunction.RegisterFunction(t)
         Next
+        Current = Me
+        Interp = New Interpreter(Me)
         Dim fresh As Boolean = Not File.Exists(path)
         Con = New SqliteConnection("Data Source=" & path & ";Version=3")
         Con.Open()
-        Using c As New SqliteCommand("CREATE TABLE IF NOT EXISTS sysprocs(name TEXT COLLATE NOCASE PRIMARY KEY, params TEXT, body TEXT)", Con)
-            c.ExecuteNonQuery()
-        End Using
+        For Each c As String In Catalog : Sqlite(c, New Dictionary(Of String, Object)) : Next
         If Not fresh Then Return
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory, schema As String = Nothing
         While dir IsNot Nothing AndAlso schema Is Nothing
@@ -37,101 +57,40 @@ Class Engine
         End While
         If schema Is Nothing Then Throw New FileNotFoundException("schema.sql not found beside the exe or above it")
         Console.WriteLine("creating " & path & " from " & schema)
-        Loading = True
         For Each chunk As String In Regex.Split(File.ReadAllText(schema), "(?im)^\s*GO\s*$")
-            chunk = Regex.Replace(chunk, "(?i)\b(DATETIME|DATE)\b(?!\s*\()", "$1 COLLATE FECHA")
             For Each r As Result In Run(chunk, New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase))
                 If r.ErrMsg IsNot Nothing Then Console.WriteLine("schema.sql: " & r.ErrMsg)
             Next
         Next
-        Loading = False
     End Sub
 
-    ' Runs one batch; the list ends at the first failed statement (its Result carries ErrNum/ErrMsg).
+    ' Runs one batch; a failed statement leaves a Result with ErrNum/ErrMsg in the list and the batch goes on.
     Function Run(batch As String, prms As Dictionary(Of String, Object)) As List(Of Result)
-        Dim res As New List(Of Result)
         SyncLock Me
-            Try
-                Dim sql As String = Rewrite(batch)
-                Dim m As Match = Regex.Match(sql, "(?is)^\s*CREATE\s+PROC(?:EDURE)?\s+\[?(\w+)\]?\s*(.*?)\s*(?:WITH\s+ENCRYPTION\s+)?\bAS\s+(SELECT\b.*?)[\s;]*$")
-                If m.Success Then
-                    If Split(m.Groups(3).Value, ";"c).Count > 1 Then Throw New SqlError(50000, "The SQL Server stand-in only stores procedures whose body is a single SELECT.")
-                    If ProcExists(m.Groups(1).Value) Then Throw New SqlError(2714, "There is already an object named '" & m.Groups(1).Value & "' in the database.")
-                    Dim ps As New List(Of String)
-                    For Each p As Match In Regex.Matches(m.Groups(2).Value, "@(\w+)") : ps.Add(p.Groups(1).Value) : Next
-                    Sqlite("INSERT INTO sysprocs(name, params, body) VALUES (@n, @p, @b)", New Dictionary(Of String, Object) From {{"n", m.Groups(1).Value}, {"p", String.Join(",", ps)}, {"b", m.Groups(3).Value}})
-                    res.Add(New Result()) : Return res
-                End If
-                m = Regex.Match(sql, "(?is)^\s*IF\s+EXISTS\s*\(\s*SELECT\s+\*\s+FROM\s+sysobjects\s+WHERE\s+name\s*=\s*N?'(\w+)'\s*\)\s*(?:BEGIN\s+)?DROP\s+PROC(?:EDURE)?\s+\[?(\w+)\]?[\s;]*(?:END)?[\s;]*$")
-                If m.Success Then
-                    If ProcExists(m.Groups(1).Value) Then Sqlite("DELETE FROM sysprocs WHERE name = @n", New Dictionary(Of String, Object) From {{"n", m.Groups(2).Value}})
-                    res.Add(New Result()) : Return res
-                End If
-                For Each st As String In Split(sql, ";"c)
-                    If st.Trim() <> "" Then res.Add(Statement(st.Trim(), prms))
-                Next
-            Catch ex As Exception
-                Dim r As New Result()
-                If TypeOf ex Is SqlError Then r.ErrNum = CType(ex, SqlError).Num Else r.ErrNum = 50000
-                r.ErrMsg = ex.Message
-                If TypeOf ex Is SqliteException Then MapError(r)
-                res.Add(r)
-            End Try
+            Return Interp.Run(batch, prms)
         End SyncLock
-        Return res
     End Function
 
-    Function Statement(st As String, prms As Dictionary(Of String, Object)) As Result
-        Dim m As Match = Regex.Match(st, "(?is)^DROP\s+PROC(?:EDURE)?\s+\[?(\w+)\]?$")
-        If m.Success Then
-            If Not ProcExists(m.Groups(1).Value) Then Throw New SqlError(3701, "Cannot drop the procedure '" & m.Groups(1).Value & "', because it does not exist or you do not have permission.")
-            Sqlite("DELETE FROM sysprocs WHERE name = @n", New Dictionary(Of String, Object) From {{"n", m.Groups(1).Value}})
-            Return New Result()
-        End If
-        m = Regex.Match(st, "(?is)^EXEC(?:UTE)?\s+\[?(\w+)\]?\s*(.*)$")
-        If m.Success Then Return ExecProc(m.Groups(1).Value, m.Groups(2).Value, prms)
-        m = Regex.Match(st, "(?is)^(DECLARE|IF|WHILE|BEGIN|END|COMMIT|ROLLBACK|SAVE|MERGE|PRINT|RAISERROR|OPEN|FETCH|CLOSE|DEALLOCATE|GOTO|GRANT|(CREATE|ALTER)\s+(VIEW|TRIGGER|FUNCTION|PROC\w*))\b")
-        If m.Success AndAlso Not (Loading AndAlso m.Groups(3).Value.ToUpperInvariant() = "VIEW") Then Throw New SqlError(156, "Incorrect syntax near the keyword '" & m.Groups(1).Value.ToUpperInvariant() & "' (the SQL Server stand-in runs only plain statements).")
-        Return Sqlite(st, prms)
-    End Function
+    ' A database that a client logs into or that CREATE DATABASE names (all of them live in the one file).
+    Sub Register(db As String)
+        SyncLock Me
+            Sqlite("INSERT OR IGNORE INTO sysdatabases(name, crdate) VALUES (@n, GETDATE())", New Dictionary(Of String, Object) From {{"n", db}})
+        End SyncLock
+    End Sub
 
-    Function ProcExists(name As String) As Boolean
-        Return Sqlite("SELECT name FROM sysprocs WHERE name = @n", New Dictionary(Of String, Object) From {{"n", name}}).Rows.Count > 0
-    End Function
-
-    ' EXEC name arg, ...: arguments are @variables of the batch, literals, or @param = value; bound by position or name.
-    Function ExecProc(name As String, argText As String, prms As Dictionary(Of String, Object)) As Result
-        Dim p As Result = Sqlite("SELECT params, body FROM sysprocs WHERE name = @n", New Dictionary(Of String, Object) From {{"n", name}})
-        If p.Rows.Count = 0 Then Throw New SqlError(2812, "Could not find stored procedure '" & name & "'.")
-        Dim names As String() = CStr(p.Rows(0)(0)).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
-        Dim args As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase), i As Integer = 0
-        For Each a As String In Split(argText, ","c)
-            a = a.Trim()
-            If a = "" Then Continue For
-            Dim target As String = If(i < names.Length, names(i), "")
-            Dim nm As Match = Regex.Match(a, "^@(\w+)\s*=\s*(.+)$", RegexOptions.Singleline)
-            If nm.Success Then target = nm.Groups(1).Value : a = nm.Groups(2).Value.Trim()
-            Dim v As Object = Nothing
-            If a.StartsWith("@") Then
-                If Not prms.TryGetValue(a.Substring(1), v) Then Throw New SqlError(137, "Must declare the scalar variable """ & a & """.")
-            ElseIf a.ToUpperInvariant() = "NULL" Then
-                v = DBNull.Value
-            ElseIf a.EndsWith("'") AndAlso (a.StartsWith("'") OrElse a.StartsWith("N'")) Then
-                v = a.Substring(a.IndexOf("'"c) + 1, a.Length - a.IndexOf("'"c) - 2).Replace("''", "'")
-            Else
-                v = Double.Parse(a, CultureInfo.InvariantCulture)
-            End If
-            args(target) = v : i += 1
-        Next
-        For Each n As String In names
-            If Not args.ContainsKey(n) Then Throw New SqlError(201, "Procedure or function '" & name & "' expects parameter '@" & n & "', which was not supplied.")
-        Next
-        Return Sqlite(CStr(p.Rows(0)(1)), args)
+    Shared Function Failure(ex As Exception) As Result
+        Dim r As New Result()
+        If TypeOf ex Is SqlError Then r.ErrNum = CType(ex, SqlError).Num Else r.ErrNum = 50000
+        r.ErrMsg = ex.Message
+        If TypeOf ex Is SqliteException Then MapError(r)
+        Return r
     End Function
 
     ' Runs one statement on SQLite and collects its result set with SQL Server column kinds.
     Function Sqlite(st As String, prms As Dictionary(Of String, Object)) As Result
+        If Environment.GetEnvironmentVariable("SQLDEBUG") IsNot Nothing Then Console.WriteLine("  sqlite> " & st)
         Dim r As New Result()
+        TFunction.Pending = Nothing
         Using c As New SqliteCommand(st, Con)
             For Each pm As Match In Regex.Matches(st, "@(\w+)")
                 Dim v As Object = Nothing
@@ -162,6 +121,9 @@ Class Engine
                 End If
             End Using
         End Using
+        Dim failed As Exception = TFunction.Pending
+        TFunction.Pending = Nothing
+        If failed IsNot Nothing Then Throw failed
         Return r
     End Function
 
@@ -316,37 +278,23 @@ Class Engine
         Return s.Length
     End Function
 
-    ' The one place where T-SQL is turned into SQLite: only what SQLite lacks for otherwise plain statements.
-    Shared Function Rewrite(s As String) As String
-        s = Regex.Replace(s, "(?i)\bWITH\s*\(\s*NOLOCK\s*\)|\(\s*NOLOCK\s*\)", "")
-        s = Regex.Replace(s, "(?i)(\[?\w+\]?\.)?(\[dbo\]|\bdbo)\.|\[?\b\w+\]?\.\.(?=[\[\w])", "")
-        s = Regex.Replace(s, "(?im)^\s*USE\s+\[?\w+\]?\s*;?", "")
-        s = Regex.Replace(s, "(?i)\bSET\s+(DATEFORMAT|NOCOUNT|LANGUAGE|ANSI_\w+|QUOTED_IDENTIFIER|ARITHABORT|XACT_ABORT|CONCAT_NULL_YIELDS_NULL|LOCK_TIMEOUT)\s+\w+\s*;?|\bSET\s+TRANSACTION\s+ISOLATION\s+LEVEL\s+(READ\s+\w+|REPEATABLE\s+READ|SNAPSHOT|SERIALIZABLE)\s*;?", "")
+    ' The last step from T-SQL to SQLite, on the text of a plain statement: built-ins that SQLite names otherwise and TOP.
+    ' String literals are set aside first, so that text inside them is never rewritten.
+    Shared Function Rewrite(sql As String) As String
+        Dim lits As New List(Of String)
+        Dim s As String = Regex.Replace(sql, "'(?:[^']|'')*'", Function(m As Match)
+                                                                     lits.Add(m.Value)
+                                                                     Return ChrW(&HE000) & (lits.Count - 1) & ChrW(&HE001)
+                                                                 End Function)
         s = Regex.Replace(s, "(?i)\bISNULL\s*\(", "IFNULL(")
         s = Regex.Replace(s, "(?i)\b(LEFT|RIGHT)\s*\(", "T_$1(")
         s = Regex.Replace(s, "(?i)\b(DATEADD|DATEDIFF)\s*\(\s*(\w+)\s*,", "$1('$2',")
-        Dim cv As New Regex("(?i)\bCONVERT\s*\(\s*(N?VARCHAR|N?CHAR|INT|BIGINT|SMALLINT|TINYINT|BIT|DECIMAL|NUMERIC|MONEY|FLOAT|REAL|DATETIME|DATE)\s*(\(\s*(\d+|MAX)\s*(,\s*\d+\s*)?\))?\s*,")
-        Dim m As Match = cv.Match(s)
-        While m.Success
-            Dim e As Integer = ScopeEnd(s, m.Index + m.Length, True), e2 As Integer = ScopeEnd(s, m.Index + m.Length, False)
-            Dim t As String = m.Groups(1).Value.ToUpperInvariant()
-            t = If(t.Contains("INT") OrElse t = "BIT", "INTEGER", If(t.Contains("CHAR") OrElse t.StartsWith("DATE"), "TEXT", "REAL"))
-            s = s.Substring(0, m.Index) & "CAST(" & s.Substring(m.Index + m.Length, e - m.Index - m.Length) & " AS " & t & s.Substring(e2)
-            m = cv.Match(s)
-        End While
-        ' "+" beside a string literal joins text in T-SQL; SQLite joins with "||". Literals are skipped whole.
-        Dim src As String = s
-        s = Regex.Replace(src, "'(?:[^']|'')*'|\+", Function(x As Match)
-                                                          If x.Value <> "+" Then Return x.Value
-                                                          Dim antes As String = src.Substring(0, x.Index).TrimEnd(), despues As String = src.Substring(x.Index + 1).TrimStart()
-                                                          Return If(antes.EndsWith("'") OrElse despues.StartsWith("'") OrElse despues.StartsWith("N'"), "||", "+")
-                                                      End Function)
         Dim ms As MatchCollection = Regex.Matches(s, "(?i)\bSELECT\s+(DISTINCT\s+)?TOP\s*\(?\s*(\d+)\s*\)?\s+")
         For i As Integer = ms.Count - 1 To 0 Step -1
             Dim e As Integer = ScopeEnd(s, ms(i).Index + ms(i).Length, False)
             s = s.Substring(0, e).TrimEnd() & " LIMIT " & ms(i).Groups(2).Value & " " & s.Substring(e)
             s = s.Substring(0, ms(i).Index) & "SELECT " & ms(i).Groups(1).Value & s.Substring(ms(i).Index + ms(i).Length)
         Next
-        Return s
+        Return Regex.Replace(s, ChrW(&HE000) & "(\d+)" & ChrW(&HE001), Function(m As Match) lits(CInt(m.Groups(1).Value)))
     End Function
 End Class

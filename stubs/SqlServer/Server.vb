@@ -1,5 +1,6 @@
 ' Stand-in for Microsoft SQL Server: listens on 127.0.0.1 and speaks TDS 7.4 (PRELOGIN, LOGIN7, SQL batch, RPC,
-' ATTENTION) to System.Data.SqlClient; every batch is logged to standard output and run by Engine on a SQLite file.
+' ATTENTION) to System.Data.SqlClient; every batch is logged to standard output and run by Engine on a SQLite file;
+' the database a client logs into exists from then on.
 Module Program
     Public Eng As Engine
 
@@ -238,6 +239,7 @@ Class Session
         Dim user As String = New Rd(msg, BitConverter.ToUInt16(msg, 40)).Str(BitConverter.ToUInt16(msg, 42))
         Dim dbName As String = New Rd(msg, BitConverter.ToUInt16(msg, 68)).Str(BitConverter.ToUInt16(msg, 70))
         If dbName <> "" Then Db = dbName
+        Eng.Register(Db)
         Log("--- conn " & Id & ": login user " & user & ", database " & Db)
         w.EnvStr(1, Db, "master")
         w.EnvBin(7, Tok.Collation)
@@ -286,18 +288,20 @@ Class Session
         Dim results As List(Of Result) = Eng.Run(text, prms)
         Dim failed As Boolean = False
         For Each res As Result In results
+            Dim st As Integer = 1 ' DONE_MORE
             If res.ErrMsg IsNot Nothing Then
                 Log("    error " & res.ErrNum & ": " & res.ErrMsg)
-                w.Err(res.ErrNum, res.ErrMsg) : failed = True : Exit For
+                w.Err(res.ErrNum, res.ErrMsg) : failed = True : st = st Or 2
+            Else
+                If res.Cols IsNot Nothing Then w.ResultSet(res)
+                If res.Cmd <> 0 Then st = st Or &H10
             End If
-            If res.Cols IsNot Nothing Then w.ResultSet(res)
-            Dim st As Integer = If(res.Cmd <> 0, &H10, 0)
-            If rpc Then w.Done(&HFF, st Or 1, res.Cmd, res.Count) Else w.Done(&HFD, st Or If(res Is results(results.Count - 1), 0, 1), res.Cmd, res.Count)
+            w.Done(If(rpc, &HFF, &HFD), st, res.Cmd, res.Count)
         Next
         If rpc Then
             w.W.Write(CByte(&H79)) : w.W.Write(If(failed, -6, 0))
             w.Done(&HFE, If(failed, 2, 0), 0, 0)
-        ElseIf failed OrElse results.Count = 0 Then
+        Else
             w.Done(&HFD, If(failed, 2, 0), 0, 0)
         End If
     End Sub
