@@ -36,7 +36,7 @@ Class Interpreter
             Dim b = TryCast(f, BooleanComparisonExpression), s = TryCast(f, SelectScalarExpression)
             If Not (TypeOf f Is NamedTableReference OrElse TypeOf f Is VariableTableReference OrElse TypeOf f Is SchemaObjectName OrElse
                     TypeOf f Is IIfCall OrElse TypeOf f Is CastCall OrElse TypeOf f Is ConvertCall OrElse TypeOf f Is GlobalVariableExpression OrElse
-                    TypeOf f Is SelectSetVariable OrElse TypeOf f Is FunctionCall OrElse
+                    TypeOf f Is SelectSetVariable OrElse TypeOf f Is FunctionCall OrElse TypeOf f Is ExistsPredicate OrElse
                     (TypeOf f Is BinaryExpression AndAlso CType(f, BinaryExpression).BinaryExpressionType = BinaryExpressionType.Add) OrElse
                     (b IsNot Nothing AndAlso Not TypeOf b.FirstExpression Is ColumnReferenceExpression AndAlso Not TypeOf b.SecondExpression Is ColumnReferenceExpression) OrElse
                     (s IsNot Nothing AndAlso s.ColumnName IsNot Nothing AndAlso s.ColumnName.FirstTokenIndex < s.Expression.FirstTokenIndex) OrElse
@@ -359,7 +359,7 @@ Class Interpreter
     Function Emit(f As TSqlFragment, fr As Frame, Optional self As TSqlFragment = Nothing, Optional cutFrom As Integer = -1, Optional cutTo As Integer = -1, Optional cutWith As String = "") As String
         Dim ts As IList(Of TSqlParserToken) = f.ScriptTokenStream, sp As Dictionary(Of Integer, List(Of TSqlFragment)) = Nothing
         Specials.TryGetValue(ts, sp)
-        Dim sb As New StringBuilder(If(TypeOf f Is ExistsPredicate, "EXISTS ", "")), i As Integer = f.FirstTokenIndex ' its range leaves EXISTS out
+        Dim sb As New StringBuilder(), i As Integer = f.FirstTokenIndex
         While i <= f.LastTokenIndex
             If i = cutFrom Then sb.Append(" " & cutWith & " ") : i = cutTo + 1 : Continue While
             Dim l As List(Of TSqlFragment) = Nothing, s As TSqlFragment = Nothing
@@ -373,6 +373,7 @@ Class Interpreter
             Select Case t.TokenType
                 Case TSqlTokenType.WhiteSpace, TSqlTokenType.SingleLineComment, TSqlTokenType.MultilineComment : sb.Append(" "c)
                 Case TSqlTokenType.UnicodeStringLiteral : sb.Append(t.Text.Substring(1))
+                Case TSqlTokenType.Exists ' written by the EXISTS predicate, whose range leaves the keyword out
                 Case TSqlTokenType.Variable : sb.Append(VarRef(t.Text, fr))
                 Case TSqlTokenType.Collate
                     i += 1 ' COLLATE and its collation name are dropped
@@ -417,10 +418,10 @@ Class Interpreter
                 Return "CASE WHEN " & Emit(c.Predicate, fr) & " THEN " & Emit(c.ThenExpression, fr) & " ELSE " & Emit(c.ElseExpression, fr) & " END"
             Case TypeOf f Is CastCall
                 Dim c = CType(f, CastCall)
-                Return CastSql(Emit(c.Parameter, fr), c.DataType, c.Parameter, "NULL")
+                Return CastSql(Emit(c.Parameter, fr), c.DataType, c.Parameter, "NULL", fr)
             Case TypeOf f Is ConvertCall
                 Dim c = CType(f, ConvertCall)
-                Return CastSql(Emit(c.Parameter, fr), c.DataType, c.Parameter, If(c.Style Is Nothing, "NULL", Emit(c.Style, fr)))
+                Return CastSql(Emit(c.Parameter, fr), c.DataType, c.Parameter, If(c.Style Is Nothing, "NULL", Emit(c.Style, fr)), fr)
             Case TypeOf f Is GlobalVariableExpression
                 Select Case CType(f, GlobalVariableExpression).Name.ToUpperInvariant()
                     Case "@@ERROR" : Return CStr(LastError)
@@ -436,6 +437,7 @@ Class Interpreter
                 Dim s = CType(f, SelectScalarExpression)
                 Return Emit(s.Expression, fr) & " AS " & Quote(s.ColumnName.Value)
             Case TypeOf f Is TopRowFilter : Return ""
+            Case TypeOf f Is ExistsPredicate : Return "EXISTS " & Emit(f, fr, f)
             Case TypeOf f Is FunctionCall
                 Dim c = CType(f, FunctionCall)
                 If IsFunction(c.FunctionName.Value) Then Return "T_UDF(" & Literal(c.FunctionName.Value) & String.Concat(c.Parameters.Select(Function(p) ", " & Emit(p, fr))) & ")"
@@ -444,12 +446,13 @@ Class Interpreter
         Return Emit(f, fr, f)
     End Function
 
-    Function CastSql(value As String, t As DataTypeReference, inner As ScalarExpression, style As String) As String
+    Function CastSql(value As String, t As DataTypeReference, inner As ScalarExpression, style As String, fr As Frame) As String
         Dim v As Var = TypeInfo(t), scale As Integer = v.Scale
         If v.Type.EndsWith("CHAR") AndAlso v.Len = 1 AndAlso Not CType(t, ParameterizedDataTypeReference).Parameters.Any() Then v.Len = 30
-        ' A number made text keeps the decimals of the DECIMAL it was cast to.
-        Dim ic = If(TryCast(inner, CastCall)?.DataType, TryCast(inner, ConvertCall)?.DataType)
-        If v.Type.EndsWith("CHAR") Then scale = If(ic IsNot Nothing AndAlso TypeInfo(ic).Type = "DECIMAL", TypeInfo(ic).Scale, -1)
+        ' A number made text keeps the decimals of the DECIMAL (cast or variable) that it was.
+        Dim ic As Var = Nothing, dt = If(TryCast(inner, CastCall)?.DataType, TryCast(inner, ConvertCall)?.DataType)
+        If dt IsNot Nothing Then ic = TypeInfo(dt) Else If TypeOf inner Is VariableReference Then fr.Vars.TryGetValue(CType(inner, VariableReference).Name, ic)
+        If v.Type.EndsWith("CHAR") Then scale = If(ic IsNot Nothing AndAlso ic.Type = "DECIMAL", ic.Scale, -1)
         Return "T_CAST(" & value & ", '" & v.Type & "', " & v.Len & ", " & scale & ", " & style & ")"
     End Function
 
