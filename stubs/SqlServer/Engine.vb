@@ -32,7 +32,12 @@ Class Engine
         "UNION ALL SELECT name, 2000000 + rowid, 'U', 'USER_TABLE', 1, 0 FROM temp.sqlite_master WHERE type = 'table' AND name LIKE '#%'",
         "CREATE TEMP VIEW sysobjects AS SELECT name, object_id AS id, type AS xtype, type, parent_object_id AS parent_obj FROM [sys.objects]",
         "CREATE TEMP VIEW [sys.tables] AS SELECT * FROM [sys.objects] WHERE type = 'U'",
-        "CREATE TEMP VIEW [sys.columns] AS SELECT m.rowid AS object_id, p.name COLLATE NOCASE AS name, p.cid + 1 AS column_id, 1 - p.""notnull"" AS is_nullable FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table', 'view')",
+        "CREATE TEMP VIEW [sys.columns] AS SELECT m.rowid AS object_id, p.name COLLATE NOCASE AS name, p.cid + 1 AS column_id, 1 - p.""notnull"" AS is_nullable, " &
+        "CASE upper(rtrim(substr(p.type, 1, instr(p.type || '(', '(') - 1))) WHEN 'INT' THEN 56 WHEN 'INTEGER' THEN 56 WHEN 'SMALLINT' THEN 52 WHEN 'TINYINT' THEN 48 WHEN 'BIGINT' THEN 127 WHEN 'BIT' THEN 104 " &
+        "WHEN 'DECIMAL' THEN 106 WHEN 'NUMERIC' THEN 108 WHEN 'FLOAT' THEN 62 WHEN 'MONEY' THEN 60 WHEN 'VARCHAR' THEN 167 WHEN 'CHAR' THEN 175 WHEN 'NVARCHAR' THEN 231 WHEN 'NCHAR' THEN 239 " &
+        "WHEN 'DATETIME' THEN 61 WHEN 'DATE' THEN 40 WHEN 'SMALLDATETIME' THEN 58 WHEN 'TEXT' THEN 35 WHEN 'NTEXT' THEN 99 WHEN 'IMAGE' THEN 34 WHEN 'VARBINARY' THEN 165 END AS system_type_id " &
+        "FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table', 'view')",
+        "CREATE TEMP VIEW syscolumns AS SELECT object_id AS id, name, column_id AS colid, system_type_id AS xtype FROM [sys.columns]",
         "CREATE TEMP VIEW [INFORMATION_SCHEMA.TABLES] AS SELECT 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, CASE type WHEN 'U' THEN 'BASE TABLE' ELSE 'VIEW' END AS TABLE_TYPE FROM [sys.objects] WHERE type IN ('U', 'V')",
         "CREATE TEMP VIEW [INFORMATION_SCHEMA.COLUMNS] AS SELECT 'dbo' AS TABLE_SCHEMA, m.name COLLATE NOCASE AS TABLE_NAME, p.name COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, lower(rtrim(substr(p.type, 1, instr(p.type || '(', '(') - 1))) AS DATA_TYPE, CASE WHEN instr(p.type, '(') > 0 THEN CAST(substr(p.type, instr(p.type, '(') + 1) AS INTEGER) END AS CHARACTER_MAXIMUM_LENGTH, CASE p.""notnull"" WHEN 1 THEN 'NO' ELSE 'YES' END AS IS_NULLABLE, p.dflt_value AS COLUMN_DEFAULT " &
         "FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table', 'view') AND m.name NOT LIKE 'sys%' AND m.name NOT LIKE 'sqlite%'",

@@ -795,7 +795,7 @@ Class Interpreter
                     If k >= 0 Then Assign(m.Groups(1).Value, args(k).Value, callee)
                     If k >= 0 AndAlso m.Groups(3).Success AndAlso pr.Parameters(k).IsOutput Then outs(m.Groups(1).Value) = CType(pr.Parameters(k).ParameterValue, VariableReference).Name
                 Next
-                RunScript(CStr(args(0).Value), callee)
+                If Not IsNul(args(0).Value) Then RunScript(CStr(args(0).Value), callee) ' a NULL statement does nothing
                 For Each o In outs : Assign(o.Value, callee.Vars(o.Key).Value, fr) : Next
             Case "sp_configure"
             Case "sp_addlinkedsrvlogin" : LinkedServer(CStr(Arg(0, "@rmtsrvname")))
