@@ -6,9 +6,19 @@ Public Module Ambiente
     Public ReadOnly PuertoSQL As String = If(Environment.GetEnvironmentVariable("SQL_PORT"), "14330")
     Public ReadOnly CadenaPrueba As String = "Data Source=127.0.0.1," & PuertoSQL & "; initial catalog = EMPRESA; user id =sa; password =sa"
 
-    ''' <summary>Points the program's Conex module at the stand-in.</summary>
+    Public Instalacion As List(Of String)
+
+    ''' <summary>
+    ''' Points the program's Conex module at the stand-in. The first time, the stand-in's fresh database holds only the
+    ''' accounting system's tables: the company row goes in and the program is installed on it as its start-up update
+    ''' does (Instalacion.Programar); the texts of the boxes it showed stay in Instalacion.
+    ''' </summary>
     Public Sub UsarBaseDatos()
         FullEdition.Conex.ConxSQL = CadenaPrueba
+        If Instalacion IsNot Nothing Then Return
+        Instalacion = New List(Of String)
+        Empresa()
+        Instalacion = Dialogos(Sub() FullEdition.Instalacion.Programar(New ProgressBar, New Label, New Panel))
     End Sub
 
     ''' <summary>Leaves exactly one company row (SACONF), as the accounting system has, and points Conex at it.</summary>
@@ -64,9 +74,9 @@ Public Module Ambiente
 
     ''' <summary>
     ''' Runs Accion; every modal window it opens is handed to AlAbrir (which answers it), and every
-    ''' message box is closed. Returns the texts of the message boxes in the order shown.
+    ''' message box is closed (a question is answered Yes when Si). Returns the texts of the message boxes in the order shown.
     ''' </summary>
-    Public Function Dialogos(Accion As Action, Optional AlAbrir As Action(Of Form) = Nothing) As List(Of String)
+    Public Function Dialogos(Accion As Action, Optional AlAbrir As Action(Of Form) = Nothing, Optional Si As Boolean = False) As List(Of String)
         Dim Textos As New List(Of String)
         Dim Vistos As New HashSet(Of Form)
         Dim Reloj As New Timer With {.Interval = 100}
@@ -78,7 +88,8 @@ Public Module Ambiente
                         Dim Campo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                         Textos.Add(If(Campo Is Nothing, F.Text, CStr(Campo.GetValue(F))))
                         Vistos.Add(F)
-                        F.Close()
+                        Dim Boton = F.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+                        If Si AndAlso Boton IsNot Nothing Then Boton.PerformClick() Else F.Close()
                     ElseIf AlAbrir IsNot Nothing Then
                         Vistos.Add(F)
                         ' Later, from the window's own loop, so a message box that the answer opens is closed too.

@@ -77,6 +77,30 @@ Public Class VentasTests
     End Sub
 
     <Fact>
+    Public Sub Form9_Eliminar_factura_devuelve_existencias_y_la_deja_en_G()
+        Ambiente.Sql("DELETE FROM SSUSRS WHERE CodUsua='VTABOR'")
+        Ambiente.Sql("INSERT INTO SSUSRS (CodUsua, Descrip, SData1, SData2, SData3) VALUES ('VTABOR','VENTAS',@p0,@p1,@p0)", (New String("x"c, 76) & "9").PadRight(250), (New String("x"c, 192) & "7").PadRight(250))
+        Ambiente.Sql("DELETE FROM FullPreMod WHERE CodNivel=79")
+        Ambiente.Sql("INSERT INTO FullPreMod (CodNivel,CodMod,CodPre,Resp,Clave) VALUES (79,10,1,1,0)")
+        FullEdition.My.MySettings.Default.CodUsua = "VTABOR"
+        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip) VALUES ('V9C5','CLIENTE BORRAR')")
+        Factura("V9C5", "V9F5") : Cxc("V9C5", "V9F5")
+        Ambiente.Sql("INSERT INTO SAITEMFAC (TipoFac,NumeroD,CodItem,CodUbic,Cantidad,CantMayor,Costo,Precio,EsServ,DEsSeri,DEsLote,DEsComp,EsUnid) VALUES ('A','V9F5','P9A','D1',3,12,1,2,0,0,0,0,0)")
+        Ambiente.Sql("INSERT INTO SAPROD (CodProd, Descrip, Existen) VALUES ('P9A','PRODUCTO',10)")
+        Ambiente.Sql("INSERT INTO SAEXIS (CodProd, CodUbic, Existen) VALUES ('P9A','D1',4)")
+        Dim F = Estado("V9C5")
+        F.EdoCuenta.CurrentCell = F.EdoCuenta.Rows(0).Cells("NumeroD")
+        Dim Textos = Ambiente.Dialogos(Sub() F.Button3.PerformClick(), Si:=True)
+        Assert.Equal({"¿Eliminar 1 documento(s) FAC?"}, Textos)
+        ' The 3 boxes of 12 go back to the product and its warehouse; the invoice stays as 'G', its receivable goes.
+        Assert.Equal(46.0, CDbl(Ambiente.Tabla("SELECT Existen FROM SAPROD WHERE CodProd='P9A'").Rows(0)(0)))
+        Assert.Equal(40.0, CDbl(Ambiente.Tabla("SELECT Existen FROM SAEXIS WHERE CodProd='P9A'").Rows(0)(0)))
+        Assert.Equal("G", Ambiente.Tabla("SELECT TipoFac FROM SAFACT WHERE NumeroD='V9F5'").Rows(0)(0))
+        Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAACXC WHERE NumeroD='V9F5'").Rows.Count)
+        Assert.Equal(0, F.EdoCuenta.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub Form9_elige_la_rutina_por_tipo_de_documento()
         Dim F = FullEdition.My.MyProject.Forms.Form9
         Assert.Equal("BorrarPagVenta", F.SubBorrar("PAG").Method.Name)
