@@ -155,4 +155,21 @@ Public Class InicioTests
         Assert.Equal("No", Resp)
         Assert.Equal("0", Permisologia.Autorizado)
     End Sub
+
+    <Fact>
+    Public Sub Actualizacion_al_firmar_llega_al_final()
+        ' Issue 15: the update (Programar from Form1, database older than the program) no longer stops at 55 %.
+        GuardarUsuario("INI6", "CLAVE6")
+        Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
+        Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 120)")
+        GuardarConexion()
+        Dim F1 = FullEdition.My.MyProject.Forms.Form1
+        Ambiente.Dialogos(Sub() F1.Show())
+        F1.TextBox1.Text = "INI6" : F1.TextBox2.Text = "CLAVE6"
+        ' The stand-in answers the installation's procedural batches with errors; their boxes are closed.
+        Ambiente.Dialogos(Sub() F1.Acceder())
+        Assert.Equal("Conexión Exitosa al 100 %", F1.Label5.Text)
+        Assert.True(File.Exists(Reportes.RutReportRTM_FE & "Factura.rtm"))
+        FullEdition.My.MyProject.Forms.Form5.Close()
+    End Sub
 End Class

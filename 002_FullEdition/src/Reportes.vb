@@ -124,7 +124,7 @@ Module Reportes
     ''' already in the target are left as they are, so templates edited there survive a rerun.
     ''' </summary>
     Public Sub CrearDierctorioReportes()
-        Dim ResportRTM As String = Application.StartupPath & "\Reportes_RTM\" ' Carpeta original desde donde queremos copiar.
+        Dim ResportRTM As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Reportes_RTM") ' Carpeta original desde donde queremos copiar.
         Dim repoJSON As String = RutReportRTM_FE 'Carpeta donde quedaràn los archivos.
         My.Computer.FileSystem.CreateDirectory(repoJSON)
 

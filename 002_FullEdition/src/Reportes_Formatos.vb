@@ -7,7 +7,7 @@ Imports System.IO
 ''' </summary>
 Module Reportes_Formatos
     Sub CrearReportesBaseDatos()
-        Dim Carpeta As String = Path.Combine(Application.StartupPath, "Reportes_RTM")
+        Dim Carpeta As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Reportes_RTM")
         If Not Directory.Exists(Carpeta) Then Exit Sub
         Conexion()
         Dim cmd As New SqlCommand("INSERT INTO SSFMTS (FmtNme, FmtTit) SELECT @FmtNme, @FmtNme
