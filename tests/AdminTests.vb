@@ -165,4 +165,15 @@ Public Class AdminTests
         Assert.Equal("2", FullEdition.Permisologia.RespPreguntaMesCurso(90, 1, "202912"))
         FullEdition.My.Settings.MesCurso = Antes
     End Sub
+
+    <Fact>
+    Public Sub Form19_abre_con_los_niveles_y_sus_usuarios()
+        Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 47, 'Administracion' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=47)")
+        FullEdition.My.Settings.ConxSQL = Ambiente.CadenaPrueba
+        Dim F = FullEdition.My.MyProject.Forms.Form19
+        Ambiente.Dialogos(Sub() F.Show())
+        Dim Nivel = F.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "47 Administracion")
+        Assert.Contains(Nivel.Nodes.Cast(Of TreeNode), Function(N) N.Text = Usuario & " - Admin prueba")
+        FullEdition.My.MyProject.Forms.Form19 = Nothing
+    End Sub
 End Class

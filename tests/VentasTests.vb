@@ -148,4 +148,11 @@ Public Class VentasTests
         F.Close()
     End Sub
 
+    <Fact>
+    Public Sub Form57_abre_con_sus_listas()
+        Dim F = FullEdition.My.MyProject.Forms.Form57
+        Ambiente.Dialogos(Sub() F.Show())
+        Assert.Equal("VENTAS", F.ComboBox1.SelectedValue)
+        FullEdition.My.MyProject.Forms.Form57 = Nothing
+    End Sub
 End Class
