@@ -172,4 +172,25 @@ Public Class InicioTests
         Assert.True(File.Exists(Reportes.RutReportRTM_FE & "Factura.rtm"))
         FullEdition.My.MyProject.Forms.Form5.Close()
     End Sub
+
+    <Fact>
+    Public Sub Desde_el_inicio_del_programa_las_fechas_se_leen_dia_primero()
+        Dim Cultura = Threading.Thread.CurrentThread.CurrentCulture, CulturaUI = Threading.Thread.CurrentThread.CurrentUICulture
+        Try
+            Dim Programa As New FullEdition.My.MyApplication() ' the program's start
+            ' Form7's supplier list (ReportesTip5) starts on "01/MM/yyyy" of today, read as text.
+            Dim Desde As Date
+            Dim F7 = FullEdition.My.MyProject.Forms.Form7
+            F7.Show()
+            Ambiente.Dialogos(Sub() F7.Button9.PerformClick(), Sub(d)
+                                                                  Desde = CType(d, ReportesTip5).DateTimePicker1.Value.Date
+                                                                  d.Close()
+                                                              End Sub)
+            Assert.Equal(New Date(Today.Year, Today.Month, 1), Desde)
+        Finally
+            FullEdition.My.MyProject.Forms.Form7 = Nothing
+            Threading.Thread.CurrentThread.CurrentCulture = Cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = CulturaUI
+        End Try
+    End Sub
 End Class

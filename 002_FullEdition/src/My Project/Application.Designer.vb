@@ -12,6 +12,10 @@ Namespace My
             Me.EnableVisualStyles = true
             Me.SaveMySettingsOnExit = true
             Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+            ' The forms read their "dd/MM/yyyy" texts and amounts with the culture they set (es-ES); under Mono
+            ' Application.CurrentCulture changes only the UI culture, so the thread takes it once here.
+            Global.System.Threading.Thread.CurrentThread.CurrentCulture = New Global.System.Globalization.CultureInfo("es-ES")
+            Global.System.Threading.Thread.CurrentThread.CurrentUICulture = Global.System.Threading.Thread.CurrentThread.CurrentCulture
         End Sub
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
