@@ -174,6 +174,27 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub Form4_Modificar_conserva_el_nivel_del_usuario()
+        Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 5, 'Nivel cinco' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=5)")
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(5, 17, 2, 1, 0)")
+        FullEdition.My.MyProject.Forms.Form4 = Nothing
+        GuardarUsuario("INI7", "CLAVE7", "5")
+        FullEdition.My.Settings.CodUsua = "INI7"
+        Dim F4 = FullEdition.My.MyProject.Forms.Form4
+        F4.Show()
+        F4.TextBox1.Text = "INI7"
+        F4.FiltrarUsuarios()
+        F4.DataUser.CurrentCell = F4.DataUser.Rows(0).Cells(0)
+        Assert.Equal("Nivel cinco", F4.ComboBox1.Text)
+        Ambiente.Dialogos(Sub() F4.Button3.PerformClick()) ' Modificar
+        F4.TextB_Nomb.Text = "Usuario INI7 modificado"
+        Ambiente.Dialogos(Sub() F4.Button4.PerformClick()) ' Guardar
+        Dim R = Ambiente.Tabla("SELECT Descrip, SUBSTRING(SData2,193,1) || SUBSTRING(SData1,77,1) FROM SSUSRS WHERE CodUsua='INI7'").Rows(0)
+        Assert.Equal({"Usuario INI7 modificado", "05"}, {CStr(R(0)), CStr(R(1))})
+        F4.Hide()
+    End Sub
+
+    <Fact>
     Public Sub Desde_el_inicio_del_programa_las_fechas_se_leen_dia_primero()
         Dim Cultura = Threading.Thread.CurrentThread.CurrentCulture, CulturaUI = Threading.Thread.CurrentThread.CurrentUICulture
         Try

@@ -102,7 +102,7 @@ Module Usuarios
     End Function
 
     Function MostrarNiveles(Filtro_F As String) As DataTable
-        Dim cmd As New SqlCommand("SELECT CodNivl, Descrip FROM SSNIVL WHERE Descrip LIKE @Filtro ORDER BY CodNivl")
+        Dim cmd As New SqlCommand("SELECT CAST(CodNivl AS VARCHAR(10)) CodNivl, Descrip FROM SSNIVL WHERE Descrip LIKE @Filtro ORDER BY SSNIVL.CodNivl")
         cmd.Parameters.AddWithValue("@Filtro", If(Filtro_F, "") & "%")
         Return Llenar(cmd, "Error al Mostrar Niveles")
     End Function
