@@ -176,4 +176,21 @@ Public Class AdminTests
         Assert.Contains(Nivel.Nodes.Cast(Of TreeNode), Function(N) N.Text = Usuario & " - Admin prueba")
         FullEdition.My.MyProject.Forms.Form19 = Nothing
     End Sub
+
+    <Fact>
+    Public Sub Respaldo_de_Form16_nombra_la_base_de_datos_de_la_empresa_firmada()
+        InicioTests.GuardarUsuario("ADM16", "CLAVE16", "47")
+        Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
+        Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 130)")
+        Ambiente.Sql("UPDATE SACONF SET IdVersion=9000601 WHERE IdVersion IS NULL")
+        InicioTests.GuardarConexion()
+        Dim F1 = FullEdition.My.MyProject.Forms.Form1
+        Ambiente.Dialogos(Sub() F1.Show())
+        F1.TextBox1.Text = "ADM16" : F1.TextBox2.Text = "CLAVE16"
+        Ambiente.Dialogos(Sub() F1.Acceder())
+        FullEdition.My.MyProject.Forms.Form5.Close()
+        ' The administrative step of Form16's backup (HacerRespaldo, run by its BackgroundWorker), called as it calls it.
+        Ambiente.Dialogos(Sub() FullEdition.Respaldos.RespaldosAdmin(FullEdition.Respaldos.DesBD_ADM))
+        Assert.Contains("@BASEDATOS = 'EMPRESA'", Ambiente.Lote("SP_ADMINBACK_SOLDANEX_FE @CARPETA, @BASEDATOS"))
+    End Sub
 End Class

@@ -5,7 +5,7 @@ Imports FullEdition
 Public Class InicioTests
 
     ''' <summary>Stores a user as Form4's Guardar does: its boxes filled, then ModificarInsertRegUser.</summary>
-    Private Shared Sub GuardarUsuario(Cod As String, Clave As String, Optional Nivel As String = "")
+    Friend Shared Sub GuardarUsuario(Cod As String, Clave As String, Optional Nivel As String = "")
         Ambiente.UsarBaseDatos()
         Dim F = FullEdition.My.MyProject.Forms.Form4
         F.TextB_User.Text = Cod
@@ -21,7 +21,7 @@ Public Class InicioTests
     End Sub
 
     ''' <summary>A fresh connections file holding the stand-in, saved as Programar does while Form2 is open.</summary>
-    Private Shared Sub GuardarConexion()
+    Friend Shared Sub GuardarConexion()
         Ambiente.UsarBaseDatos()
         Ambiente.Sql("INSERT INTO SACONF(CodSucu, NroSerial, IdVersion) SELECT '00000', 'S-1', 9000601 WHERE NOT EXISTS (SELECT 1 FROM SACONF)")
         If File.Exists(Conex.Dir_ConexApp) Then File.Delete(Conex.Dir_ConexApp)

@@ -70,6 +70,7 @@ Public Class Form1
                     My.Settings.DesCargo = .Item("DesCargo").ToString
                     My.Settings.DesNivl = .Item("DesNivl").ToString
                 End With
+                Respaldos.DesBD_ADM = New SqlClient.SqlConnectionStringBuilder(ConxSQL).InitialCatalog
                 My.Settings.Save()
                 Try
                     Correlativos.MostrarMesCurso()
