@@ -173,6 +173,35 @@ Public Class InicioTests
         FullEdition.My.MyProject.Forms.Form5.Close()
     End Sub
 
+    ''' <summary>Types Texto into Caja key by key (WM_CHAR), as the user does.</summary>
+    Private Shared Sub Teclear(Caja As TextBox, Texto As String)
+        Dim WndProc = GetType(TextBox).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each C In Texto
+            WndProc.Invoke(Caja, {Message.Create(Caja.Handle, &H102, New IntPtr(AscW(C)), IntPtr.Zero)})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Sin_conexion_activa_se_elige_la_empresa_y_firma_con_la_clave_en_minusculas()
+        GuardarUsuario("INI9", "CLAVE9") ' Form4 keeps codes and passwords in capitals
+        Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
+        Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 130)")
+        GuardarConexion()
+        Conex.ModificarStatus() ' rows left, none active (as after deleting the active one in Form3)
+        FullEdition.My.MyProject.Forms.Form1 = Nothing
+        Dim F1 = FullEdition.My.MyProject.Forms.Form1
+        Ambiente.Dialogos(Sub() F1.Show())
+        Assert.True(F1.ComboBox1.Visible)
+        F1.ComboBox1.SelectedIndex = 0
+        Ambiente.Dialogos(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F1.ComboBox1, {EventArgs.Empty}))
+        Assert.True(F1.Button1.Enabled)
+        Teclear(F1.TextBox1, "ini9")
+        Teclear(F1.TextBox2, "clave9")
+        Assert.Empty(Ambiente.Dialogos(Sub() F1.Acceder()))
+        Assert.Equal("INI9", FullEdition.My.Settings.CodUsua)
+        FullEdition.My.MyProject.Forms.Form5.Close()
+    End Sub
+
     <Fact>
     Public Sub Form4_Modificar_conserva_el_nivel_del_usuario()
         Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 5, 'Nivel cinco' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=5)")

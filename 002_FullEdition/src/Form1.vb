@@ -23,13 +23,14 @@ Public Class Form1
             Exit Sub
         End If
         Prender(Conex.Txt_Conex <> "")
-        Label4.Visible = dt.Rows.Count = 1
-        ComboBox1.Visible = dt.Rows.Count > 1
+        ' With no active connection (the active one deleted in Form3) the company is picked as among several.
+        Label4.Visible = dt.Rows.Count = 1 And Conex.Txt_Conex <> ""
+        ComboBox1.Visible = dt.Rows.Count > 1 Or Conex.Txt_Conex = ""
         Label4.Text = dt.Rows(0)("Descrip").ToString
         ComboBox1.DataSource = dt
         ComboBox1.DisplayMember = "Descrip"
         ComboBox1.ValueMember = "CadConex"
-        If Conex.Txt_Conex <> "" Then ComboBox1.SelectedValue = Conex.Txt_Conex
+        If Conex.Txt_Conex <> "" Then ComboBox1.SelectedValue = Conex.Txt_Conex Else ComboBox1.SelectedIndex = -1
         TextBox1.Focus()
         TextBox1.SelectAll()
     End Sub
