@@ -64,6 +64,8 @@ Public Class ImpuestosTests
             ' A range of whole years: the stand-in compares the program's 'yyyyMMdd HH:mm' text with its own date text.
             F.DateTimePicker1.Value = New Date(2000, 1, 1) : F.DateTimePicker2.Value = New Date(2099, 12, 31)
             Ambiente.Dialogos(Sub() F.Button2.PerformClick())
+            Assert.Equal("Fecha Ret", F.TransRet.Columns(0).HeaderText) ' the layout stays after Filtrar
+            Assert.False(F.TransRet.Columns(20).Visible)
             Ambiente.Dialogos(Sub() F.Button1.PerformClick(), Sub(d) Guardar(F.SaveFileDialog1, Ruta))
             Dim Linea = File.ReadAllLines(Ruta).Single(Function(l) l.Contains("20310300000881"))
             Assert.Equal(Mid(Replace(F.Label1.Text, "-", ""), 1, 10) & vbTab & "203103" & vbTab & "2031-03-05" & vbTab & "C" & vbTab & "01" & vbTab & "J400008812" & vbTab &
@@ -164,5 +166,39 @@ Public Class ImpuestosTests
         Ambiente.Dialogos(Sub() F.ShowDialog(), Sub(d) F.BeginInvoke(New Action(Sub() F.Button3.PerformClick())))
         F.Dispose()
         Assert.False(FullEdition.ImpuestosVZLA_ISLR.ConexNom)
+    End Sub
+
+    <Fact>
+    Public Sub Formato_607_Filtrar_conserva_columnas_y_el_doble_clic_el_RNC_de_la_empresa()
+        Ambiente.Sql("INSERT INTO SACLIE(CodClie, Descrip, ID3, Email) VALUES ('IMPCLI2', 'CLIENTE DOBLE', '1-31-77777-7', '')")
+        Ambiente.Sql("INSERT INTO SAFACT(TipoFac, NumeroD, CodClie, Descrip, FechaE, TGravable, TExento, MtoTax, Fletes, CancelE, CancelC, CancelT, Credito, CancelG, NroUnico)
+                      VALUES ('A', 'B0100000608', 'IMPCLI2', 'CLIENTE DOBLE', @p0, 100, 0, 18, 0, 118, 0, 0, 0, 0, 607002)", New DateTime(2031, 6, 3))
+        FullEdition.My.Settings.MesCurso = "203106"
+        FullEdition.My.Settings.CodUsua = "IMPU1"
+        FullEdition.ImpuestosRD.Formato = "607"
+        Dim F = FullEdition.My.MyProject.Forms.Form30
+        Try
+            Ambiente.Dialogos(Sub() F.Show())
+            Ambiente.Dialogos(Sub() F.Button2.PerformClick())
+            Assert.Equal("RNC/Cédula o Pasaporte", F.TransRet.Columns(0).HeaderText)
+            Assert.False(F.TransRet.Columns(23).Visible)
+            ' A double-click on an RNC that the check marked wrong (red), by a user without the customers
+            ' module (the way through Form40 needs the installation's VW_ADM_SACLIE_SOLDANEX_FE).
+            CType(F.TransRet.DataSource, DataTable).Rows(0)("EsValidoRNC") = 0
+            F.ActStyleDataG()
+            Dim Columna = F.TransRet.Columns("RNC").Index
+            F.TransRet.CurrentCell = F.TransRet.Rows(0).Cells(Columna)
+            Dim DobleClic = GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Assert.Equal({"Permiso no autorizado a este modulo consulte a su Supervisor"}, Ambiente.Dialogos(Sub() DobleClic.Invoke(F.TransRet, {New DataGridViewCellEventArgs(Columna, 0)})))
+            ' The TXT's suggested name still carries the company's RNC.
+            Dim Nombre As String = ""
+            Ambiente.Dialogos(Sub() F.Button1.PerformClick(), Sub(d)
+                                                                 Nombre = F.SaveFileDialog1.FileName
+                                                                 d.Close()
+                                                             End Sub)
+            Assert.Equal("DGII_F_607_" & Replace(F.Label1.Text, "-", "") & "_203106.TXT", Nombre)
+        Finally
+            F.Close()
+        End Try
     End Sub
 End Class

@@ -77,8 +77,8 @@ Public Class Form30
         End If
     End Sub
     ''' <summary>
-    ''' The flag is True only on the first load. It then suppresses the empty-period message and,
-    ''' for 607, applies the column setup. Later calls pass 0, which converts to False.
+    ''' The flag is True only on the first load. It then suppresses the empty-period message (and
+    ''' asks 607 for an empty table). Later calls pass 0, which converts to False.
     ''' </summary>
     Public Sub FiltrarPeriodo(ByRef DGV_VACIO As Boolean)
         Apagar()
@@ -90,9 +90,7 @@ Public Class Form30
             MontoPagar_606()
         ElseIf Formato = "607" Then
             TransRet.DataSource = MostrarVista_607(Periodo, Tipo607Adm, DGV_VACIO)
-            If DGV_VACIO Then
-                Gridg_607()
-            End If
+            Gridg_607()
             MontoPagar_607()
         ElseIf Formato = "608" Then
             ImpuestosRD.InsertarTipoAnulCampoErrorIF()
@@ -179,7 +177,7 @@ Public Class Form30
         TransRet.Columns("Periodo").Visible = False
         TransRet.Columns("Signo").Visible = False
         TransRet.Columns("NroUnico").Visible = False
-        TransRet.Columns("Fec_Sync").Visible = False
+        TransRet.Columns("FEC_Sync").Visible = False
         TransRet.Columns("NumeroD").Visible = False
         TransRet.Columns("TipoCom").Visible = False
         TransRet.Columns("CodProv").Visible = False
@@ -917,6 +915,7 @@ Public Class Form30
         Dim ColumInd As Integer = e.ColumnIndex
         Dim NombreColumn As String = TransRet.Columns(ColumInd).Name.ToString
         Dim fila As DataGridViewRow = Me.TransRet.CurrentRow
+        Dim RNC As String ' The customer's/supplier's; the form's RNC stays the company's.
 
         If Not fila Is Nothing And RowInd >= 0 Then
             If NombreColumn = "RNC" Then

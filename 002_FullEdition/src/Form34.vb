@@ -113,6 +113,7 @@ Public Class Form34
     End Sub
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         FiltrarRetenciones()
+        GrigRetenciones()
     End Sub
     ''' <summary>
     ''' Writes one tab-separated line per grid row with 16 fields in a fixed order, the last always
