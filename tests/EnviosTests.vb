@@ -12,6 +12,7 @@ Public Class EnviosTests
         FullEdition.Reportes.RepNumeroD = "N" & Clave
         FullEdition.Reportes.RutaPrimerDoc = Path.Combine(Path.GetTempPath(), "Factura Nro N" & Clave & ".pdf")
         File.WriteAllText(FullEdition.Reportes.RutaPrimerDoc, "%PDF-1.4 reporte " & Clave)
+        FullEdition.WhatsApp.Repor_Wha_Nom = FullEdition.Reportes.RutaPrimerDoc
         Return FullEdition.Reportes.RutaPrimerDoc
     End Function
 
@@ -104,6 +105,9 @@ Public Class EnviosTests
         Assert.Equal("10999", CStr(Log(0)("phone_number_id")))
         Assert.Equal("envio_documento", CStr(Log(0)("template")))
         Assert.Equal("Factura Nro N" & Clave & ".pdf", CStr(Log(0)("document")("filename")))
+        ' The header names the uploaded PDF (POST .../media), whose bytes the service holds.
+        Dim Sha = BitConverter.ToString(Security.Cryptography.SHA256.Create().ComputeHash(File.ReadAllBytes(FullEdition.Reportes.RutaPrimerDoc))).Replace("-", "").ToLower()
+        Assert.Equal(Sha, CStr(Log(0)("document_sha256")))
         Assert.Equal({"EMPRESA DE PRUEBA"}, Log(0)("parameters").Select(Function(T) CStr(T)))
         Dim Filas = Tabla("SELECT EnvPhone, NombArch, Modulo, EnvTabla FROM FullEnviWhatsApp WHERE NumeroD=@p0 ORDER BY EnvID", "N" & Clave)
         Assert.Equal({"04145551234", "04127654321"}, Filas.Rows.Cast(Of DataRow).Select(Function(R) CStr(R("EnvPhone"))))

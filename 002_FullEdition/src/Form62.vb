@@ -45,6 +45,19 @@ Public Class Form62
 
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             Me.Cursor = Cursors.WaitCursor
+            ' The document header carries the PDF itself: it is uploaded once (POST .../media) and sent by its id.
+            Dim IdDoc As String
+            Using Subida As New Http.HttpClient, Datos As New Http.MultipartFormDataContent, Pdf As New Http.ByteArrayContent(File.ReadAllBytes(WhatsApp.Repor_Wha_Nom))
+                Subida.DefaultRequestHeaders.Authorization = New Http.Headers.AuthenticationHeaderValue("Bearer", WhatsApp.Datos_Wha_TK)
+                Pdf.Headers.ContentType = New Http.Headers.MediaTypeHeaderValue("application/pdf")
+                Datos.Add(New Http.StringContent("whatsapp"), "messaging_product")
+                Datos.Add(New Http.StringContent("application/pdf"), "type")
+                Datos.Add(Pdf, "file", Archivo)
+                Dim Resp = Subida.PostAsync(My.Settings.UrlWhatsApp & WhatsApp.Datos_Wha_PH & "/media", Datos).Result
+                Dim Texto As String = Resp.Content.ReadAsStringAsync().Result
+                If Not Resp.IsSuccessStatusCode Then Throw New WebException(Texto)
+                IdDoc = CStr(JObject.Parse(Texto)("id"))
+            End Using
             For Each Tel As String In Split(TextBox1.Text, ";")
                 Tel = WhatsApp.Limpiar_Telf_WhatsApp(Trim(Tel))
                 If Tel = "" Then Continue For
@@ -52,7 +65,7 @@ Public Class Form62
                     {"messaging_product", "whatsapp"}, {"to", Tel}, {"type", "template"},
                     {"template", New JObject From {{"name", WhatsApp.Datos_Wha_PL}, {"language", New JObject From {{"code", "es"}}},
                         {"components", New JArray(
-                            New JObject From {{"type", "header"}, {"parameters", New JArray(New JObject From {{"type", "document"}, {"document", New JObject From {{"filename", Archivo}}}})}},
+                            New JObject From {{"type", "header"}, {"parameters", New JArray(New JObject From {{"type", "document"}, {"document", New JObject From {{"id", IdDoc}, {"filename", Archivo}}}})}},
                             New JObject From {{"type", "body"}, {"parameters", Textos}})}}}}
                 Try
                     Using Cliente As New WebClient
