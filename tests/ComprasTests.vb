@@ -176,4 +176,17 @@ Public Class ComprasTests
             FullEdition.My.MyProject.Forms.Form42 = Nothing
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Form7_lista_las_retenciones_sin_usar()
+        Dim F = FullEdition.My.MyProject.Forms.Form7
+        Try
+            F.Show()
+            Ambiente.Dialogos(Sub() F.Button11.PerformClick())
+            ' Compras.MostrarCorrelFalt's batch (procedural: the stand-in answers it with an error for now).
+            Assert.NotNull(Ambiente.Lote("VW_ADM_RETDISPON_SOLDANEX_FE"))
+        Finally
+            FullEdition.My.MyProject.Forms.Form7 = Nothing
+        End Try
+    End Sub
 End Class

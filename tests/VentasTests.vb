@@ -155,4 +155,23 @@ Public Class VentasTests
         Assert.Equal("VENTAS", F.ComboBox1.SelectedValue)
         FullEdition.My.MyProject.Forms.Form57 = Nothing
     End Sub
+
+    <Fact>
+    Public Sub Form48_envia_el_documento_al_correo_de_su_cliente()
+        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip, Email) VALUES ('V48M','CLIENTE CORREO','cliente48@dominio.com')")
+        Ambiente.Sql("INSERT INTO SAFACT (TipoFac,NumeroD,CodClie,FechaE,FechaV,MtoTotal) VALUES ('F','V48M1','V48M',@p0,@p0,10)", Now)
+        Reportes.RepEmail = "anterior@dominio.com"
+        Dim F = FullEdition.My.MyProject.Forms.Form48
+        F.Show()
+        F.TextBox1.Text = "V48M"
+        F.Button2.PerformClick()
+        F.EdoCuenta.CurrentCell = F.EdoCuenta.Rows(0).Cells("NumeroD")
+        Dim Correo As String = ""
+        Ambiente.Dialogos(Sub() F.Button7.PerformClick(), Sub(d)
+                                                             Correo = Reportes.RepEmail
+                                                             d.Close()
+                                                         End Sub)
+        Assert.Equal("cliente48@dominio.com", Correo)
+        FullEdition.My.MyProject.Forms.Form48 = Nothing
+    End Sub
 End Class

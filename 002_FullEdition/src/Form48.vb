@@ -127,6 +127,8 @@ Public Class Form48
         RepTipoCom = ""
         RepTipoCxP = ""
         CodProvClie = Convert.ToString(Fila.Cells("CodClie").Value)
+        RepEmail = VerCampoClientes(CodProvClie, "Email")
+        FiltroBusq2 = "Clientes"
         ReportesTip1.ShowDialog()
         ReportesTip1.Close()
     End Sub

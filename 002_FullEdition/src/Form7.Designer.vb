@@ -62,6 +62,7 @@ Partial Class Form7
         Me.Button8 = New System.Windows.Forms.Button()
         Me.Button9 = New System.Windows.Forms.Button()
         Me.Button10 = New System.Windows.Forms.Button()
+        Me.Button11 = New System.Windows.Forms.Button()
         CType(Me.EdoCuenta, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -408,6 +409,14 @@ Partial Class Form7
         Me.Button10.Text = "Cerrar"
         Me.Controls.Add(Me.Button10)
         '
+        'Button11
+        '
+        Me.Button11.Location = New System.Drawing.Point(778, 530)
+        Me.Button11.Name = "Button11"
+        Me.Button11.Size = New System.Drawing.Size(122, 25)
+        Me.Button11.Text = "Retenciones sin usar"
+        Me.Controls.Add(Me.Button11)
+        '
         'Form7
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -465,4 +474,5 @@ Partial Class Form7
     Friend WithEvents Button8 As System.Windows.Forms.Button
     Friend WithEvents Button9 As System.Windows.Forms.Button
     Friend WithEvents Button10 As System.Windows.Forms.Button
+    Friend WithEvents Button11 As System.Windows.Forms.Button
 End Class

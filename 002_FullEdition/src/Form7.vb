@@ -209,6 +209,13 @@ Public Class Form7
         ReporteProveedor("Listado de Proveedores", ReportesTip5)
     End Sub
 
+    ''' <summary>Unused purchase withholding numbers (Compras.MostrarCorrelFalt), on request.</summary>
+    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
+        Dim Faltantes As DataTable = MostrarCorrelFalt()
+        If Faltantes Is Nothing Then Exit Sub
+        MsgBox("Retenciones sin usar: " & String.Join(", ", Faltantes.Rows.Cast(Of DataRow).Select(Function(R) R("NumeroD").ToString)), MsgBoxStyle.Information)
+    End Sub
+
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         Me.Close()
     End Sub
