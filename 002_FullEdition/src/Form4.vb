@@ -192,7 +192,7 @@ Public Class Form4
             Autorizado = "2"
             Prender()
             CheckBox1.Checked = True
-            ComboBox1.SelectedValue = 2
+            ComboBox1.SelectedValue = "2"
             ComboBox2.Text = "Seleccione"
             TextB_User.Text = ""
             TextB_Nomb.Text = ""
