@@ -5,7 +5,7 @@ Imports FullEdition
 Public Class InicioTests
 
     ''' <summary>Stores a user as Form4's Guardar does: its boxes filled, then ModificarInsertRegUser.</summary>
-    Private Shared Sub GuardarUsuario(Cod As String, Clave As String, Optional Nivel As String = "")
+    Friend Shared Sub GuardarUsuario(Cod As String, Clave As String, Optional Nivel As String = "")
         Ambiente.UsarBaseDatos()
         Dim F = FullEdition.My.MyProject.Forms.Form4
         F.TextB_User.Text = Cod
@@ -21,7 +21,7 @@ Public Class InicioTests
     End Sub
 
     ''' <summary>A fresh connections file holding the stand-in, saved as Programar does while Form2 is open.</summary>
-    Private Shared Sub GuardarConexion()
+    Friend Shared Sub GuardarConexion()
         Ambiente.UsarBaseDatos()
         Ambiente.Sql("INSERT INTO SACONF(CodSucu, NroSerial, IdVersion) SELECT '00000', 'S-1', 9000601 WHERE NOT EXISTS (SELECT 1 FROM SACONF)")
         If File.Exists(Conex.Dir_ConexApp) Then File.Delete(Conex.Dir_ConexApp)
@@ -154,5 +154,93 @@ Public Class InicioTests
         Responder("INI3", "clave3")
         Assert.Equal("No", Resp)
         Assert.Equal("0", Permisologia.Autorizado)
+    End Sub
+
+    <Fact>
+    Public Sub Actualizacion_al_firmar_llega_al_final()
+        ' Issue 15: the update (Programar from Form1, database older than the program) no longer stops at 55 %.
+        GuardarUsuario("INI6", "CLAVE6")
+        Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
+        Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 120)")
+        GuardarConexion()
+        Dim F1 = FullEdition.My.MyProject.Forms.Form1
+        Ambiente.Dialogos(Sub() F1.Show())
+        F1.TextBox1.Text = "INI6" : F1.TextBox2.Text = "CLAVE6"
+        ' The stand-in answers the installation's procedural batches with errors; their boxes are closed.
+        Ambiente.Dialogos(Sub() F1.Acceder())
+        Assert.Equal("Conexión Exitosa al 100 %", F1.Label5.Text)
+        Assert.True(File.Exists(Reportes.RutReportRTM_FE & "Factura.rtm"))
+        FullEdition.My.MyProject.Forms.Form5.Close()
+    End Sub
+
+    ''' <summary>Types Texto into Caja key by key (WM_CHAR), as the user does.</summary>
+    Private Shared Sub Teclear(Caja As TextBox, Texto As String)
+        Dim WndProc = GetType(TextBox).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each C In Texto
+            WndProc.Invoke(Caja, {Message.Create(Caja.Handle, &H102, New IntPtr(AscW(C)), IntPtr.Zero)})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Sin_conexion_activa_se_elige_la_empresa_y_firma_con_la_clave_en_minusculas()
+        GuardarUsuario("INI9", "CLAVE9") ' Form4 keeps codes and passwords in capitals
+        Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
+        Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 130)")
+        GuardarConexion()
+        Conex.ModificarStatus() ' rows left, none active (as after deleting the active one in Form3)
+        FullEdition.My.MyProject.Forms.Form1 = Nothing
+        Dim F1 = FullEdition.My.MyProject.Forms.Form1
+        Ambiente.Dialogos(Sub() F1.Show())
+        Assert.True(F1.ComboBox1.Visible)
+        F1.ComboBox1.SelectedIndex = 0
+        Ambiente.Dialogos(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F1.ComboBox1, {EventArgs.Empty}))
+        Assert.True(F1.Button1.Enabled)
+        Teclear(F1.TextBox1, "ini9")
+        Teclear(F1.TextBox2, "clave9")
+        Assert.Empty(Ambiente.Dialogos(Sub() F1.Acceder()))
+        Assert.Equal("INI9", FullEdition.My.Settings.CodUsua)
+        FullEdition.My.MyProject.Forms.Form5.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Form4_Modificar_conserva_el_nivel_del_usuario()
+        Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 5, 'Nivel cinco' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=5)")
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(5, 17, 2, 1, 0)")
+        FullEdition.My.MyProject.Forms.Form4 = Nothing
+        GuardarUsuario("INI7", "CLAVE7", "5")
+        FullEdition.My.Settings.CodUsua = "INI7"
+        Dim F4 = FullEdition.My.MyProject.Forms.Form4
+        F4.Show()
+        F4.TextBox1.Text = "INI7"
+        F4.FiltrarUsuarios()
+        F4.DataUser.CurrentCell = F4.DataUser.Rows(0).Cells(0)
+        Assert.Equal("Nivel cinco", F4.ComboBox1.Text)
+        Ambiente.Dialogos(Sub() F4.Button3.PerformClick()) ' Modificar
+        F4.TextB_Nomb.Text = "Usuario INI7 modificado"
+        Ambiente.Dialogos(Sub() F4.Button4.PerformClick()) ' Guardar
+        Dim R = Ambiente.Tabla("SELECT Descrip, SUBSTRING(SData2,193,1) || SUBSTRING(SData1,77,1) FROM SSUSRS WHERE CodUsua='INI7'").Rows(0)
+        Assert.Equal({"Usuario INI7 modificado", "05"}, {CStr(R(0)), CStr(R(1))})
+        F4.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub Desde_el_inicio_del_programa_las_fechas_se_leen_dia_primero()
+        Dim Cultura = Threading.Thread.CurrentThread.CurrentCulture, CulturaUI = Threading.Thread.CurrentThread.CurrentUICulture
+        Try
+            Dim Programa As New FullEdition.My.MyApplication() ' the program's start
+            ' Form7's supplier list (ReportesTip5) starts on "01/MM/yyyy" of today, read as text.
+            Dim Desde As Date
+            Dim F7 = FullEdition.My.MyProject.Forms.Form7
+            F7.Show()
+            Ambiente.Dialogos(Sub() F7.Button9.PerformClick(), Sub(d)
+                                                                  Desde = CType(d, ReportesTip5).DateTimePicker1.Value.Date
+                                                                  d.Close()
+                                                              End Sub)
+            Assert.Equal(New Date(Today.Year, Today.Month, 1), Desde)
+        Finally
+            FullEdition.My.MyProject.Forms.Form7 = Nothing
+            Threading.Thread.CurrentThread.CurrentCulture = Cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = CulturaUI
+        End Try
     End Sub
 End Class
