@@ -11,14 +11,19 @@ Public Module Ambiente
     ''' <summary>
     ''' Points the program's Conex module at the stand-in. The first time, the stand-in's fresh database holds only the
     ''' accounting system's tables: the company row goes in and the program is installed on it as its start-up update
-    ''' does (Instalacion.Programar); the texts of the boxes it showed stay in Instalacion.
+    ''' does (Instalacion.Programar), with the Venezuelan package and then, as a second run, with the Dominican one;
+    ''' the texts of the boxes it showed stay in Instalacion.
     ''' </summary>
     Public Sub UsarBaseDatos()
         FullEdition.Conex.ConxSQL = CadenaPrueba
         If Instalacion IsNot Nothing Then Return
         Instalacion = New List(Of String)
         Empresa()
-        Instalacion = Dialogos(Sub() FullEdition.Instalacion.Programar(New ProgressBar, New Label, New Panel))
+        For Each Pais In {"Venezuela", "República Dominicana"}
+            FullEdition.Conex.PaisAct = Pais
+            Instalacion.AddRange(Dialogos(Sub() FullEdition.Instalacion.Programar(New ProgressBar, New Label, New Panel)))
+        Next
+        FullEdition.Conex.PaisAct = "Venezuela"
     End Sub
 
     ''' <summary>Leaves exactly one company row (SACONF), as the accounting system has, and points Conex at it.</summary>

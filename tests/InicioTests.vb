@@ -39,6 +39,24 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub Instalacion_crea_sus_objetos_y_la_actualizacion_los_deja_funcionando()
+        ' The fixture installed the program twice on the accounting system's database (Venezuela, then, as an update,
+        ' República Dominicana): no box was shown, and what each run created answers.
+        Ambiente.UsarBaseDatos()
+        Assert.Empty(Ambiente.Instalacion)
+        Assert.Equal(1, Ambiente.Tabla("SELECT * FROM sysdatabases WHERE name='FULLEDITION'").Rows.Count)
+        Dim Objetos = Ambiente.Tabla("SELECT name FROM sysobjects").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToList()
+        Assert.Superset(New HashSet(Of String)({"FullMod", "FullPerMod", "VW_ADM_SAACXC_SOLDANEX_FE", "VW_ADM_607_SOLDANEX_FE", "SP_FULLPERMOD", "FN_SoloNum_SOLDANEX", "TR_ADM_PAGOCERO_SOLDANEX_FE"}, StringComparer.OrdinalIgnoreCase), New HashSet(Of String)(Objetos, StringComparer.OrdinalIgnoreCase))
+        ' The receivables view reads a new invoice; the trigger removes a payment of 0 as soon as it is written.
+        Ambiente.Sql("INSERT INTO SAACXC (CodClie,TipoCxc,NumeroD,FechaE,Monto,MontoNeto,Saldo) VALUES ('INSC1',10,'INSF1',@p0,100,100,100)", Now)
+        Ambiente.Sql("INSERT INTO SAACXC (CodClie,TipoCxc,NumeroD,FechaE,Monto,MontoNeto,Saldo) VALUES ('INSC1',41,'INSP1',@p0,0,0,0)", Now)
+        Dim Vista = Ambiente.Tabla("SELECT TipoDoc, Saldo FROM VW_ADM_SAACXC_SOLDANEX_FE WHERE CodClie='INSC1'")
+        Assert.Equal(1, Vista.Rows.Count)
+        Assert.Equal("FAC", Vista.Rows(0)("TipoDoc"))
+        Assert.Equal("0123", Ambiente.Tabla("SELECT dbo.FN_SoloNum_SOLDANEX('B01-2x3') N").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub Usuario_guardado_se_lee_en_Form4_y_firma_en_Form1()
         GuardarUsuario("INI1", "clave1")
         ' Where Form4 reads them back (0-based SData3[174], SData1[32] = first letters of the password; SData3[156] "0" = active).
