@@ -53,6 +53,7 @@ Class Engine
         Dim fresh As Boolean = Not File.Exists(path)
         Con = New SqliteConnection("Data Source=" & path & ";Version=3")
         Con.Open()
+        Sqlite("PRAGMA synchronous = OFF", New Dictionary(Of String, Object)) ' a stand-in's file: no wait for the disk on each statement
         For Each c As String In Catalog : Sqlite(c, New Dictionary(Of String, Object)) : Next
         If Not fresh Then Return
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory, schema As String = Nothing
@@ -93,7 +94,6 @@ Class Engine
 
     ' Runs one statement on SQLite and collects its result set with SQL Server column kinds.
     Function Sqlite(st As String, prms As Dictionary(Of String, Object)) As Result
-        If Environment.GetEnvironmentVariable("SQLDEBUG") IsNot Nothing Then Console.WriteLine("  sqlite> " & st)
         Dim r As New Result()
         TFunction.Pending = Nothing
         Using c As New SqliteCommand(st, Con)

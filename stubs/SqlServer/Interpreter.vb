@@ -60,7 +60,7 @@ Class Interpreter
     Private ReadOnly Cursors As New Dictionary(Of String, Cursor)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly Active As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly DateCols As New Dictionary(Of String, HashSet(Of String))(StringComparer.OrdinalIgnoreCase)
-    Private FnNames As HashSet(Of String), TranCount As Integer, LastError As Integer, FetchStatus As Integer = -1, RowCount As Long, Seq As Integer
+    Private Modules As List(Of Object()), TranCount As Integer, LastError As Integer, FetchStatus As Integer = -1, RowCount As Long, Seq As Integer
 
     Sub New(e As Engine)
         Eng = e : Current = Me
@@ -79,7 +79,7 @@ Class Interpreter
             fr.Results.Add(Engine.Failure(ex))
         End Try
         ' A transaction that the batch leaves open is rolled back: the connection to SQLite is shared by every session.
-        If TranCount > 0 Then Q("ROLLBACK", fr) : TranCount = 0 : FnNames = Nothing
+        If TranCount > 0 Then Q("ROLLBACK", fr) : TranCount = 0 : Modules = Nothing
         Return fr.Results
     End Function
 
@@ -187,7 +187,7 @@ Class Interpreter
                 If TranCount = 0 Then Q("COMMIT", fr)
             Case TypeOf st Is RollbackTransactionStatement
                 If TranCount = 0 Then Throw New SqlError(3903, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
-                TranCount = 0 : Q("ROLLBACK", fr) : FnNames = Nothing : DateCols.Clear()
+                TranCount = 0 : Q("ROLLBACK", fr) : Modules = Nothing : DateCols.Clear()
             Case TypeOf st Is DeclareCursorStatement
                 Dim s = CType(st, DeclareCursorStatement)
                 Cursors(s.Name.Value) = New Cursor With {.Query = s.CursorDefinition.Select}
@@ -229,7 +229,7 @@ Class Interpreter
                 Dim s = CType(st, DropObjectsStatement)
                 For Each o In s.Objects
                     Q("DROP " & If(TypeOf st Is DropViewStatement, "VIEW ", "TABLE ") & If(s.IsIfExists, "IF EXISTS ", "") & ObjName(o, fr), fr)
-                    Q("DELETE FROM sysmodules WHERE type = 'TR' AND tbl = " & Literal(o.BaseIdentifier.Value), fr)
+                    Q("DELETE FROM sysmodules WHERE type = 'TR' AND tbl = " & Literal(o.BaseIdentifier.Value), fr) : Modules = Nothing
                 Next
                 DateCols.Clear()
             Case TypeOf st Is TruncateTableStatement
@@ -252,7 +252,7 @@ Class Interpreter
                 Dim s = CType(st, DropObjectsStatement)
                 For Each o In s.Objects
                     Dim r As Result = Q("DELETE FROM sysmodules WHERE name = " & Literal(o.BaseIdentifier.Value), fr)
-                    FnNames = Nothing
+                    Modules = Nothing
                     If r.Count = 0 AndAlso Not s.IsIfExists Then Throw New SqlError(3701, "Cannot drop the object '" & o.BaseIdentifier.Value & "', because it does not exist or you do not have permission.")
                 Next
             Case TypeOf st Is CreateDatabaseStatement
@@ -465,9 +465,14 @@ Class Interpreter
         Return Quote(b)
     End Function
 
+    ' Name, type, table and events of the procedures, functions and triggers, kept until one of them changes.
+    Function ModuleList() As List(Of Object())
+        If Modules Is Nothing Then Modules = Eng.Sqlite("SELECT name, type, tbl, ',' || events || ',' FROM sysmodules", New Dictionary(Of String, Object)).Rows
+        Return Modules
+    End Function
+
     Function IsFunction(name As String) As Boolean
-        If FnNames Is Nothing Then FnNames = New HashSet(Of String)(Eng.Sqlite("SELECT name FROM sysmodules WHERE type = 'FN'", New Dictionary(Of String, Object)).Rows.Select(Function(r) CStr(r(0))), StringComparer.OrdinalIgnoreCase)
-        Return FnNames.Contains(name)
+        Return ModuleList().Any(Function(m) CStr(m(1)) = "FN" AndAlso CStr(m(0)).Equals(name, StringComparison.OrdinalIgnoreCase))
     End Function
 
     ' ---------------------------------------------------------------- queries and data changes
@@ -615,7 +620,7 @@ Class Interpreter
 
     ' Runs an INSERT, UPDATE or DELETE on a table, then the table's AFTER triggers with the rows it changed.
     Sub Dml(table As String, kind As String, sql As String, fr As Frame)
-        Dim trs As List(Of Object()) = Eng.Sqlite("SELECT name FROM sysmodules WHERE type = 'TR' AND tbl = @t AND (',' || events || ',') LIKE @k", New Dictionary(Of String, Object) From {{"t", table.Trim("["c, "]"c)}, {"k", "%," & kind & ",%"}}).Rows.Where(Function(r) Not Active.Contains(CStr(r(0)))).ToList()
+        Dim trs As List(Of Object()) = ModuleList().Where(Function(m) CStr(m(1)) = "TR" AndAlso CStr(m(2)).Equals(table.Trim("["c, "]"c), StringComparison.OrdinalIgnoreCase) AndAlso CStr(m(3)).Contains("," & kind & ",") AndAlso Not Active.Contains(CStr(m(0)))).ToList()
         If trs.Count = 0 Then
             Dim r As Result = Q(sql, fr)
             RowCount = r.Count : fr.Results.Add(r)
@@ -739,7 +744,7 @@ Class Interpreter
     Sub StoreModule(st As TSqlStatement, name As SchemaObjectName, type As String, table As String, events As String, replace As Boolean, fr As Frame)
         If replace Then Q("DELETE FROM sysmodules WHERE name = " & Literal(name.BaseIdentifier.Value), fr) Else Absent(name)
         Eng.Sqlite("INSERT INTO sysmodules(name, type, tbl, events, body) VALUES (@n, @t, @b, @e, @s)", New Dictionary(Of String, Object) From {{"n", name.BaseIdentifier.Value}, {"t", type}, {"b", table}, {"e", events}, {"s", Original(st)}})
-        FnNames = Nothing
+        Modules = Nothing
     End Sub
 
     Function LoadModule(name As String) As TSqlStatement
