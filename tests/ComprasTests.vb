@@ -33,6 +33,22 @@ Public Class ComprasTests
         Fila.Selected = True
     End Sub
 
+    Private Shared Function EstadoDeCuenta(Cod As String) As FullEdition.Form7
+        Dim F = FullEdition.My.MyProject.Forms.Form7
+        F.Show()
+        F.TextBox1.Text = Cod
+        F.Button2.PerformClick()
+        Return F
+    End Function
+
+    Private Shared Function Documentos(Cod As String) As FullEdition.Form17
+        Dim F = FullEdition.My.MyProject.Forms.Form17
+        F.Show()
+        F.TextBox1.Text = Cod
+        F.Button2.PerformClick()
+        Return F
+    End Function
+
     <Fact>
     Public Sub El_estado_de_cuenta_muestra_los_documentos_del_proveedor()
         Proveedor("C6P1")
@@ -40,11 +56,8 @@ Public Class ComprasTests
         Cxp("C6P1", 10, "C6F001", 60001, "2026-12-01 10:00:00")
         Cxp("C6P1", 50, "C6A001", 60002, "2026-12-03 09:30:00")
         Cxp("C6P1X", 10, "C6F002", 60003, "2026-12-02 10:00:00")
-        Dim F = FullEdition.My.MyProject.Forms.Form7
+        Dim F = EstadoDeCuenta("C6P1")
         Try
-            F.Show()
-            F.TextBox1.Text = "C6P1"
-            F.Button2.PerformClick()
             Assert.Equal("Proveedor C6P1", F.Label2.Text)
             Assert.Equal({"ADE", "FAC"}, F.EdoCuenta.Rows.Cast(Of DataGridViewRow).Select(Function(R) CStr(R.Cells("TipoDoc").Value)))
             Elegir(F.EdoCuenta, "C6F001")
@@ -80,25 +93,76 @@ Public Class ComprasTests
     End Sub
 
     <Fact>
-    Public Sub Modificar_un_adelanto_llega_a_ModificarAdeCompra_con_sus_claves()
+    Public Sub Eliminar_una_compra_saca_sus_existencias_y_la_deja_en_espera()
+        Proveedor("C6P7")
+        Cxp("C6P7", 10, "C6F701", 60701, "2026-12-06 10:00:00")
+        Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, NumeroR, MtoTotal) VALUES ('H', 'C6F701', 'C6P7', '2026-12-06 10:00:00', 'C6R701', 100)")
+        Ambiente.Sql("INSERT INTO SAITEMCOM(TipoCom, NumeroD, CodProv, CodItem, CodUbic, Cantidad, EsServ, DEsLote, DEsSeri, EsUnid) VALUES ('H', 'C6F701', 'C6P7', 'C6PR7', 'D1', 3, 0, 0, 0, 0)")
+        Ambiente.Sql("INSERT INTO SAPROD(CodProd, Descrip, Existen) VALUES ('C6PR7', 'Producto C6', 10)")
+        Ambiente.Sql("INSERT INTO SAEXIS(CodProd, CodUbic, Existen) VALUES ('C6PR7', 'D1', 4)")
+        Ambiente.Sql("INSERT INTO SAPAGCXP(NroPpal, NroRegi, TipoCxP, NumeroD, Monto) VALUES (60702, 60701, 41, 'C6F701', 30)")
+        Dim F = EstadoDeCuenta("C6P7")
+        Try
+            Elegir(F.EdoCuenta, "C6F701")
+            Dim Textos = Ambiente.Dialogos(Sub() F.Button3.PerformClick(), Si:=True)
+            Assert.Equal({"¿Eliminar los documentos seleccionados?", "Factura Eliminada Satisfactoriamente" & vbCr & "Se a guardado un documento en espera"}, Textos)
+            ' The 3 units bought leave the product and its warehouse; the purchase and its lines stay as a
+            ' held document ('M', no withholding number), its payable and the payments to it go.
+            Assert.Equal(7.0, CDbl(Ambiente.Tabla("SELECT Existen FROM SAPROD WHERE CodProd='C6PR7'").Rows(0)(0)))
+            Assert.Equal(1.0, CDbl(Ambiente.Tabla("SELECT Existen FROM SAEXIS WHERE CodProd='C6PR7'").Rows(0)(0)))
+            Dim Compra = Ambiente.Tabla("SELECT TipoCom, NumeroR FROM SACOMP WHERE NumeroD='C6F701'").Rows(0)
+            Assert.Equal({"M", ""}, {Compra("TipoCom"), Compra("NumeroR")})
+            Assert.Equal("M", Ambiente.Tabla("SELECT TipoCom FROM SAITEMCOM WHERE NumeroD='C6F701'").Rows(0)(0))
+            Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAACXP WHERE NumeroD='C6F701'").Rows.Count)
+            Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAPAGCXP WHERE NroRegi=60701").Rows.Count)
+            Assert.Equal(0, F.EdoCuenta.Rows.Count)
+        Finally
+            FullEdition.My.MyProject.Forms.Form7 = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_una_retencion_de_IVA_cambia_su_numero_y_fecha_tambien_en_la_compra()
+        Proveedor("C6P8")
+        Cxp("C6P8", 10, "C6F801", 60801, "2026-12-07 10:00:00")
+        Ambiente.Sql("INSERT INTO SAACXP(CodProv, TipoCxP, NumeroD, NumeroN, NroUnico, FechaE, Monto, Saldo, EsReten) VALUES ('C6P8', 81, 'C6R801', 'C6F801', 60802, '2026-12-07 11:00:00', 12, 0, 1)")
+        Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, NumeroR) VALUES ('H', 'C6F801', 'C6P8', '2026-12-07 10:00:00', 'C6R801')")
+        Ambiente.Sql("INSERT INTO SAPAGCXP(NroPpal, NroRegi, TipoCxP, NumeroD, EsReten, FechaE, Monto) VALUES (60802, 60801, 81, 'C6F801', 1, '2026-12-07 11:00:00', 12)")
+        Dim F = EstadoDeCuenta("C6P8")
+        Try
+            Elegir(F.EdoCuenta, "C6R801")
+            F.TextBox4.Text = "C6R801N"
+            F.DateTimePicker3.Value = #12/9/2026#
+            Dim Textos = Ambiente.Dialogos(Sub() F.Button4.PerformClick())
+            Assert.Equal({"Retención de IVA Modificado Satisfactoriamente"}, Textos)
+            ' The withholding takes the new number and day (keeping its time); the purchase that recorded
+            ' it (NumeroR, FechaR), the invoice's payable (FechaR) and its payment row follow.
+            Dim Reten = Ambiente.Tabla("SELECT NumeroD, FechaE FROM SAACXP WHERE NroUnico=60802").Rows(0)
+            Assert.Equal("C6R801N", Reten("NumeroD"))
+            Assert.Equal(#12/9/2026 11:00:00 AM#, CDate(Reten("FechaE")))
+            Dim Compra = Ambiente.Tabla("SELECT NumeroR, FechaR FROM SACOMP WHERE NumeroD='C6F801'").Rows(0)
+            Assert.Equal("C6R801N", Compra("NumeroR"))
+            Assert.Equal(#12/9/2026#, CDate(Compra("FechaR")).Date)
+            Assert.Equal(#12/9/2026#, CDate(Ambiente.Tabla("SELECT FechaR FROM SAACXP WHERE NroUnico=60801").Rows(0)(0)).Date)
+            Assert.Equal(#12/9/2026#, CDate(Ambiente.Tabla("SELECT FechaE FROM SAPAGCXP WHERE NroPpal=60802").Rows(0)(0)).Date)
+        Finally
+            FullEdition.My.MyProject.Forms.Form7 = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Modificar_un_adelanto_le_cambia_el_numero()
         Proveedor("C6P2")
         Cxp("C6P2", 50, "C6A201", 60201, "2026-12-03 09:30:00")
         Cxp("C6P2", 10, "C6F201", 60202, "2026-12-01 09:30:00")
-        Dim F = FullEdition.My.MyProject.Forms.Form7
+        Dim F = EstadoDeCuenta("C6P2")
         Try
-            F.Show()
-            F.TextBox1.Text = "C6P2"
-            F.Button2.PerformClick()
             Elegir(F.EdoCuenta, "C6A201")
             F.TextBox4.Text = "C6A201N"
             Dim Textos = Ambiente.Dialogos(Sub() F.Button4.PerformClick())
             Assert.DoesNotContain(Textos, Function(T) T.Contains("No tiene permiso"))
-            ' The sub's batch is procedural T-SQL, refused by the stand-in after it is logged.
-            Dim Batch = Ambiente.Lote("'C6A201N'")
-            Assert.Contains("SET @TipoCxP='50'", Batch)
-            Assert.Contains("@NumDocA = 'C6A201'", Batch)
-            Assert.Contains("@NumReg = '60201'", Batch)
-            Assert.Contains("@CodProv = 'C6P2'", Batch)
+            Assert.Equal("C6A201N", Ambiente.Tabla("SELECT NumeroD FROM SAACXP WHERE NroUnico=60201").Rows(0)(0))
+            Assert.Equal("C6F201", Ambiente.Tabla("SELECT NumeroD FROM SAACXP WHERE NroUnico=60202").Rows(0)(0))
         Finally
             FullEdition.My.MyProject.Forms.Form7 = Nothing
         End Try
@@ -108,16 +172,13 @@ Public Class ComprasTests
     Public Sub Un_documento_de_otro_mes_sin_permiso_no_se_modifica()
         Proveedor("C6P3")
         Cxp("C6P3", 10, "C6F301", 60301, "2026-10-05 08:00:00")
-        Dim F = FullEdition.My.MyProject.Forms.Form7
+        Dim F = EstadoDeCuenta("C6P3")
         Try
-            F.Show()
-            F.TextBox1.Text = "C6P3"
-            F.Button2.PerformClick()
             Elegir(F.EdoCuenta, "C6F301")
             F.TextBox4.Text = "C6F301N"
             Dim Textos = Ambiente.Dialogos(Sub() F.Button4.PerformClick())
             Assert.Contains("No tiene permiso para modificar documentos de otros meses", Textos)
-            Assert.Null(Ambiente.Lote("'C6F301N'"))
+            Assert.Equal("C6F301", Ambiente.Tabla("SELECT NumeroD FROM SAACXP WHERE NroUnico=60301").Rows(0)(0))
         Finally
             FullEdition.My.MyProject.Forms.Form7 = Nothing
         End Try
@@ -127,20 +188,40 @@ Public Class ComprasTests
     Public Sub Documentos_de_compra_del_proveedor_y_su_modificacion()
         Proveedor("C6P4")
         Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, FechaV, MtoTotal) VALUES ('L', 'C6OC1', 'C6P4', '2026-12-04 11:00:00', '2026-12-20 11:00:00', 50)")
-        Dim F = FullEdition.My.MyProject.Forms.Form17
+        Dim F = Documentos("C6P4")
         Try
-            F.Show()
-            F.TextBox1.Text = "C6P4"
-            F.Button2.PerformClick()
             Assert.Equal("O/C", CStr(Assert.Single(F.EdoCuenta.Rows.Cast(Of DataGridViewRow)).Cells("TipoDoc").Value))
             Elegir(F.EdoCuenta, "C6OC1")
             Assert.Equal(#12/20/2026#, F.DateTimePicker3.Value.Date)
             F.TextBox4.Text = "C6OC1N"
+            F.DateTimePicker3.Value = #12/22/2026#
             Ambiente.Dialogos(Sub() F.Button4.PerformClick())
-            Dim Batch = Ambiente.Lote("'C6OC1N'")
-            Assert.Contains("UPDATE SACOMP SET", Batch)
-            Assert.Contains("@NumDocA = 'C6OC1'", Batch)
-            Assert.Contains("@TipoCom = 'L'", Batch)
+            Dim Orden = Ambiente.Tabla("SELECT NumeroD, FechaV FROM SACOMP WHERE CodProv='C6P4' AND TipoCom='L'").Rows
+            Assert.Equal("C6OC1N", Assert.Single(Orden)("NumeroD"))
+            Assert.Equal(#12/22/2026 11:00:00 AM#, CDate(Orden(0)("FechaV")))
+        Finally
+            FullEdition.My.MyProject.Forms.Form17 = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Eliminar_una_orden_de_compra_descuenta_lo_pedido()
+        Proveedor("C6P9")
+        Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, MtoTotal) VALUES ('L', 'C6OC9', 'C6P9', '2026-12-08 10:00:00', 50)")
+        Ambiente.Sql("INSERT INTO SAITEMCOM(TipoCom, NumeroD, CodProv, CodItem, CodUbic, Cantidad, EsServ, EsUnid) VALUES ('L', 'C6OC9', 'C6P9', 'C6PR9', 'D1', 5, 0, 0)")
+        Ambiente.Sql("INSERT INTO SAPROD(CodProd, Descrip, Pedido) VALUES ('C6PR9', 'Producto C6 pedido', 8)")
+        Ambiente.Sql("INSERT INTO SAEXIS(CodProd, CodUbic, CantPed) VALUES ('C6PR9', 'D1', 6)")
+        Dim F = Documentos("C6P9")
+        Try
+            Elegir(F.EdoCuenta, "C6OC9")
+            Dim Textos = Ambiente.Dialogos(Sub() F.Button3.PerformClick(), Si:=True)
+            Assert.Equal("¿Eliminar los documentos seleccionados?", Textos(0))
+            ' The 5 units on order leave the product's and the warehouse's quantities on order; the order goes.
+            Assert.Equal(3.0, CDbl(Ambiente.Tabla("SELECT Pedido FROM SAPROD WHERE CodProd='C6PR9'").Rows(0)(0)))
+            Assert.Equal(1.0, CDbl(Ambiente.Tabla("SELECT CantPed FROM SAEXIS WHERE CodProd='C6PR9'").Rows(0)(0)))
+            Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SACOMP WHERE NumeroD='C6OC9'").Rows.Count)
+            Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAITEMCOM WHERE NumeroD='C6OC9'").Rows.Count)
+            Assert.Equal(0, F.EdoCuenta.Rows.Count)
         Finally
             FullEdition.My.MyProject.Forms.Form17 = Nothing
         End Try
@@ -179,12 +260,21 @@ Public Class ComprasTests
 
     <Fact>
     Public Sub Form7_lista_las_retenciones_sin_usar()
+        ' IVA withholdings 7701, 7702 and 7704 of the working month (the number is digits 7-14 of NumeroD): 7703 is unused.
+        Proveedor("C6P6")
+        For Each N In {7701, 7702, 7704}
+            Ambiente.Sql("INSERT INTO SAACXP(CodProv, TipoCxP, NumeroD, NroUnico, FechaE, Monto, Saldo, EsReten) VALUES ('C6P6', 81, @p0, @p1, @p2, 10, 0, 1)",
+                         Format(Today, "yyyyMM") & N.ToString("00000000"), 60000 + N, Today)
+        Next
         Dim F = FullEdition.My.MyProject.Forms.Form7
         Try
             F.Show()
-            Ambiente.Dialogos(Sub() F.Button11.PerformClick())
-            ' Compras.MostrarCorrelFalt's batch (procedural: the stand-in answers it with an error for now).
-            Assert.NotNull(Ambiente.Lote("VW_ADM_RETDISPON_SOLDANEX_FE"))
+            Dim Texto = Assert.Single(Ambiente.Dialogos(Sub() F.Button11.PerformClick()))
+            Assert.StartsWith("Retenciones sin usar: ", Texto)
+            Dim Libres = Split(Texto.Substring("Retenciones sin usar: ".Length), ", ")
+            Assert.Contains("7703", Libres)
+            Assert.DoesNotContain("7702", Libres)
+            Assert.DoesNotContain("7704", Libres)
         Finally
             FullEdition.My.MyProject.Forms.Form7 = Nothing
         End Try
