@@ -28,22 +28,38 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub Form20_muestra_las_respuestas_guardadas_del_nivel()
+    Public Sub Form20_guarda_las_respuestas_del_nivel_y_Form21_los_niveles_que_autorizan()
         Ambiente.Sql("INSERT INTO FullMod(Descrip, CodPadre) VALUES ('Modulo admin 20', 3)")
         Dim CodMod = Ambiente.Tabla("SELECT CodMod FROM FullMod WHERE Descrip='Modulo admin 20'").Rows(0)(0).ToString
         Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES (52, @p0, 1, 1, 0), (52, @p0, 2, 0, 0)", CodMod)
+        Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 47, 'Administracion' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=47)")
+        Permitir(18, 1)
+        FullEdition.Permisologia.CodMod = "18" ' as Form19, which opens Form20, sets it
         FullEdition.Usuarios.CodNivel = "52" : FullEdition.Usuarios.DesNivel = "Prueba"
         FullEdition.Permisologia.DesMod = "Modulo admin 20"
         Dim Marcas As New List(Of String)
         Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form20.ShowDialog(),
             Sub(f)
-                For Each Fila As DataGridViewRow In CType(f, FullEdition.Form20).Preguntas.Rows
+                If TypeOf f Is FullEdition.Form21 Then ' level 47 may authorize question 2
+                    Dim F21 = CType(f, FullEdition.Form21)
+                    F21.NivClaves.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("CodNivl").Value.ToString = "47").Cells("Sel").Value = True
+                    F21.Button1.PerformClick()
+                    Return
+                End If
+                Dim Preguntas = CType(f, FullEdition.Form20).Preguntas
+                For Each Fila As DataGridViewRow In Preguntas.Rows
                     Marcas.Add(Fila.Cells("CodPre").Value.ToString & "=" & Fila.Cells("SI/NO").Value.ToString)
+                    Fila.Cells("SI/NO").Value = Not CBool(Fila.Cells("SI/NO").Value)
                 Next
+                CType(f, FullEdition.Form20).Button1.PerformClick()
+                Preguntas.CurrentCell = Preguntas.Rows(1).Cells("CodPre")
+                CType(f, FullEdition.Form20).Button2.PerformClick()
                 f.Close()
             End Sub)
-        Assert.Equal(CodMod, FullEdition.Permisologia.CodModPer)
         Assert.Equal({"1=True", "2=False"}, Marcas.ToArray())
+        Dim Filas = Ambiente.Tabla("SELECT CodPre, Resp, Clave FROM FullPreMod WHERE CodNivel=52 AND CodMod=@p0 ORDER BY CodPre", CodMod).Rows.Cast(Of DataRow)
+        Assert.Equal({"1|0|0", "2|1|1"}, Filas.Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) CInt(v)))).ToArray())
+        Assert.Equal("47", Ambiente.Tabla("SELECT CodNivAs FROM FullClavMod WHERE CodNivel=52 AND CodMod=@p0 AND CodPre=2", CodMod).Rows.Cast(Of DataRow).Single()(0).ToString)
     End Sub
 
     <Fact>

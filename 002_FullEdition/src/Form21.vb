@@ -18,9 +18,11 @@ Public Class Form21
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         NivClaves.EndEdit()
+        Dim Pregunta As String = CodPre ' RespPreguntaOtros sets CodPre to the question it asks
         Dim Resp As String = RespPreguntaOtros(1)
         If Resp = "Si" Then
             Autorizado = "2"
+            CodPre = Pregunta
             BorrarNivAsigClaves(CodNivel, CodModPer, CodPre)
             InsertarNivAsigClaves()
             Me.Close()
