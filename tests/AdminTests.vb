@@ -131,11 +131,16 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub Form29_muestra_las_redes_guardadas()
-        If Ambiente.Tabla("SELECT * FROM FullRedSocial").Rows.Count = 0 Then
-            Ambiente.Sql("INSERT INTO FullRedSocial(FaceBook, Twitter, Instagram, PagWeb) VALUES ('fb/empresa', 'tw/empresa', 'ig/empresa', 'www.empresa.com')")
-        End If
-        Dim Fila = Ambiente.Tabla("SELECT * FROM FullRedSocial").Rows(0)
+    Public Sub Form29_guarda_las_redes_y_las_vuelve_a_mostrar()
+        Dim Textos = Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form29.ShowDialog(),
+            Sub(f)
+                Dim F29 = CType(f, FullEdition.Form29)
+                F29.TextBox1.Text = "fb/prueba" : F29.TextBox2.Text = "ig/prueba" : F29.TextBox3.Text = "tw/prueba" : F29.TextBox4.Text = "www.prueba.com"
+                Pulsar(f, F29.Button1)
+            End Sub)
+        Assert.Contains("Redes Sociales actualizadas con Exito", Textos)
+        Dim Fila = Ambiente.Tabla("SELECT FaceBook, Instagram, Twitter, PagWeb FROM FullRedSocial").Rows.Cast(Of DataRow).Single()
+        Assert.Equal("fb/prueba|ig/prueba|tw/prueba|www.prueba.com", String.Join("|", Fila.ItemArray))
         Dim Leido As String = ""
         Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form29.ShowDialog(),
             Sub(f)
@@ -143,7 +148,24 @@ Public Class AdminTests
                 Leido = String.Join("|", F29.TextBox1.Text, F29.TextBox2.Text, F29.TextBox3.Text, F29.TextBox4.Text)
                 f.Close()
             End Sub)
-        Assert.Equal(String.Join("|", Fila("FaceBook"), Fila("Instagram"), Fila("Twitter"), Fila("PagWeb")), Leido)
+        Assert.Equal("fb/prueba|ig/prueba|tw/prueba|www.prueba.com", Leido)
+    End Sub
+
+    <Fact>
+    Public Sub Cargos_guarda_un_cargo_nuevo_y_cambia_uno_existente()
+        Ambiente.Sql("INSERT INTO FullCargos(CodCargo, Descrip) VALUES ('ADM5', 'Nombre viejo')")
+        Permitir(17, 2)
+        FullEdition.Permisologia.CodMod = "17" ' as Form4, which opens it, sets it
+        FullEdition.Utilitarios.BotonPres = "Cargos" : FullEdition.Utilitarios.FiltroBusq = ""
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Cargos.ShowDialog(),
+            Sub(f)
+                Dim C = CType(f, FullEdition.Cargos)
+                C.TextBox1.Text = "ADM5" : C.TextBox2.Text = "Nombre nuevo" : C.Button2.PerformClick()
+                C.TextBox1.Text = "ADM6" : C.TextBox2.Text = "Cargo sexto" : C.Button2.PerformClick()
+                f.Close()
+            End Sub)
+        Dim Filas = Ambiente.Tabla("SELECT CodCargo, Descrip FROM FullCargos WHERE CodCargo IN ('ADM5', 'ADM6') ORDER BY CodCargo").Rows.Cast(Of DataRow)
+        Assert.Equal({"ADM5|Nombre nuevo", "ADM6|Cargo sexto"}, Filas.Select(Function(r) r(0) & "|" & r(1)).ToArray())
     End Sub
 
     <Fact>
