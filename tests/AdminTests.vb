@@ -93,20 +93,28 @@ Public Class AdminTests
     End Sub
 
     <Fact>
-    Public Sub Form45_guarda_la_tasa_de_la_moneda()
+    Public Sub Form45_guarda_el_factor_con_su_historial_y_recalcula_los_precios()
         Ambiente.Sql("INSERT INTO SATARJ(CodTarj, Descrip, TipoIns, Activo, Monto) VALUES ('ADM45', 'Dolar prueba', 0, 1, 1)")
+        Ambiente.Sql("INSERT INTO SAPROD(CodProd, Descrip, EsImport, Precio1, Precio2, PrecioI1, PrecioI2) VALUES ('ADM45P', 'Producto en divisas', 0, 1, 7, 10, 0)")
         Permitir(29, 1)
+        FullEdition.My.Settings.CodSucu = "00000" ' as the sign-in sets it
         Dim Textos = Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form45.ShowDialog(),
             Sub(f)
                 Dim F45 = CType(f, FullEdition.Form45)
                 For Each Fila As DataGridViewRow In F45.Monedas.Rows
-                    If Fila.Cells("CodTarj").Value.ToString = "ADM45" Then Fila.Cells("Monto").Value = 36.5D
+                    If Fila.Cells("CodTarj").Value.ToString = "ADM45" Then Fila.Cells("Monto").Value = 41.25D
                 Next
-                F45.TextBox1.Text = "36,5" : F45.TextBox3.Text = "36,5"
+                F45.TextBox1.Text = "41,25" : F45.TextBox3.Text = "41,25"
+                F45.CheckBox1.Checked = True : F45.ComboBox3.SelectedValue = "x" ' product prices = prices in currency x factor
                 Pulsar(f, F45.Button1)
             End Sub)
         Assert.Contains("Factor actualizado", Textos)
-        Assert.Equal(36.5, CDbl(Ambiente.Tabla("SELECT Monto FROM SATARJ WHERE CodTarj='ADM45'").Rows(0)(0)))
+        Assert.Equal({41.25, 41.25}, Ambiente.Tabla("SELECT Factor, FactorM FROM SACONF").Rows(0).ItemArray.Select(Function(v) CDbl(v)).ToArray())
+        Dim Tasa = Ambiente.Tabla("SELECT TasAct, CodUsua FROM FullTasasDia ORDER BY CodTas DESC").Rows(0)
+        Assert.Equal(41.25, CDbl(Tasa("TasAct")))
+        Assert.Equal(Usuario, Tasa("CodUsua"))
+        Assert.Equal({412.5, 7.0}, Ambiente.Tabla("SELECT Precio1, Precio2 FROM SAPROD WHERE CodProd='ADM45P'").Rows(0).ItemArray.Select(Function(v) CDbl(v)).ToArray())
+        Assert.Equal(41.25, CDbl(Ambiente.Tabla("SELECT Monto FROM SATARJ WHERE CodTarj='ADM45'").Rows(0)(0)))
     End Sub
 
     <Fact>
