@@ -224,6 +224,23 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub Form56_lista_los_correlativos_de_la_sucursal_con_su_descripcion()
+        Ambiente.Sql("INSERT INTO SACORRELSIS(CodSucu, FieldName, ValueInt, Prefijo) VALUES ('00000', 'PrxFact', 125, 'F-'), ('00000', 'PrxCotiza', 7, NULL), ('00000', 'PrxOtro56', 3, NULL), ('00001', 'PrxPedido', 9, NULL)")
+        FullEdition.Conex.PaisAct = "Venezuela" : FullEdition.My.Settings.CodSucu = "00000" ' as the sign-in sets them
+        Dim Filas As New List(Of String)
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form56.ShowDialog(),
+            Sub(f)
+                For Each Fila As DataGridViewRow In CType(f, FullEdition.Form56).DataCorrel.Rows
+                    Filas.Add(String.Join("|", Fila.Cells("FieldName").Value, Fila.Cells("Descrip").Value, Fila.Cells("Valor").Value, Fila.Cells("Prefijo").Value))
+                Next
+                f.Close()
+            End Sub)
+        ' Only the branch's correlatives that have a description, in the order of their descriptions.
+        Assert.Equal({"PrxCotiza|Cotización|7|", "PrxFact|Fact Venta Normal|125|F-"},
+                     Filas.Where(Function(x) {"PrxFact", "PrxCotiza", "PrxOtro56", "PrxPedido"}.Contains(x.Split("|"c)(0))).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub Respaldo_de_Form16_nombra_la_base_de_datos_de_la_empresa_firmada()
         InicioTests.GuardarUsuario("ADM16", "CLAVE16", "47")
         Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
