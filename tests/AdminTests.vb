@@ -241,6 +241,24 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub Form40_cambia_el_codigo_del_cliente_en_sus_documentos()
+        Ambiente.Sql("INSERT INTO SACLIE(CodClie, Descrip, ID3, TipoPVP, TipoCli, Activo, EsCredito, EsToleran, EsMoneda, LimiteCred, DiasCred, DiasTole, Descto, FechaE) VALUES ('ADM40', 'Cliente a renombrar', 'J-40', 0, 0, 1, 0, 0, 0, 0, 0, 0, 0, @p0)", Today)
+        Ambiente.Sql("INSERT INTO SAACXC(CodClie, TipoCxc, NumeroD, FechaE, Monto, MontoNeto, Saldo) VALUES ('ADM40', 10, 'ADM40F', @p0, 50, 50, 50)", Today)
+        Permitir(26, 1)
+        Dim F40 = FullEdition.My.MyProject.Forms.Form40
+        Ambiente.Dialogos(Sub() F40.Show())
+        F40.TextBox1.Text = "ADM40"
+        F40.FiltrarClientes()
+        Ambiente.Dialogos(Sub() F40.Button8.PerformClick()) ' Modificar
+        F40.TextBox2.Text = "ADM40N"
+        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F40.TextBox2, {EventArgs.Empty})
+        Ambiente.Dialogos(Sub() F40.Button6.PerformClick()) ' Guardar
+        FullEdition.My.MyProject.Forms.Form40 = Nothing
+        Assert.Equal({"ADM40N"}, Ambiente.Tabla("SELECT CodClie FROM SACLIE WHERE CodClie LIKE 'ADM40%'").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
+        Assert.Equal("ADM40N", Ambiente.Tabla("SELECT CodClie FROM SAACXC WHERE NumeroD='ADM40F'").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub Respaldo_de_Form16_nombra_la_base_de_datos_de_la_empresa_firmada()
         InicioTests.GuardarUsuario("ADM16", "CLAVE16", "47")
         Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
