@@ -259,6 +259,35 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub Form67_reabre_cierra_y_asigna_un_turno_del_punto_de_venta()
+        Ambiente.Sql("INSERT INTO MPTurnos(CodEsta, CodUsua, CodVend, FechaE, FechaV, NroTurno, Tipo) VALUES ('EST1', @p0, 'V1', @p1, @p1, 'T67', 1)", Usuario, Today)
+        Ambiente.Sql("INSERT INTO MPDesglose(CodEsta, CodUsua, CodVend, NroTurno, Tipo, TipoReg) VALUES ('EST1', @p0, 'V1', 'T67', 0, 2), ('EST1', @p0, 'V1', 'T67', 0, 1)", Usuario)
+        Ambiente.Sql("INSERT INTO MPOperacionesCaja(CodEsta, CodUsua, NroTurno) VALUES ('EST1', @p0, 'T67')", Usuario)
+        Permitir(36, 1) : Permitir(36, 2) : Permitir(36, 3)
+        Dim Estados As New List(Of String)
+        Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form67.ShowDialog(),
+            Sub(f)
+                Dim F67 = CType(f, FullEdition.Form67)
+                Dim Turno = Function() F67.Turnos.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("NroTurno").Value.ToString = "T67")
+                For Each Boton In {F67.Button1, F67.Button2}
+                    F67.Turnos.CurrentCell = Turno().Cells("NroTurno")
+                    Boton.PerformClick()
+                    Estados.Add(Turno().Cells("Estatus").Value.ToString)
+                Next
+                F67.Turnos.CurrentCell = Turno().Cells("NroTurno")
+                F67.TextBox1.Text = "ADM67" : F67.TextBox2.Text = "V67" : F67.TextBox3.Text = "EST67"
+                F67.Button3.PerformClick()
+                f.Close()
+            End Sub)
+        ' Reopened (its detail rows but the kept one deleted, no closing date), then closed (put off, dated), then assigned.
+        Assert.Equal({"Cerrado_Pend_Act_FechaV", "Pospuesto"}, Estados.ToArray())
+        Dim T = Ambiente.Tabla("SELECT Tipo, FechaV, CodUsua, CodVend, CodEsta FROM MPTurnos WHERE NroTurno='T67'").Rows(0)
+        Assert.Equal("1|True|ADM67|V67|EST67", String.Join("|", T("Tipo"), Not IsDBNull(T("FechaV")), T("CodUsua"), T("CodVend"), T("CodEsta")))
+        Assert.Equal({"1|ADM67"}, Ambiente.Tabla("SELECT TipoReg, CodUsua FROM MPDesglose WHERE NroTurno='T67'").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1)).ToArray())
+        Assert.Equal("EST67", Ambiente.Tabla("SELECT CodEsta FROM MPOperacionesCaja WHERE NroTurno='T67'").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub Respaldo_de_Form16_nombra_la_base_de_datos_de_la_empresa_firmada()
         InicioTests.GuardarUsuario("ADM16", "CLAVE16", "47")
         Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
