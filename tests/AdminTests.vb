@@ -287,8 +287,21 @@ Public Class AdminTests
         Assert.Equal("EST67", Ambiente.Tabla("SELECT CodEsta FROM MPOperacionesCaja WHERE NroTurno='T67'").Rows(0)(0))
     End Sub
 
+    ''' <summary>The SQL stand-in's working folder, where its xp_cmdshell and BACKUP DATABASE write.</summary>
+    Private Shared Function CarpetaServidor() As String
+        For Each D In Directory.GetDirectories("/proc")
+            Dim Cmd As String = ""
+            Try
+                Cmd = File.ReadAllText(D & "/cmdline").Replace(ChrW(0), " ").TrimEnd()
+            Catch
+            End Try
+            If Cmd.Contains("SqlServer.exe") AndAlso Cmd.EndsWith(" " & Ambiente.PuertoSQL) Then Return D & "/cwd"
+        Next
+        Return Nothing
+    End Function
+
     <Fact>
-    Public Sub Respaldo_de_Form16_nombra_la_base_de_datos_de_la_empresa_firmada()
+    Public Sub Form16_respalda_la_base_de_datos_de_la_empresa_firmada_y_lista_el_respaldo()
         InicioTests.GuardarUsuario("ADM16", "CLAVE16", "47")
         Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
         Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 130)")
@@ -299,8 +312,26 @@ Public Class AdminTests
         F1.TextBox1.Text = "ADM16" : F1.TextBox2.Text = "CLAVE16"
         Ambiente.Dialogos(Sub() F1.Acceder())
         FullEdition.My.MyProject.Forms.Form5.Close()
-        ' The administrative step of Form16's backup (HacerRespaldo, run by its BackgroundWorker), called as it calls it.
-        Ambiente.Dialogos(Sub() FullEdition.Respaldos.RespaldosAdmin(FullEdition.Respaldos.DesBD_ADM))
-        Assert.Contains("@BASEDATOS = 'EMPRESA'", Ambiente.Lote("SP_ADMINBACK_SOLDANEX_FE @CARPETA, @BASEDATOS"))
+        Permitir(15, 1)
+        Dim Carpeta = Path.Combine(CarpetaServidor(), "BACKUP_SQL")
+        Dim Listados As New List(Of String)
+        Try
+            Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form16.ShowDialog(),
+                Sub(f)
+                    Dim F16 = CType(f, FullEdition.Form16)
+                    F16.Button1.PerformClick() ' its BackgroundWorker backs up, then lists the folder
+                    Dim Hasta = Now.AddMinutes(2)
+                    While (F16.BackgroundWorker1.IsBusy OrElse F16.DataArch.DataSource Is Nothing) AndAlso Now < Hasta
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    End While
+                    Listados.AddRange(F16.DataArch.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString))
+                    f.Close()
+                End Sub)
+            Dim Bak = Listados.Single(Function(n) n.StartsWith("EMPRESA_" & Format(Today, "dd_MM_yyyy")) AndAlso n.EndsWith(".bak"))
+            Assert.True(New FileInfo(Path.Combine(Carpeta, Bak)).Length > 0)
+        Finally
+            If Directory.Exists(Carpeta) Then Directory.Delete(Carpeta, True)
+        End Try
     End Sub
 End Class
