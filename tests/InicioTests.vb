@@ -222,6 +222,7 @@ Public Class InicioTests
 
     <Fact>
     Public Sub Form4_Modificar_conserva_el_nivel_del_usuario()
+        Ambiente.UsarBaseDatos()
         Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 5, 'Nivel cinco' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=5)")
         Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(5, 17, 2, 1, 0)")
         FullEdition.My.MyProject.Forms.Form4 = Nothing
