@@ -243,21 +243,20 @@ Public Class InicioTests
     End Sub
 
     <Fact>
-    Public Sub Desde_el_inicio_del_programa_las_fechas_se_leen_dia_primero()
+    Public Sub Desde_el_inicio_del_programa_Form23_lee_sus_fechas_dia_primero()
+        Ambiente.UsarBaseDatos()
+        Ambiente.Sql("INSERT INTO SBBANC(CodBanc, Descripcion, NoCuenta) VALUES ('INI23', 'Banco 23', '')")
+        Ambiente.Sql("INSERT INTO SBCONC(CodBanc, Descripcion, FechaF, NoConc) VALUES ('INI23', 'Mes pasado', @p0, 22), ('INI23', 'De hoy', @p1, 23)", New Date(Today.Year, Today.Month, 1).AddDays(-1), Today)
         Dim Cultura = Threading.Thread.CurrentThread.CurrentCulture, CulturaUI = Threading.Thread.CurrentThread.CurrentUICulture
         Try
             Dim Programa As New FullEdition.My.MyApplication() ' the program's start
-            ' Form7's supplier list (ReportesTip5) starts on "01/MM/yyyy" of today, read as text.
-            Dim Desde As Date
-            Dim F7 = FullEdition.My.MyProject.Forms.Form7
-            F7.Show()
-            Ambiente.Dialogos(Sub() F7.Button9.PerformClick(), Sub(d)
-                                                                  Desde = CType(d, ReportesTip5).DateTimePicker1.Value.Date
-                                                                  d.Close()
-                                                              End Sub)
-            Assert.Equal(New Date(Today.Year, Today.Month, 1), Desde)
+            ' Form23 lists the reconciliations from "01/MM/yyyy" to "dd/MM/yyyy" of today, both read as text, day first.
+            Dim F23 = FullEdition.My.MyProject.Forms.Form23
+            Ambiente.Dialogos(Sub() F23.Show())
+            Assert.Equal({New Date(Today.Year, Today.Month, 1), Today}, {F23.DateTimePicker1.Value.Date, F23.DateTimePicker2.Value.Date})
+            Assert.Equal({"23"}, F23.EdoConc.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("CodBanc").Value.ToString = "INI23").Select(Function(r) r.Cells("NoConc").Value.ToString).ToArray())
         Finally
-            FullEdition.My.MyProject.Forms.Form7 = Nothing
+            FullEdition.My.MyProject.Forms.Form23 = Nothing
             Threading.Thread.CurrentThread.CurrentCulture = Cultura
             Threading.Thread.CurrentThread.CurrentUICulture = CulturaUI
         End Try
