@@ -245,10 +245,9 @@ Public Class AdminTests
         Ambiente.Sql("INSERT INTO SACLIE(CodClie, Descrip, ID3, TipoPVP, TipoCli, Activo, EsCredito, EsToleran, EsMoneda, LimiteCred, DiasCred, DiasTole, Descto, FechaE) VALUES ('ADM40', 'Cliente a renombrar', 'J-40', 0, 0, 1, 0, 0, 0, 0, 0, 0, 0, @p0)", Today)
         Ambiente.Sql("INSERT INTO SAACXC(CodClie, TipoCxc, NumeroD, FechaE, Monto, MontoNeto, Saldo) VALUES ('ADM40', 10, 'ADM40F', @p0, 50, 50, 50)", Today)
         Permitir(26, 1)
+        FullEdition.ImpuestosRD.RNC_MOD = "ADM40" ' its first search, as Form30 opens it
         Dim F40 = FullEdition.My.MyProject.Forms.Form40
         Ambiente.Dialogos(Sub() F40.Show())
-        F40.TextBox1.Text = "ADM40"
-        F40.FiltrarClientes()
         Ambiente.Dialogos(Sub() F40.Button8.PerformClick()) ' Modificar
         F40.TextBox2.Text = "ADM40N"
         GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F40.TextBox2, {EventArgs.Empty})
