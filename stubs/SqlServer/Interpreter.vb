@@ -453,7 +453,8 @@ Class Interpreter
         Dim ic As Var = Nothing, dt = If(TryCast(inner, CastCall)?.DataType, TryCast(inner, ConvertCall)?.DataType)
         If dt IsNot Nothing Then ic = TypeInfo(dt) Else If TypeOf inner Is VariableReference Then fr.Vars.TryGetValue(CType(inner, VariableReference).Name, ic)
         If v.Type.EndsWith("CHAR") Then scale = If(ic IsNot Nothing AndAlso ic.Type = "DECIMAL", ic.Scale, -1)
-        Return "T_CAST(" & value & ", '" & v.Type & "', " & v.Len & ", " & scale & ", " & style & ")"
+        ' A date made by CAST/CONVERT compares as a date column does (a view's FechaR BETWEEN 'yyyyMMdd' texts).
+        Return "T_CAST(" & value & ", '" & v.Type & "', " & v.Len & ", " & scale & ", " & style & ")" & If(v.Type.StartsWith("DATE") OrElse v.Type = "SMALLDATETIME", " COLLATE FECHA", "")
     End Function
 
     ' The SQLite name of a table or view: server, database and schema dropped; sys and INFORMATION_SCHEMA views,
