@@ -33,11 +33,10 @@ Public Class Form25
 
         ' Order matters. DataOper has to be filled before FiltrarRetencionesISLR reads its
         ' selection. TransRet has to be bound before CargarMultiDataISLR addresses its columns by
-        ' name.
+        ' name, so FiltrarRetencionesISLR lays them out again after each binding.
         CargarDatosEmpresa()
         FiltrarTipoOper()
         FiltrarRetencionesISLR()
-        CargarMultiDataISLR()
 
         'ubicando o centrando el panel
         CentrarPanel()
@@ -65,6 +64,7 @@ Public Class Form25
         TransRet.DataSource = ImpuestosVZLA_ISLR.MostrarVista_ISLR(Periodo, Maestro_SAOPER.CodOper)
         CargarRegistrosManualesXML()
         MontoPagar()
+        If TransRet.DataSource IsNot Nothing Then CargarMultiDataISLR()
     End Sub
     Public Sub FiltrarTipoOper()
 
