@@ -1,4 +1,5 @@
-' Issue 8: the tax files (607 TXT, IVA TXT), the Excel export, the DGII downloads (Form55) and the payroll link (Form27).
+' Issue 8: the tax files (606/607 TXT, IVA TXT, ISLR XML), the Excel export, the DGII downloads (Form55) and the payroll
+' link (Form27 and Form26), from data laid out in the host's and the payroll program's tables.
 Imports System.Reflection
 Imports System.Security.Cryptography
 
@@ -11,9 +12,10 @@ Public Class ImpuestosTests
         ' User IMPU1 has level 73 (SData2 char 193 & SData1 char 77), which may answer question 1 of the tax modules.
         FullEdition.My.Settings.CodUsua = "IMPU1"
         Ambiente.Sql("INSERT INTO SSUSRS(CodUsua, Descrip, SData1, SData2, SData3) VALUES ('IMPU1', 'Impuestos', @p0, @p1, @p0)", (New String(" "c, 76) & "3").PadRight(250), (New String(" "c, 192) & "7").PadRight(250))
-        For Each M In {20, 22, 23, 24}
+        For Each M In {20, 21, 22, 23, 24}
             Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES (73, @p0, 1, 1, 0)", M)
         Next
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES (73, 21, 2, 1, 0)") ' Form25's payroll link
         If Ambiente.Tabla("SELECT * FROM SACONF").Rows.Count = 0 Then Ambiente.Sql("INSERT INTO SACONF(Descrip, RIF) VALUES ('EMPRESA PRUEBA', 'J-31234567-8')")
     End Sub
 
@@ -56,13 +58,15 @@ Public Class ImpuestosTests
     Public Sub Retenciones_IVA_escribe_el_TXT_y_exporta_a_Excel()
         Ambiente.Sql("INSERT INTO SAPROV(CodProv, Descrip, ID3, Email) VALUES ('IMPPRV1', 'PROVEEDOR IVA', 'J-40000881-2', '')")
         Ambiente.Sql("INSERT INTO SAACXP(NroUnico, TipoCxP, CodProv, NumeroD, NroCtrol, BaseImpo, MtoTax, TExento, FechaE) VALUES (881001, 10, 'IMPPRV1', 'F-881', '00-881', 100, 16, 5, @p0)", New DateTime(2031, 3, 2))
-        Ambiente.Sql("INSERT INTO SAACXP(NroUnico, NroRegi, TipoCxP, CodProv, NumeroD, Monto, FechaE) VALUES (881002, 881001, 81, 'IMPPRV1', '20310300000881', 12, @p0)", New DateTime(2031, 3, 5))
+        Ambiente.Sql("INSERT INTO SATAXCXP(NroPpal, MtoTax) VALUES (881001, 16)")
+        ' The withholding and its line on the invoice, as the host keeps them.
+        Ambiente.Sql("INSERT INTO SAACXP(NroUnico, TipoCxP, CodProv, NumeroD, Monto, FechaE) VALUES (881002, 81, 'IMPPRV1', '20310300000881', 12, @p0)", New DateTime(2031, 3, 5, 10, 30, 0))
+        Ambiente.Sql("INSERT INTO SAPAGCXP(NroPpal, NroRegi, TipoCxP, Monto) VALUES (881002, 881001, 81, 12)")
         Dim F = FullEdition.My.MyProject.Forms.Form34
         Dim Ruta = Path.Combine(Carpeta, "iva.txt"), Libro = Path.Combine(Carpeta, "iva.xlsx")
         Try
             Ambiente.Dialogos(Sub() F.Show())
-            ' A range of whole years: the stand-in compares the program's 'yyyyMMdd HH:mm' text with its own date text.
-            F.DateTimePicker1.Value = New Date(2000, 1, 1) : F.DateTimePicker2.Value = New Date(2099, 12, 31)
+            F.DateTimePicker1.Value = New Date(2031, 3, 1) : F.DateTimePicker2.Value = New Date(2031, 3, 5)
             Ambiente.Dialogos(Sub() F.Button2.PerformClick())
             Assert.Equal("Fecha Ret", F.TransRet.Columns(0).HeaderText) ' the layout stays after Filtrar
             Assert.False(F.TransRet.Columns(20).Visible)
@@ -79,6 +83,113 @@ Public Class ImpuestosTests
         Finally
             F.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Formato_606_escribe_el_TXT_desde_las_compras()
+        ' A Dominican company's purchase in the host's tables: services and goods, ITBIS, paid in cash, and an ITBIS
+        ' withholding on its payable.
+        Ambiente.Sql("INSERT INTO SAPROV(CodProv, Descrip, ID3, Email) VALUES ('IMPPRV6', 'PROVEEDOR 606', '131606061', '')")
+        Ambiente.Sql("INSERT INTO SACOMP(NroUnico, CodSucu, TipoCom, NumeroD, CodProv, Descrip, FechaE, TipoTraE, Monto, Descto1, Descto2, MtoTax, TotalSrv, TotalPrd, Fletes, CancelE, CancelC, CancelT, CancelA, CancelG, CancelI, Contado, Credito)
+                      VALUES (606001, '00000', 'H', 'B0100000606', 'IMPPRV6', 'PROVEEDOR 606', @p0, 2, 1500, 0, 0, 270, 500, 1000, 0, 1770, 0, 0, 0, 0, 0, 1770, 0)", New DateTime(2031, 7, 9))
+        Ambiente.Sql("INSERT INTO SAITEMCOM(CodSucu, TipoCom, NumeroD, CodProv, CodItem, EsServ, NroLineaC, TotalItem) VALUES ('00000', 'H', 'B0100000606', 'IMPPRV6', 'S606', 1, 0, 500), ('00000', 'H', 'B0100000606', 'IMPPRV6', 'P606', 0, 0, 1000)")
+        Ambiente.Sql("INSERT INTO SATAXCOM(CodSucu, TipoCom, NumeroD, CodProv, CodTaxs, Monto, MtoTax) VALUES ('00000', 'H', 'B0100000606', 'IMPPRV6', 'ITBIS', 270, 18)")
+        Ambiente.Sql("INSERT INTO SAACXP(NroUnico, TipoCxP, CodProv, NumeroD, Monto, FechaE) VALUES (606101, 10, 'IMPPRV6', 'B0100000606', 1770, @p0)", New DateTime(2031, 7, 9))
+        Ambiente.Sql("INSERT INTO SAPAGCXP(NroPpal, NroRegi, TipoCxP, EsReten, CodRete, Monto, FechaE) VALUES (606102, 606101, 81, 1, '', 81, @p0)", New DateTime(2031, 7, 20))
+        ' As a Dominican company: its RNC in the host's company row.
+        Dim RifAnt = Ambiente.Tabla("SELECT RIF FROM SACONF").Rows(0)(0)
+        Ambiente.Sql("UPDATE SACONF SET RIF='1-31-00000-1'")
+        FullEdition.Conex.PaisAct = "República Dominicana"
+        FullEdition.My.Settings.MesCurso = "203107"
+        FullEdition.ImpuestosRD.Formato = "606"
+        Dim F = FullEdition.My.MyProject.Forms.Form30
+        Dim Ruta = Path.Combine(Carpeta, "f606.txt")
+        Try
+            Ambiente.Dialogos(Sub() F.Show())
+            Dim Msgs = Ambiente.Dialogos(Sub() F.Button1.PerformClick(), Sub(d) Guardar(F.SaveFileDialog1, Ruta))
+            Assert.Contains("Formato  606  Creado con exito", Msgs)
+            Dim Lineas = File.ReadAllLines(Ruta)
+            Assert.Equal("606|131000001|203107|" & (Lineas.Length - 1), Lineas(0))
+            ' Services, goods, total, ITBIS, withheld ITBIS (paid on the 20th), ITBIS to credit, cash.
+            Assert.Contains("131606061|1|02|B0100000606||20310709|20310720|500|1000|1500|270|81|0|0|270|||0||0|0|0|01", Lineas)
+        Finally
+            F.Close()
+            FullEdition.Conex.PaisAct = "Venezuela"
+            Ambiente.Sql("UPDATE SACONF SET RIF=@p0", RifAnt)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ISLR_escribe_el_XML_de_las_retenciones_del_mes()
+        ' An invoice and its income-tax withholding (concept ISR01, 30 on a base of 1000) in the host's payables.
+        Ambiente.Sql("INSERT INTO SAPROV(CodProv, Descrip, ID3, Email) VALUES ('IMPPRV2', 'PROVEEDOR ISLR', 'J-50000991-3', '')")
+        Ambiente.Sql("INSERT INTO SAACXP(NroUnico, TipoCxP, CodProv, NumeroD, NroCtrol, Monto, FechaE) VALUES (991001, 10, 'IMPPRV2', 'F-991', '00-991', 1160, @p0)", New DateTime(2031, 8, 3))
+        Ambiente.Sql("INSERT INTO SAACXP(NroUnico, TipoCxP, EsReten, CodProv, NumeroD, Monto, FechaE) VALUES (991002, 21, 1, 'IMPPRV2', 'R-991', 30, @p0)", New DateTime(2031, 8, 10))
+        Ambiente.Sql("INSERT INTO SAPAGCXP(NroPpal, NroRegi, TipoCxP, EsReten, CodRete, CodOper, BaseReten, Monto, Sustraendo) VALUES (991002, 991001, 21, 1, 'ISR01', '', 1000, 30, 0)")
+        Dim F = FullEdition.My.MyProject.Forms.Form25
+        Dim Ruta = Path.Combine(Carpeta, "islr.xml")
+        Try
+            Ambiente.Dialogos(Sub() F.Show())
+            F.DateTimePicker1.Value = New Date(2031, 8, 1)
+            Ambiente.Dialogos(Sub() F.Button3.PerformClick())
+            Dim Msgs = Ambiente.Dialogos(Sub() F.Button1.PerformClick(), Sub(d) Guardar(F.SaveFileDialog1, Ruta))
+            Assert.Contains(Msgs, Function(m) m.StartsWith("Archivo Generado correctamente"))
+            Dim Doc = Xml.Linq.XDocument.Load(Ruta)
+            Assert.Equal("RelacionRetencionesISLR", Doc.Root.Name.LocalName)
+            Assert.Equal(Replace(F.Label1.Text, "-", ""), Doc.Root.Attribute("RifAgente").Value)
+            Assert.Equal("203108", Doc.Root.Attribute("Periodo").Value)
+            Dim Detalle = Doc.Root.Elements("DetalleRetencion").Single(Function(e) e.Element("NumeroFactura").Value = "F-991")
+            Assert.Equal({"RifRetenido", "NumeroFactura", "NumeroControl", "FechaOperacion", "CodigoConcepto", "MontoOperacion", "PorcentajeRetencion"}, Detalle.Elements().Select(Function(e) e.Name.LocalName))
+            Assert.Equal({"J500009913", "F-991", "00-991", "10/08/2031", "ISR01"}, Detalle.Elements().Take(5).Select(Function(e) e.Value))
+            Assert.Equal(1000D, Decimal.Parse(Detalle.Element("MontoOperacion").Value, Globalization.CultureInfo.InvariantCulture))
+            Assert.Equal(3D, Decimal.Parse(Detalle.Element("PorcentajeRetencion").Value, Globalization.CultureInfo.InvariantCulture))
+        Finally
+            F.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Conexion_a_nomina_vincula_el_servidor_y_crea_la_vista_de_nomina()
+        ' The payroll program's tables: one payroll type, a withholding concept, the department level, and the concept
+        ' paid in September 2031 to two employees, only one of them in department D01.
+        Ambiente.Sql("INSERT INTO swnomtip(CODTIP, DESCRIP) VALUES ('1', 'NOMINA QUINCENAL'), ('999999', 'UTILIDADES')")
+        Ambiente.Sql("INSERT INTO swnomcon(CODCON, DESCRIP, IMPDET) VALUES ('ISLR1', 'RETENCION ISLR', 'S')")
+        Ambiente.Sql("INSERT INTO SWNOMPAR(NOMNIV5, SUCURSAL, DIRECCION, VICEPRE, GERENCIAS, DEPARTAMENTOS) VALUES ('Departamentos', 0, 0, 0, 0, 1)")
+        Ambiente.Sql("INSERT INTO SWNOMDEP(CODORG, DESCRIP) VALUES ('D01', 'ADMINISTRACION'), ('D02', 'VENTAS')")
+        Ambiente.Sql("INSERT INTO SWNOMPER(Ficha, APENOM, Doc_Fiscal, EMAIL, CODDEP) VALUES ('E1', 'ANA PEREZ', 'V-12345678', 'ana@correo.com', 'D01'), ('E2', 'LUIS DIAZ', 'V-87654321', '', 'D02')")
+        Ambiente.Sql("INSERT INTO SWNOMPTA(Ficha, CODCON, COD_TAC, ANIOA, MESA, DFECHA, MontoBase, REFER) VALUES ('E1', 'ISLR1', 'CON', 2031, 9, @p0, 2500, 2), ('E2', 'ISLR1', 'CON', 2031, 9, @p0, 3000, 1)", New DateTime(2031, 9, 30))
+        Dim Instancia = "127.0.0.1," & Ambiente.PuertoSQL
+        Dim F = FullEdition.My.MyProject.Forms.Form25
+        Try
+            Ambiente.Dialogos(Sub() F.Show())
+            ' Form25's menu: without a payroll connection it opens Form27, then Form26 on the linked server.
+            Ambiente.Dialogos(Sub() F.ConexiónANominaToolStripMenuItem.PerformClick(),
+                Sub(d)
+                    If TypeOf d Is FullEdition.Form27 Then
+                        Dim C = CType(d, FullEdition.Form27)
+                        C.TextBox1.Text = Instancia : C.TextBox2.Text = "NOMINA" : C.TextBox3.Text = "sa" : C.TextBox4.Text = "sa" : C.TextBox5.Text = "NOMINA PRUEBA"
+                        C.Button1.PerformClick()
+                    ElseIf TypeOf d Is FullEdition.Form26 Then
+                        Dim V = CType(d, FullEdition.Form26)
+                        V.TextBox1.Text = "ISLR1"
+                        V.ComboBox2.SelectedValue = "SWNOMDEP"
+                        V.FiltrarNiveles()
+                        V.DetNivel.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("CODORG").Value) = "D01").Cells("Sel").Value = True
+                        V.Nom.Rows(0).Cells("Sel").Value = True
+                        V.Button1.PerformClick()
+                    End If
+                End Sub)
+        Finally
+            F.Close()
+        End Try
+        Assert.Equal(1, Ambiente.Tabla("SELECT * FROM sys.servers WHERE name=@p0", Instancia).Rows.Count)
+        Dim Conf = Ambiente.Tabla("SELECT DesIstan, DesBD, NivelAso, CodNivAso, CodCon, TipoNom FROM FullConexNom WHERE CadConexAdm=@p0", Ambiente.CadenaPrueba).Rows.Cast(Of DataRow).Single()
+        Assert.Equal({Instancia, "NOMINA", "SWNOMDEP", "D01", "ISLR1", "SWNOMMSSQL000001"}, Conf.ItemArray)
+        ' The payroll view: only the employee of the chosen department, as a withholding of September 2031.
+        Dim Fila = Ambiente.Tabla("SELECT * FROM VW_NOM_ISLR_XML_DMX_FE").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"203109", "V12345678", "NA", "30/09/2031", "001", "E1", "ANA PEREZ"}, {"Periodo", "RifRetenido", "NumeroFactura", "FechaOperacion", "CodigoConcepto", "CodProv", "Descrip"}.Select(Function(c) CStr(Fila(c))))
+        Assert.Equal({2500D, 2D}, {CDec(Fila("MontoOperacion")), CDec(Fila("PorcentajeRetencion"))})
+        Assert.Equal(1, Ambiente.Tabla("SELECT * FROM VW_ADM_NOM_ISLR_XML_DMX_FE WHERE Periodo='203109' AND CodProv='E1'").Rows.Count)
     End Sub
 
     <Fact>
@@ -146,26 +257,6 @@ Public Class ImpuestosTests
         Finally
             F.Close()
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub Conexion_a_nomina_guarda_la_instancia()
-        Dim Instancia = "127.0.0.1," & Ambiente.PuertoSQL
-        Dim F = FullEdition.My.MyProject.Forms.Form27
-        Ambiente.Dialogos(Sub() F.ShowDialog(),
-            Sub(d)
-                F.TextBox1.Text = Instancia : F.TextBox2.Text = "NOMINA" : F.TextBox3.Text = "sa" : F.TextBox4.Text = "sa" : F.TextBox5.Text = "NOMINA PRUEBA"
-                F.BeginInvoke(New Action(Sub() F.Button1.PerformClick()))
-            End Sub)
-        F.Dispose()
-        Assert.True(FullEdition.ImpuestosVZLA_ISLR.ConexNom)
-        Assert.Equal(Instancia, FullEdition.ImpuestosVZLA_ISLR.Instancia)
-        Assert.Equal(Instancia, FullEdition.My.Settings.InstAct)
-        ' Closed without connecting: Form25 must not go on to Form26.
-        F = FullEdition.My.MyProject.Forms.Form27
-        Ambiente.Dialogos(Sub() F.ShowDialog(), Sub(d) F.BeginInvoke(New Action(Sub() F.Button3.PerformClick())))
-        F.Dispose()
-        Assert.False(FullEdition.ImpuestosVZLA_ISLR.ConexNom)
     End Sub
 
     <Fact>
