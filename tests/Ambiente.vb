@@ -46,23 +46,6 @@ Public Module Ambiente
         End Using
     End Function
 
-    ''' <summary>The batch the SQL stand-in on SQL_PORT logged (its standard output) holding Texto.</summary>
-    Public Function Lote(Texto As String) As String
-        For Each D In Directory.GetDirectories("/proc")
-            Dim Cmd As String = ""
-            Try
-                Cmd = File.ReadAllText(D & "/cmdline").Replace(ChrW(0), " ").TrimEnd()
-            Catch
-            End Try
-            If Cmd.Contains("SqlServer.exe") AndAlso Cmd.EndsWith(" " & Ambiente.PuertoSQL) AndAlso New FileInfo(D & "/fd/1").Length > 0 Then
-                Using R As New StreamReader(New FileStream(D & "/fd/1", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-                    Return Split(R.ReadToEnd(), "--- conn").LastOrDefault(Function(B) B.Contains(Texto))
-                End Using
-            End If
-        Next
-        Return Nothing
-    End Function
-
     ''' <summary>Reads a table from the stand-in.</summary>
     Public Function Tabla(Texto As String, ParamArray Valores() As Object) As DataTable
         Using Cnn As New SqlConnection(CadenaPrueba)
