@@ -192,17 +192,17 @@ Class Interpreter
                 Dim s = CType(st, DeclareCursorStatement)
                 Cursors(s.Name.Value) = New Cursor With {.Query = s.CursorDefinition.Select}
             Case TypeOf st Is OpenCursorStatement
-                Dim c As Cursor = CursorOf(CType(st, OpenCursorStatement).Cursor, st)
+                Dim c As Cursor = CursorOf(CType(st, OpenCursorStatement).Cursor)
                 c.Rows = Q(Emit(c.Query, fr), fr).Rows : c.Pos = 0
             Case TypeOf st Is FetchCursorStatement
-                Dim s = CType(st, FetchCursorStatement), c As Cursor = CursorOf(s.Cursor, st)
+                Dim s = CType(st, FetchCursorStatement), c As Cursor = CursorOf(s.Cursor)
                 If c.Rows Is Nothing Then Throw New SqlError(16917, "Cursor is not open.")
                 FetchStatus = If(c.Pos < c.Rows.Count, 0, -1)
                 If FetchStatus = 0 Then
                     For i As Integer = 0 To s.IntoVariables.Count - 1 : Assign(s.IntoVariables(i).Name, c.Rows(c.Pos)(i), fr) : Next
                     c.Pos += 1
                 End If
-            Case TypeOf st Is CloseCursorStatement : CursorOf(CType(st, CloseCursorStatement).Cursor, st).Rows = Nothing
+            Case TypeOf st Is CloseCursorStatement : CursorOf(CType(st, CloseCursorStatement).Cursor).Rows = Nothing
             Case TypeOf st Is DeallocateCursorStatement : Cursors.Remove(CType(st, DeallocateCursorStatement).Cursor.Name.Value)
             Case TypeOf st Is ExecuteStatement : ExecSt(CType(st, ExecuteStatement).ExecuteSpecification, fr, fr.Results)
             Case TypeOf st Is CreateTableStatement
@@ -280,7 +280,7 @@ Class Interpreter
         Return String.Concat(Enumerable.Range(f.FirstTokenIndex, f.LastTokenIndex - f.FirstTokenIndex + 1).Select(Function(i) f.ScriptTokenStream(i).Text))
     End Function
 
-    Function CursorOf(c As CursorId, st As TSqlStatement) As Cursor
+    Function CursorOf(c As CursorId) As Cursor
         Dim r As Cursor = Nothing
         If Not Cursors.TryGetValue(c.Name.Value, r) Then Throw New SqlError(16916, "A cursor with the name '" & c.Name.Value & "' does not exist.")
         Return r
