@@ -19,12 +19,16 @@ Public Class ImpuestosTests
         If Ambiente.Tabla("SELECT * FROM SACONF").Rows.Count = 0 Then Ambiente.Sql("INSERT INTO SACONF(Descrip, RIF) VALUES ('EMPRESA PRUEBA', 'J-31234567-8')")
     End Sub
 
-    ' Types Ruta into the program's SaveFileDialog (Mono's dialog form) and presses its Save button.
+    ' Types Ruta into the program's SaveFileDialog (Mono's dialog form) and presses its Save button in the same step, so
+    ' the dialog's own filling of the name box can't come in between.
     Shared Sub Guardar(Dlg As FileDialog, Ruta As String)
         Dim B = BindingFlags.NonPublic Or BindingFlags.Instance
-        CType(GetType(FileDialog).GetField("fileNameComboBox", B).GetValue(Dlg), ComboBox).Text = Ruta
+        Dim Nombre = CType(GetType(FileDialog).GetField("fileNameComboBox", B).GetValue(Dlg), ComboBox)
         Dim Boton = CType(GetType(FileDialog).GetField("openSaveButton", B).GetValue(Dlg), Button)
-        Boton.BeginInvoke(New Action(Sub() Boton.PerformClick()))
+        Boton.BeginInvoke(New Action(Sub()
+                                         Nombre.Text = Ruta
+                                         Boton.PerformClick()
+                                     End Sub))
     End Sub
 
     <Fact>
