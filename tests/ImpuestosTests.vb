@@ -19,16 +19,12 @@ Public Class ImpuestosTests
         If Ambiente.Tabla("SELECT * FROM SACONF").Rows.Count = 0 Then Ambiente.Sql("INSERT INTO SACONF(Descrip, RIF) VALUES ('EMPRESA PRUEBA', 'J-31234567-8')")
     End Sub
 
-    ' Types Ruta into the program's SaveFileDialog (Mono's dialog form) and presses its Save button in the same step, so
-    ' the dialog's own filling of the name box can't come in between.
+    ' Types Ruta into the program's SaveFileDialog (Mono's dialog form) and presses its Save button.
     Shared Sub Guardar(Dlg As FileDialog, Ruta As String)
         Dim B = BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim Nombre = CType(GetType(FileDialog).GetField("fileNameComboBox", B).GetValue(Dlg), ComboBox)
+        CType(GetType(FileDialog).GetField("fileNameComboBox", B).GetValue(Dlg), ComboBox).Text = Ruta
         Dim Boton = CType(GetType(FileDialog).GetField("openSaveButton", B).GetValue(Dlg), Button)
-        Boton.BeginInvoke(New Action(Sub()
-                                         Nombre.Text = Ruta
-                                         Boton.PerformClick()
-                                     End Sub))
+        Boton.BeginInvoke(New Action(Sub() Boton.PerformClick()))
     End Sub
 
     <Fact>
