@@ -147,6 +147,8 @@ Public Class ComprasTests
             Assert.Equal(#12/9/2026#, CDate(Ambiente.Tabla("SELECT FechaE FROM SAPAGCXP WHERE NroPpal=60802").Rows(0)(0)).Date)
         Finally
             FullEdition.My.MyProject.Forms.Form7 = Nothing
+            ' Form34 opens on today's month, where a withholding without its invoice's amounts stops its Load.
+            Ambiente.Sql("DELETE FROM SAACXP WHERE CodProv='C6P8'")
         End Try
     End Sub
 
@@ -277,6 +279,7 @@ Public Class ComprasTests
             Assert.DoesNotContain("7704", Libres)
         Finally
             FullEdition.My.MyProject.Forms.Form7 = Nothing
+            Ambiente.Sql("DELETE FROM SAACXP WHERE CodProv='C6P6'") ' as above
         End Try
     End Sub
 End Class
