@@ -274,7 +274,7 @@ Public Class ImpuestosTests
             Assert.Equal("RNC/Cédula o Pasaporte", F.TransRet.Columns(0).HeaderText)
             Assert.False(F.TransRet.Columns(23).Visible)
             ' A double-click on an RNC that the check marked wrong (red), by a user without the customers
-            ' module (the way through Form40 needs the installation's VW_ADM_SACLIE_SOLDANEX_FE).
+            ' module.
             CType(F.TransRet.DataSource, DataTable).Rows(0)("EsValidoRNC") = 0
             F.ActStyleDataG()
             Dim Columna = F.TransRet.Columns("RNC").Index

@@ -184,7 +184,7 @@ Public Class InicioTests
         Dim F1 = FullEdition.My.MyProject.Forms.Form1
         Ambiente.Dialogos(Sub() F1.Show())
         F1.TextBox1.Text = "INI6" : F1.TextBox2.Text = "CLAVE6"
-        ' The stand-in answers the installation's procedural batches with errors; their boxes are closed.
+        ' Any box the update shows is closed; it must still reach its end.
         Ambiente.Dialogos(Sub() F1.Acceder())
         Assert.Equal("Conexión Exitosa al 100 %", F1.Label5.Text)
         Assert.True(File.Exists(Reportes.RutReportRTM_FE & "Factura.rtm"))
