@@ -115,6 +115,14 @@ Public Class AdminTests
         Assert.Equal(Usuario, Tasa("CodUsua"))
         Assert.Equal({412.5, 7.0}, Ambiente.Tabla("SELECT Precio1, Precio2 FROM SAPROD WHERE CodProd='ADM45P'").Rows(0).ItemArray.Select(Function(v) CDbl(v)).ToArray())
         Assert.Equal(41.25, CDbl(Ambiente.Tabla("SELECT Monto FROM SATARJ WHERE CodTarj='ADM45'").Rows(0)(0)))
+        ' An empty factor goes as no value (Replace of "" is Nothing): SQL Server refuses the save and the factor stays.
+        Textos = Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form45.ShowDialog(),
+            Sub(f)
+                CType(f, FullEdition.Form45).TextBox1.Text = "" : CType(f, FullEdition.Form45).TextBox3.Text = ""
+                Pulsar(f, CType(f, FullEdition.Form45).Button1)
+            End Sub)
+        Assert.Contains(Textos, Function(T) T.StartsWith("The parameterized query expects the parameter '@pFactor', which was not supplied."))
+        Assert.Equal({41.25, 41.25}, Ambiente.Tabla("SELECT Factor, FactorM FROM SACONF").Rows(0).ItemArray.Select(Function(v) CDbl(v)).ToArray())
     End Sub
 
     <Fact>
@@ -212,15 +220,32 @@ Public Class AdminTests
         FullEdition.My.Settings.MesCurso = Antes
     End Sub
 
+    ' Form19 on the installed modules (FullMod): the levels with their users, the module tree, and "Permite Acceso"
+    ' (the module's menu) gives the chosen level the module and its submodules.
     <Fact>
-    Public Sub Form19_abre_con_los_niveles_y_sus_usuarios()
+    Public Sub Form19_abre_con_los_niveles_sus_usuarios_y_los_modulos_que_da_al_nivel()
         Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 47, 'Administracion' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=47)")
+        ' Level 19 is new to the modules: the Load gives it every module, not allowed.
+        Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 19, 'Modulos' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=19)")
+        Ambiente.Sql("DELETE FROM FullPerMod WHERE CodNivel=19")
         FullEdition.My.Settings.ConxSQL = Ambiente.CadenaPrueba
         Dim F = FullEdition.My.MyProject.Forms.Form19
-        Ambiente.Dialogos(Sub() F.Show())
-        Dim Nivel = F.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "47 Administracion")
-        Assert.Contains(Nivel.Nodes.Cast(Of TreeNode), Function(N) N.Text = Usuario & " - Admin prueba")
-        FullEdition.My.MyProject.Forms.Form19 = Nothing
+        Try
+            Ambiente.Dialogos(Sub() F.Show())
+            Dim Nivel = F.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "47 Administracion")
+            Assert.Contains(Nivel.Nodes.Cast(Of TreeNode), Function(N) N.Text = Usuario & " - Admin prueba")
+            F.TreeView1.SelectedNode = F.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "19 Modulos")
+            Dim Compras = F.TreeView2.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "Compras")
+            Assert.NotEmpty(Compras.Nodes)
+            F.TreeView2.SelectedNode = Compras
+            GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.TreeView2, {New TreeNodeMouseClickEventArgs(Compras, MouseButtons.Right, 1, 0, 0)})
+            F.TreeView2.ContextMenuStrip.Items(0).PerformClick()
+            Dim Dados = Ambiente.Tabla("SELECT M.Descrip FROM FullPerMod P JOIN FullMod M ON M.CodMod=P.CodMod WHERE P.CodNivel=19 AND P.Resp=1").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToList()
+            Assert.Contains("Compras", Dados)
+            Assert.Equal(Compras.Nodes.Count + 1, Dados.Count)
+        Finally
+            FullEdition.My.MyProject.Forms.Form19 = Nothing
+        End Try
     End Sub
 
     <Fact>

@@ -92,8 +92,9 @@ Class Engine
         Return r
     End Function
 
-    ' Runs one statement on SQLite and collects its result set with SQL Server column kinds.
-    Function Sqlite(st As String, prms As Dictionary(Of String, Object)) As Result
+    ' Runs one statement on SQLite and collects its result set with SQL Server column kinds (a column's type given in
+    ' types decides its kind, else the declared type SQLite knows, else its values).
+    Function Sqlite(st As String, prms As Dictionary(Of String, Object), Optional types As String() = Nothing) As Result
         Dim r As New Result()
         TFunction.Pending = Nothing
         Using c As New SqliteCommand(st, Con)
@@ -119,7 +120,7 @@ Class Engine
                         Next
                         r.Rows.Add(row)
                     End While
-                    For i As Integer = 0 To n - 1 : SetKind(r, i, rd.GetDataTypeName(i)) : Next
+                    For i As Integer = 0 To n - 1 : SetKind(r, i, If(types?.ElementAtOrDefault(i), rd.GetDataTypeName(i))) : Next
                     r.Cmd = &HC1 : r.Count = r.Rows.Count
                 Else
                     r.Count = Math.Max(0, rd.RecordsAffected)

@@ -38,7 +38,11 @@ Module Fn
         Select Case type
             Case "INT", "INTEGER", "BIGINT", "SMALLINT", "TINYINT" : Return CLng(Math.Truncate(Num(v)))
             Case "BIT" : Return If(Num(v) <> 0, 1L, 0L)
-            Case "DECIMAL", "NUMERIC", "MONEY", "SMALLMONEY" : Return Math.Round(Num(v), If(scale >= 0, scale, If(type.EndsWith("MONEY"), 4, 0)), MidpointRounding.AwayFromZero)
+            Case "DECIMAL", "NUMERIC", "MONEY", "SMALLMONEY"
+                ' Text that is no number (even '') does not become DECIMAL/NUMERIC; MONEY takes '' as 0.
+                Dim d As Double
+                If TypeOf v Is String AndAlso Not type.EndsWith("MONEY") AndAlso Not Double.TryParse(CStr(v).Trim(), NumberStyles.Float, Ic, d) Then Throw New SqlError(8114, "Error converting data type varchar to numeric.")
+                Return Math.Round(Num(v), If(scale >= 0, scale, If(type.EndsWith("MONEY"), 4, 0)), MidpointRounding.AwayFromZero)
             Case "FLOAT", "REAL" : Return Num(v)
             Case "DATE" : Return Txt(Dt(v).Value.Date)
             Case "DATETIME", "SMALLDATETIME", "DATETIME2" : Return Txt(Dt(v).Value)

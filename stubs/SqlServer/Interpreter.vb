@@ -59,7 +59,7 @@ Class Interpreter
     Private ReadOnly Specials As New Runtime.CompilerServices.ConditionalWeakTable(Of IList(Of TSqlParserToken), Dictionary(Of Integer, List(Of TSqlFragment)))
     Private ReadOnly Cursors As New Dictionary(Of String, Cursor)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly Active As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
-    Private ReadOnly DateCols As New Dictionary(Of String, HashSet(Of String))(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly ColTypes As New Dictionary(Of String, Dictionary(Of String, Var))(StringComparer.OrdinalIgnoreCase)
     Private Modules As List(Of Object()), TranCount As Integer, LastError As Integer, FetchStatus As Integer = -1, RowCount As Long, Seq As Integer
 
     Sub New(e As Engine)
@@ -187,7 +187,7 @@ Class Interpreter
                 If TranCount = 0 Then Q("COMMIT", fr)
             Case TypeOf st Is RollbackTransactionStatement
                 If TranCount = 0 Then Throw New SqlError(3903, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
-                TranCount = 0 : Q("ROLLBACK", fr) : Modules = Nothing : DateCols.Clear()
+                TranCount = 0 : Q("ROLLBACK", fr) : Modules = Nothing : ColTypes.Clear()
             Case TypeOf st Is DeclareCursorStatement
                 Dim s = CType(st, DeclareCursorStatement)
                 Cursors(s.Name.Value) = New Cursor With {.Query = s.CursorDefinition.Select}
@@ -218,7 +218,7 @@ Class Interpreter
                         Q("ALTER TABLE " & t & " ADD COLUMN " & ColumnSql(c, True, fr, Literal(Eval(c.DefaultConstraint.Expression, fr))), fr)
                     End Try
                 Next
-                DateCols.Clear()
+                ColTypes.Clear()
             Case TypeOf st Is AlterTableAlterColumnStatement
                 ' SQLite keeps any length in a column, so a new length or nullability changes nothing; the column must exist.
                 Dim s = CType(st, AlterTableAlterColumnStatement)
@@ -231,7 +231,7 @@ Class Interpreter
                     Q("DROP " & If(TypeOf st Is DropViewStatement, "VIEW ", "TABLE ") & If(s.IsIfExists, "IF EXISTS ", "") & ObjName(o, fr), fr)
                     Q("DELETE FROM sysmodules WHERE type = 'TR' AND tbl = " & Literal(o.BaseIdentifier.Value), fr) : Modules = Nothing
                 Next
-                DateCols.Clear()
+                ColTypes.Clear()
             Case TypeOf st Is TruncateTableStatement
                 Dim t As String = ObjName(CType(st, TruncateTableStatement).TableName, fr)
                 Q("DELETE FROM " & t, fr) : Q("DELETE FROM sqlite_sequence WHERE name = " & Literal(t.Trim("["c, "]"c)), fr)
@@ -348,8 +348,8 @@ Class Interpreter
     End Function
 
     ' Runs SQLite text with the frame's variables bound as parameters.
-    Function Q(sql As String, fr As Frame) As Result
-        Return Eng.Sqlite(Engine.Rewrite(sql), fr.Vars.ToDictionary(Function(k) k.Key.TrimStart("@"c), Function(k) k.Value.Value, StringComparer.OrdinalIgnoreCase))
+    Function Q(sql As String, fr As Frame, Optional types As String() = Nothing) As Result
+        Return Eng.Sqlite(Engine.Rewrite(sql), fr.Vars.ToDictionary(Function(k) k.Key.TrimStart("@"c), Function(k) k.Value.Value, StringComparer.OrdinalIgnoreCase), types)
     End Function
 
     ' ---------------------------------------------------------------- T-SQL text to SQLite text
@@ -493,11 +493,47 @@ Class Interpreter
             Q("CREATE " & If(s.Into.BaseIdentifier.Value.StartsWith("#"), "TEMP ", "") & "TABLE " & ObjName(s.Into, fr) & " AS " & Emit(s, fr, Nothing, k, s.Into.LastTokenIndex), fr)
             RowCount = CLng(Q("SELECT COUNT(*) FROM " & ObjName(s.Into, fr), fr).Rows(0)(0))
         Else
-            Dim r As Result = Q(Emit(s, fr), fr)
+            Dim r As Result = Q(Emit(s, fr), fr, ResultTypes(s.QueryExpression, fr))
             RowCount = r.Rows.Count
             fr.Results.Add(r)
         End If
     End Sub
+
+    ' The SQL Server type of each selected expression that is not a plain column (SQLite gives those their declared
+    ' type): ISNULL(x, y) takes x's, a column inside it its declared type, CAST/CONVERT their target; Nothing leaves
+    ' the column's kind to its values.
+    Function ResultTypes(q As QueryExpression, fr As Frame) As String()
+        While TypeOf Unparen(q) Is BinaryQueryExpression : q = CType(Unparen(q), BinaryQueryExpression).FirstQueryExpression : End While
+        Dim qs = TryCast(Unparen(q), QuerySpecification)
+        If qs Is Nothing OrElse Not qs.SelectElements.All(Function(e) TypeOf e Is SelectScalarExpression) Then Return Nothing
+        Return qs.SelectElements.Select(Function(e) CType(e, SelectScalarExpression).Expression).Select(Function(e) If(TypeOf e Is ColumnReferenceExpression, Nothing, ExprType(e, qs, fr))).ToArray()
+    End Function
+
+    Function ExprType(e As ScalarExpression, qs As QuerySpecification, fr As Frame) As String
+        While TypeOf e Is ParenthesisExpression : e = CType(e, ParenthesisExpression).Expression : End While
+        If TypeOf e Is CastCall Then Return TypeInfo(CType(e, CastCall).DataType).Type
+        If TypeOf e Is ConvertCall Then Return TypeInfo(CType(e, ConvertCall).DataType).Type
+        Dim f = TryCast(e, FunctionCall), c = TryCast(e, ColumnReferenceExpression)
+        If f IsNot Nothing AndAlso f.FunctionName.Value.Equals("ISNULL", StringComparison.OrdinalIgnoreCase) AndAlso f.Parameters.Count = 2 Then Return ExprType(f.Parameters(0), qs, fr)
+        If c Is Nothing OrElse c.MultiPartIdentifier Is Nothing OrElse qs.FromClause Is Nothing Then Return Nothing
+        Dim ids = c.MultiPartIdentifier.Identifiers, qual As String = If(ids.Count > 1, ids(ids.Count - 2).Value, Nothing)
+        For Each t In NamedRefs(qs.FromClause.TableReferences)
+            If qual IsNot Nothing AndAlso Not If(t.Alias?.Value, t.SchemaObject.BaseIdentifier.Value).Equals(qual, StringComparison.OrdinalIgnoreCase) Then Continue For
+            Dim m = Columns(ObjName(t.SchemaObject, fr)).FirstOrDefault(Function(x) CStr(x(0)).Equals(ids.Last().Value, StringComparison.OrdinalIgnoreCase))
+            If m IsNot Nothing AndAlso CStr(m(1)) <> "" Then Return CStr(m(1))
+        Next
+        Return Nothing
+    End Function
+
+    Iterator Function NamedRefs(refs As IEnumerable(Of TableReference)) As IEnumerable(Of NamedTableReference)
+        For Each r In refs
+            If TypeOf r Is NamedTableReference Then Yield CType(r, NamedTableReference)
+            Dim j = TryCast(r, JoinTableReference)
+            If j IsNot Nothing Then
+                For Each n In NamedRefs({j.FirstTableReference, j.SecondTableReference}) : Yield n : Next
+            End If
+        Next
+    End Function
 
     Function TargetName(t As TableReference, fr As Frame) As String
         If TypeOf t Is VariableTableReference Then Return VarRef(CType(t, VariableTableReference).Variable.Name, fr)
@@ -509,14 +545,17 @@ Class Interpreter
         Return Eng.Sqlite("SELECT name, type, pk = 1 AND type = 'INTEGER' FROM pragma_table_info(@t)", New Dictionary(Of String, Object) From {{"t", table.Trim("["c, "]"c)}}).Rows
     End Function
 
-    ' Text given for a date column becomes a date, as SQL Server converts it on the way in.
+    ' A value given for a date or number column takes the column's type, as SQL Server converts it on the way in
+    ' ('' becomes 0 in an INT column and fails in a DECIMAL one).
     Function ToColumn(table As String, col As String, sql As String) As String
-        Dim d As HashSet(Of String) = Nothing
-        If Not DateCols.TryGetValue(table, d) Then
-            d = New HashSet(Of String)(Columns(table).Where(Function(c) Regex.IsMatch(CStr(c(1)), "DATE|TIME", RegexOptions.IgnoreCase)).Select(Function(c) CStr(c(0))), StringComparer.OrdinalIgnoreCase)
-            DateCols(table) = d
+        Dim d As Dictionary(Of String, Var) = Nothing
+        If Not ColTypes.TryGetValue(table, d) Then
+            d = Columns(table).Where(Function(c) Regex.IsMatch(CStr(c(1)), "DATE|TIME|INT|BIT|DEC|NUM|MONEY|FLOAT|REAL", RegexOptions.IgnoreCase)).ToDictionary(Function(c) CStr(c(0)), Function(c) TypeInfo(CStr(c(1))), StringComparer.OrdinalIgnoreCase)
+            ColTypes(table) = d
         End If
-        Return If(d.Contains(col), "T_CAST(" & sql & ", 'DATETIME', -1, -1, NULL)", sql)
+        Dim v As Var = Nothing
+        If Not d.TryGetValue(col, v) Then Return sql
+        Return "T_CAST(" & sql & ", '" & If(v.Type.StartsWith("DATE") OrElse v.Type.EndsWith("TIME"), "DATETIME", v.Type) & "', -1, " & v.Scale & ", NULL)"
     End Function
 
     Shared Function Unparen(q As QueryExpression) As QueryExpression
@@ -714,7 +753,7 @@ Class Interpreter
         Next
         If Not temp Then Absent(name)
         Q("CREATE " & If(temp, "TEMP ", "") & "TABLE " & name & " (" & String.Join(", ", parts) & ")", fr)
-        DateCols.Clear()
+        ColTypes.Clear()
     End Sub
 
     ' A column for SQLite: its T-SQL type kept as the declared type, an identity as the row id, text compared without

@@ -259,16 +259,20 @@ Class Session
             proc = r.Str(nl)
         End If
         r.U16()
-        Dim names As New List(Of String), vals As New List(Of Object)
+        Dim names As New List(Of String), vals As New List(Of Object), omitted As String = Nothing
         While r.Pos < msg.Length AndAlso msg(r.Pos) <> &HFF AndAlso msg(r.Pos) <> &H80
-            names.Add(r.Str(r.U8()).TrimStart("@"c)) : r.U8()
+            names.Add(r.Str(r.U8()).TrimStart("@"c))
+            ' A parameter sent with no value (fDefaultValue, a .NET parameter whose Value is Nothing).
+            If (r.U8() And 2) <> 0 AndAlso omitted Is Nothing Then omitted = names.Last()
             vals.Add(ReadValue(r))
         End While
         Dim prms As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
-        Dim text As String
+        Dim text As String, refused As Result = Nothing
         If proc.ToLowerInvariant() = "sp_executesql" Then
             text = CStr(vals(0))
             For i As Integer = 2 To names.Count - 1 : prms(names(i)) = vals(i) : Next
+            ' sp_executesql's parameters have no defaults: SQL Server refuses the call and runs nothing of the batch.
+            If omitted IsNot Nothing Then refused = New Result With {.ErrNum = 8178, .ErrMsg = "The parameterized query expects the parameter '@" & omitted & "', which was not supplied."}
         Else
             Dim args As New List(Of String)
             For i As Integer = 0 To names.Count - 1
@@ -276,16 +280,16 @@ Class Session
             Next
             text = "EXEC " & proc & " " & String.Join(",", args)
         End If
-        Execute(text, prms, w, True, "rpc " & proc)
+        Execute(text, prms, w, True, "rpc " & proc, refused)
     End Sub
 
-    Sub Execute(text As String, prms As Dictionary(Of String, Object), w As Tok, rpc As Boolean, what As String)
+    Sub Execute(text As String, prms As Dictionary(Of String, Object), w As Tok, rpc As Boolean, what As String, Optional refused As Result = Nothing)
         Dim sb As New StringBuilder("--- conn " & Id & " (" & Db & ") " & what & ":" & vbLf & text)
         For Each kv In prms
             sb.Append(vbLf & "    @" & kv.Key & " = " & If(kv.Value Is DBNull.Value, "NULL", If(TypeOf kv.Value Is Byte(), "0x(" & CType(kv.Value, Byte()).Length & " bytes)", "'" & Shorten(If(TypeOf kv.Value Is DateTime, CDate(kv.Value).ToString("yyyy-MM-dd HH:mm:ss"), Convert.ToString(kv.Value, CultureInfo.InvariantCulture))) & "'")) & " (" & kv.Value.GetType().Name & ")")
         Next
         Log(sb.ToString())
-        Dim results As List(Of Result) = Eng.Run(text, prms)
+        Dim results As List(Of Result) = If(refused Is Nothing, Eng.Run(text, prms), New List(Of Result) From {refused})
         Dim failed As Boolean = False
         For Each res As Result In results
             Dim st As Integer = 1 ' DONE_MORE
