@@ -153,6 +153,29 @@ Public Class ComprasTests
     End Sub
 
     <Fact>
+    Public Sub Eliminar_una_retencion_de_ISLR_devuelve_el_monto_a_la_compra()
+        ' A purchase of 100 with 5 withheld (CancelI), its payable at 95, and the withholding with its payment row.
+        Proveedor("C6P9")
+        Ambiente.Sql("INSERT INTO SAACXP(CodProv, TipoCxP, NumeroD, NroUnico, FechaE, Monto, Saldo, EsReten, FromTran) VALUES ('C6P9', 10, 'C6F901', 60901, '2026-12-08 10:00:00', 100, 95, 0, 0)")
+        Ambiente.Sql("INSERT INTO SAACXP(CodProv, TipoCxP, NumeroD, NumeroN, NroUnico, FechaE, Monto, Saldo, EsReten) VALUES ('C6P9', 21, 'C6R901', 'C6F901', 60902, '2026-12-08 11:00:00', 5, 0, 1)")
+        Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, CancelI, Credito) VALUES ('H', 'C6F901', 'C6P9', '2026-12-08 10:00:00', 5, 95)")
+        Ambiente.Sql("INSERT INTO SAPAGCXP(NroPpal, NroRegi, TipoCxP, NumeroD, EsReten, FechaE, Monto) VALUES (60902, 60901, 21, 'C6F901', 1, '2026-12-08 11:00:00', 5)")
+        Dim F = EstadoDeCuenta("C6P9")
+        Try
+            Elegir(F.EdoCuenta, "C6R901")
+            Dim Textos = Ambiente.Dialogos(Sub() F.Button3.PerformClick(), Si:=True)
+            Assert.Equal({"¿Eliminar los documentos seleccionados?", "Retención de ISLR Eliminada Satisfactoriamente"}, Textos)
+            Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAACXP WHERE NroUnico=60902").Rows.Count)
+            Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAPAGCXP WHERE NroPpal=60902").Rows.Count)
+            Assert.Equal({100.0, 0.0}, Ambiente.Tabla("SELECT Credito, CancelI FROM SACOMP WHERE NumeroD='C6F901'").Rows(0).ItemArray.Select(Function(V) CDbl(V)))
+            Assert.Equal(100.0, CDbl(Ambiente.Tabla("SELECT Saldo FROM SAACXP WHERE NroUnico=60901").Rows(0)(0)))
+        Finally
+            FullEdition.My.MyProject.Forms.Form7 = Nothing
+            Ambiente.Sql("DELETE FROM SAACXP WHERE CodProv='C6P9'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Modificar_un_adelanto_le_cambia_el_numero()
         Proveedor("C6P2")
         Cxp("C6P2", 50, "C6A201", 60201, "2026-12-03 09:30:00")
@@ -268,6 +291,7 @@ Public Class ComprasTests
             Ambiente.Sql("INSERT INTO SAACXP(CodProv, TipoCxP, NumeroD, NroUnico, FechaE, Monto, Saldo, EsReten) VALUES ('C6P6', 81, @p0, @p1, @p2, 10, 0, 1)",
                          Format(Today, "yyyyMM") & N.ToString("00000000"), 60000 + N, Today)
         Next
+        FullEdition.Conex.PaisAct = "Venezuela" ' as the sign-in sets it
         Dim F = FullEdition.My.MyProject.Forms.Form7
         Try
             F.Show()
@@ -277,7 +301,14 @@ Public Class ComprasTests
             Assert.Contains("7703", Libres)
             Assert.DoesNotContain("7702", Libres)
             Assert.DoesNotContain("7704", Libres)
+            ' Its view comes with the Venezuelan package only.
+            FullEdition.My.MyProject.Forms.Form7 = Nothing
+            FullEdition.Conex.PaisAct = "República Dominicana"
+            F = FullEdition.My.MyProject.Forms.Form7
+            F.Show()
+            Assert.False(F.Button11.Visible)
         Finally
+            FullEdition.Conex.PaisAct = "Venezuela"
             FullEdition.My.MyProject.Forms.Form7 = Nothing
             Ambiente.Sql("DELETE FROM SAACXP WHERE CodProv='C6P6'") ' as above
         End Try

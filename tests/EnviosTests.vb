@@ -77,6 +77,7 @@ Public Class EnviosTests
         FullEdition.Reportes.RepTipoDoc = "FAC"
         FullEdition.WhatsApp.Datos_Wha_P1 = "EMPRESA DE PRUEBA"
         FullEdition.WhatsApp.Env_Modul = "Ventas" : FullEdition.WhatsApp.Env_Tabl = "SAFACT"
+        FullEdition.WhatsApp.Param_C_P_Rif = "V-1" : FullEdition.WhatsApp.Param_C_P_Nom = "CLIENTE"
         Dim Puerto As Integer
         Dim P = Servicio("WhatsApp", Puerto, "token-bueno " & Path.Combine(Path.GetTempPath(), "wa-" & Clave & ".log"))
         FullEdition.My.MySettings.Default.UrlWhatsApp = "http://127.0.0.1:" & Puerto & "/v17.0/"
@@ -124,6 +125,45 @@ Public Class EnviosTests
             P.Kill()
         End Try
         Assert.Equal(0, Tabla("SELECT COUNT(*) FROM FullEnviWhatsApp WHERE NumeroD=@p0", "N" & Clave).Rows(0)(0))
+    End Sub
+
+    ' From the reprint of a customer's invoice (Form9, ReportesTip1): the template's values are the company's and the
+    ' customer's, and each send is recorded with the document's module, type, number and table.
+    <Fact>
+    Public Sub WhatsApp_desde_la_reimpresion_de_Form9_lleva_los_datos_del_cliente()
+        Dim P = WhatsAppConfigurado("token-bueno")
+        Sql("UPDATE FullConfWhatsApp SET ApiParam2=6 WHERE ApiID=1")
+        Sql("INSERT INTO SACLIE(CodClie, Descrip, ID3) VALUES (@p0, 'CLIENTE WHATSAPP', 'V-9')", "W" & Clave)
+        Sql("INSERT INTO SAACXC(CodClie, TipoCxc, NumeroD, Document, FechaE, Monto, MontoNeto, Saldo, FromTran) VALUES (@p0, 10, @p1, 'FACT', @p2, 25, 25, 25, 0)", "W" & Clave, "N" & Clave, Now)
+        FullEdition.My.Settings.EmpAct = "EMPRESA DE PRUEBA"
+        FullEdition.Reportes.RutReportEmail = Path.Combine(Path.GetTempPath(), "wa9-" & Clave) & Path.DirectorySeparatorChar
+        FullEdition.My.MyProject.Forms.Form9 = Nothing
+        Dim F = FullEdition.My.MyProject.Forms.Form9
+        Try
+            F.Show()
+            F.TextBox1.Text = "W" & Clave
+            F.Button2.PerformClick()
+            Dim Textos = Dialogos(Sub() F.Button7.PerformClick(),
+                Sub(D)
+                    If TypeOf D Is FullEdition.ReportesTip1 Then
+                        ' The report library is not here: the PDF that it writes is written once the document is made.
+                        AddHandler CType(D, FullEdition.ReportesTip1).BackgroundWorker2.DoWork, Sub() File.WriteAllText(FullEdition.Reportes.RutaPrimerDoc, "%PDF-1.4 " & Clave)
+                        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(CType(D, FullEdition.ReportesTip1).Btn_Whatsapp, {EventArgs.Empty})
+                    ElseIf TypeOf D Is FullEdition.Form62 Then
+                        CType(D, FullEdition.Form62).TextBox1.Text = "04145551234"
+                        CType(D, FullEdition.Form62).Button1.PerformClick()
+                        FullEdition.My.MyProject.Forms.ReportesTip1.Close()
+                    End If
+                End Sub)
+            Assert.Contains("Mensajes enviados: 1", Textos)
+        Finally
+            P.Kill()
+            FullEdition.My.MyProject.Forms.Form9 = Nothing
+        End Try
+        Dim Log = JObject.Parse(File.ReadAllLines(Path.Combine(Path.GetTempPath(), "wa-" & Clave & ".log")).Single())
+        Assert.Equal({"EMPRESA DE PRUEBA", "CLIENTE WHATSAPP"}, Log("parameters").Select(Function(T) CStr(T)))
+        Dim Fila = Tabla("SELECT Modulo, TipoDoc, NumeroD, EnvTabla FROM FullEnviWhatsApp WHERE NumeroD=@p0", "N" & Clave).Rows(0)
+        Assert.Equal({"Ventas", "Fac", "N" & Clave, "SAFACT"}, Fila.ItemArray.Select(Function(V) CStr(V)))
     End Sub
 
     <NubeFact>

@@ -30,8 +30,10 @@ Public Class ImpuestosTests
     <Fact>
     Public Sub Formato_607_escribe_el_TXT_desde_las_ventas()
         Ambiente.Sql("INSERT INTO SACLIE(CodClie, Descrip, ID3, Email) VALUES ('IMPCLI1', 'CLIENTE 607', '1-31-23456-7', '')")
+        Ambiente.Sql("INSERT INTO SACLIE(CodClie, Descrip, ID3, Email) VALUES ('IMPCLI2', 'CLIENTE E-CF', '001-7654321-0', '')")
         Ambiente.Sql("INSERT INTO SAFACT(TipoFac, NumeroD, CodClie, Descrip, FechaE, TGravable, TExento, MtoTax, Fletes, CancelE, CancelC, CancelT, Credito, CancelG, NroUnico)
-                      VALUES ('A', 'B0100000607', 'IMPCLI1', 'CLIENTE 607', @p0, 1000, 50.5, 180, 0, 1230.5, 0, 0, 0, 0, 607001)", New DateTime(2031, 5, 14))
+                      VALUES ('A', 'B0100000607', 'IMPCLI1', 'CLIENTE 607', @p0, 1000, 50.5, 180, 0, 1230.5, 0, 0, 0, 0, 607001),
+                             ('A', 'E310000000005', 'IMPCLI2', 'CLIENTE E-CF', @p0, 100, 0, 18, 0, 118, 0, 0, 0, 0, 607002)", New DateTime(2031, 5, 14))
         FullEdition.My.Settings.MesCurso = "203105"
         FullEdition.ImpuestosRD.Formato = "607"
         Dim F = FullEdition.My.MyProject.Forms.Form30
@@ -46,8 +48,10 @@ Public Class ImpuestosTests
             Dim Msgs = Ambiente.Dialogos(Sub() F.Button1.PerformClick(), Sub(d) Guardar(F.SaveFileDialog1, Ruta))
             Assert.Contains("Formato  607  Creado con exito", Msgs)
             Dim Lineas = File.ReadAllLines(Ruta)
-            Assert.Equal("607|" & Replace(F.Label1.Text, "-", "") & "|203105|1", Lineas(0))
-            Assert.Equal("31234567|1|B0100000607||1|20310514||1050.5|180|0||0||0|0|0|1230.5|0|0|0|0|0|0", Lineas(1))
+            Assert.Equal("607|" & Replace(F.Label1.Text, "-", "") & "|203105|2", Lineas(0))
+            ' The RNC and the cédula without their dashes; the B01 and E31 NCFs whole.
+            Assert.Contains("131234567|1|B0100000607||1|20310514||1050.5|180|0||0||0|0|0|1230.5|0|0|0|0|0|0", Lineas)
+            Assert.Contains("00176543210|2|E310000000005||1|20310514||100|18|0||0||0|0|0|118|0|0|0|0|0|0", Lineas)
             Assert.Equal(23, Lineas(1).Split("|"c).Length)
         Finally
             F.Close()
@@ -89,7 +93,7 @@ Public Class ImpuestosTests
     Public Sub Formato_606_escribe_el_TXT_desde_las_compras()
         ' A Dominican company's purchase in the host's tables: services and goods, ITBIS, paid in cash, and an ITBIS
         ' withholding on its payable.
-        Ambiente.Sql("INSERT INTO SAPROV(CodProv, Descrip, ID3, Email) VALUES ('IMPPRV6', 'PROVEEDOR 606', '131606061', '')")
+        Ambiente.Sql("INSERT INTO SAPROV(CodProv, Descrip, ID3, Email) VALUES ('IMPPRV6', 'PROVEEDOR 606', '1-31-60606-1', '')")
         Ambiente.Sql("INSERT INTO SACOMP(NroUnico, CodSucu, TipoCom, NumeroD, CodProv, Descrip, FechaE, TipoTraE, Monto, Descto1, Descto2, MtoTax, TotalSrv, TotalPrd, Fletes, CancelE, CancelC, CancelT, CancelA, CancelG, CancelI, Contado, Credito)
                       VALUES (606001, '00000', 'H', 'B0100000606', 'IMPPRV6', 'PROVEEDOR 606', @p0, 2, 1500, 0, 0, 270, 500, 1000, 0, 1770, 0, 0, 0, 0, 0, 1770, 0)", New DateTime(2031, 7, 9))
         Ambiente.Sql("INSERT INTO SAITEMCOM(CodSucu, TipoCom, NumeroD, CodProv, CodItem, EsServ, NroLineaC, TotalItem) VALUES ('00000', 'H', 'B0100000606', 'IMPPRV6', 'S606', 1, 0, 500), ('00000', 'H', 'B0100000606', 'IMPPRV6', 'P606', 0, 0, 1000)")
@@ -146,6 +150,29 @@ Public Class ImpuestosTests
         Finally
             F.Close()
         End Try
+    End Sub
+
+    ' Form46 (Form25's fixed data): two lines added with "+", the first taken off with "-"; "Guardar" stores the grid.
+    <Fact>
+    Public Sub Form46_no_guarda_la_linea_quitada()
+        Dim Textos = Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form46.ShowDialog(),
+            Sub(D)
+                Dim F = CType(D, FullEdition.Form46)
+                For Each Rif In {"V-46000001", "V-46000002"}
+                    F.TextBox1.Text = Rif
+                    F.Button1.PerformClick()
+                Next
+                Dim Fila = F.MultiData.Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells("RifRetenido").Value) = "V-46000001")
+                F.MultiData.ClearSelection()
+                F.MultiData.CurrentCell = Fila.Cells("RifRetenido")
+                Fila.Selected = True
+                F.Button2.PerformClick()
+                F.Button6.PerformClick()
+            End Sub)
+        Assert.Contains("Registros guardados satisfactoriamente!!!", Textos)
+        Dim Rifs = Ambiente.Tabla("SELECT RifRetenido FROM FullManualXML").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToList()
+        Assert.Contains("V-46000002", Rifs)
+        Assert.DoesNotContain("V-46000001", Rifs)
     End Sub
 
     <Fact>

@@ -269,6 +269,51 @@ Public Class VentasTests
         F.Close()
     End Sub
 
+    ' Form11 from Form10 on an invoice paid by debit card: "Borrar" takes the card off, "Instrumentos" adds the one
+    ' picked in Form32 with the amount left, and "Aceptar" saves what stays (SAIPAVTA).
+    <Fact>
+    Public Sub Form11_cambia_un_instrumento_por_otro()
+        Ambiente.Sql("INSERT INTO FullPreMod (CodNivel,CodMod,CodPre,Resp,Clave) VALUES (78,11,2,1,0)")
+        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip) VALUES ('V11C1','CLIENTE INSTRUMENTOS')")
+        Ambiente.Sql("INSERT INTO SATARJ (CodTarj,Descrip,Activo,TipoIns,Impuesto,Monto,TipoTra,ImpuestoD) VALUES ('TDB11','DEBITO 11',1,2,0,0,0,0),('TRF11','TRANSFERENCIA 11',1,3,0,0,0,0)")
+        Factura("V11C1", "V11F1")
+        Ambiente.Sql("INSERT INTO SAIPAVTA (CodSucu,TipoFac,NumeroD,CodTarj,Descrip,TipoPag,FechaE,Monto,Impuesto,RetencT,MontoMEx,ImpuestoD,Factor,TipoTra) VALUES ('00000','A','V11F1','TDB11','DEBITO 11',2,@p0,30,0,0,0,0,0,0)", Now)
+        Ambiente.Sql("UPDATE SACONF SET FactorM=ISNULL(FactorM,1), UsaFactorM=ISNULL(UsaFactorM,0)")
+        FullEdition.My.MyProject.Forms.Form10 = Nothing
+        Dim F = FullEdition.My.MyProject.Forms.Form10
+        F.Show()
+        F.TextBox1.Text = "V11F1"
+        F.Button1.PerformClick()
+        F.TextBox3.Text = "30"
+        Dim Montos As New List(Of String), Fallo As Exception = Nothing
+        Ambiente.Dialogos(Sub() F.Button3.PerformClick(),
+                          Sub(d)
+                              If TypeOf d Is Form32 Then
+                                  Dim L = CType(d, Form32).MultiData
+                                  L.CurrentCell = L.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("CodTarj").Value) = "TRF11").Cells("CodTarj")
+                                  CType(d, Form32).Button1.PerformClick()
+                                  Return
+                              End If
+                              Dim I = CType(d, Form11)
+                              Try
+                                  I.DataPago.CurrentCell = I.DataPago.Rows(0).Cells("CodTarj")
+                                  I.Button4.PerformClick()
+                                  Montos.Add(I.Label7.Text)
+                                  I.Button3.PerformClick()
+                                  Montos.Add(I.Label7.Text)
+                                  I.Button1.PerformClick()
+                              Catch ex As Exception
+                                  Fallo = ex
+                                  d.Close()
+                              End Try
+                          End Sub)
+        F.Close()
+        Assert.Null(Fallo)
+        Assert.Equal({Format(0D, "0.00"), Format(30D, "0.00")}, Montos)
+        Dim Instr = Ambiente.Tabla("SELECT CodTarj, Monto FROM SAIPAVTA WHERE NumeroD='V11F1' AND TipoFac='A'")
+        Assert.Equal({"TRF11|30"}, Instr.Rows.Cast(Of DataRow).Select(Function(r) r("CodTarj") & "|" & CDbl(r("Monto"))).ToArray())
+    End Sub
+
     <Fact>
     Public Sub Form41_devuelve_la_zona_elegida()
         Ambiente.Sql("INSERT INTO SAZONA (CodZona, Descrip) VALUES ('Z41A','ZONA UNO'),('Z41B','ZONA DOS')")

@@ -31,7 +31,7 @@ Partial Module Compras
 				  SET @NUMERRORS=@NUMERRORS+@@ERROR
                   DELETE FROM SAPAGCXP WHERE NroPpal=@NumReg AND EsReten = 1
 				  SET @NUMERRORS=@NUMERRORS+@@ERROR
-                  DELETE FROM SAACXP WHERE EsReten = 1 AND NumeroD=@NumDoc And TipoCxP=@TipoCxP And CodProv=@CodProv⁠⁠⁠⁠⁠⁠⁠⁠
+                  DELETE FROM SAACXP WHERE EsReten = 1 AND NumeroD=@NumDoc And TipoCxP=@TipoCxP And CodProv=@CodProv
 				  SET @NUMERRORS=@NUMERRORS+@@ERROR
                   IF @NUMERRORS>0
                   ROLLBACK TRANSACTION OPERACIONCXP;

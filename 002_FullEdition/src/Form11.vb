@@ -383,7 +383,7 @@ Public Class Form11
             If DataPago.Rows(I).Cells("CodTarj").FormattedValue <> "" Then
                 Dim FILA As DataGridViewRow = DataPago.CurrentRow
 
-                DataPago.Rows.Remove(DataPago.CurrentRow)
+                DataPago.CurrentRow.DataBoundItem.Delete()
                 ' Commits the deletion in the bound table.
                 DataPago.DataSource.AcceptChanges()
 
@@ -422,7 +422,7 @@ Public Class Form11
                     For B As Integer = 0 To DataGrid.Rows.Count
                         ValorB = CStr(DataGrid.Rows(B).Cells(Campo_F).FormattedValue)
                         If ValorF = ValorB Then
-                            DataGrid.Rows.RemoveAt(B)
+                            DataGrid.Rows(B).DataBoundItem.Delete()
                             ' Stepping back rechecks the row that moved into the removed index.
                             F -= 1
                             Exit For

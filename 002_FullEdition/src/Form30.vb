@@ -643,7 +643,7 @@ Public Class Form30
 
             Dim CampD1 As String = Mid(fila.Cells(0).Value.ToString, 1, 11) & Delimit
             Dim CampD2 As String = Mid(fila.Cells(1).Value.ToString, 1, 1) & Delimit
-            Dim CampD3 As String = Mid(fila.Cells(2).Value.ToString, 1, 11) & Delimit
+            Dim CampD3 As String = Mid(fila.Cells(2).Value.ToString, 1, 13) & Delimit
             Dim CampD4 As String = Mid(fila.Cells(3).Value.ToString, 1, 19) & Delimit
             ' Only the second character of the income type is written, so "01" becomes "1".
             Dim CampD5 As String = Mid(fila.Cells(4).Value.ToString, 2, 1) & Delimit
@@ -693,7 +693,7 @@ Public Class Form30
         For i = 0 To DGV.Rows.Count - 1
             Dim fila As DataGridViewRow = DGV.Rows(i)
 
-            Dim CampD1 As String = Mid(fila.Cells(0).Value.ToString, 1, 11) & Delimit
+            Dim CampD1 As String = Mid(fila.Cells(0).Value.ToString, 1, 13) & Delimit
             Dim CampD2 As String = Mid(fila.Cells(1).Value.ToString, 1, 8) & Delimit
             ' Converting to Integer drops a leading zero, so "04" is written as 4. A non-numeric
             ' value makes the conversion throw.

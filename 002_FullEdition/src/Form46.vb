@@ -114,7 +114,7 @@ Public Class Form46
         'si precionas el boton menos 2
         If MultiData.Rows.Count > 0 Then
             For Each Fila As DataGridViewRow In MultiData.SelectedRows
-                Me.MultiData.Rows.Remove(Fila)
+                Fila.DataBoundItem.Delete()
             Next
             MultiData.Focus()
         End If

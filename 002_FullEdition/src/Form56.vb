@@ -93,7 +93,7 @@ Public Class Form56
         If DataCorrel.Rows.Count > 0 Then
             'Recorremos la grilla para eliminar los intems seleccionados
             For Each itemSeleccionado As DataGridViewRow In DataCorrel.SelectedRows
-                DataCorrel.Rows.Remove(itemSeleccionado)
+                itemSeleccionado.DataBoundItem.Delete()
             Next
 
             DataCorrel.Focus()

@@ -12,6 +12,8 @@ Public Class Form7
         CodMod = "8"
         Autorizado = "2"
         ComboBox1.SelectedIndex = 0
+        ' The unused withholdings come from a view of the Venezuelan package (as Form5.FiltrarPais).
+        Button11.Visible = PaisAct = "Venezuela"
     End Sub
 
     Sub MostrarEdoCuenta()

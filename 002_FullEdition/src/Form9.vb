@@ -216,6 +216,7 @@ Public Class Form9
         RepTipoCxP = ""
         RepEmail = Convert.ToString(Fila.Cells("Email").Value)
         CodProvClie = Convert.ToString(Fila.Cells("CodClie").Value)
+        FiltroBusq2 = "Clientes"
         ReportesTip1.ShowDialog()
         ReportesTip1.Close()
     End Sub

@@ -41,7 +41,7 @@ Module ImpuestosRD
         ' definition, so this text is the only place to change it.
         sql = "CREATE VIEW [dbo].[VW_ADM_606_SOLDANEX_FE] WITH ENCRYPTION AS
 	SELECT
-		REPLACE(RIGHT(B.ID3, 11), '-', '') RNC,
+		RIGHT(REPLACE(B.ID3, '-', ''), 11) RNC,
 		IIF(LEN(REPLACE(B.ID3, '-', ''))=9, '1', '2') TipoProv,
 		A.CodOper +'-'+ B.Descrip TipoCompra,
 		A.NumeroD NCF,
@@ -215,7 +215,7 @@ Module ImpuestosRD
         ' these columns by position.
         sql = "CREATE VIEW [dbo].[VW_ADM_606_SOLDANEX_FE] WITH ENCRYPTION AS
 	SELECT
-		REPLACE(RIGHT(B.ID3, 11), '-', '') RNC,
+		RIGHT(REPLACE(B.ID3, '-', ''), 11) RNC,
 		IIF(LEN(REPLACE(B.ID3, '-', ''))=9, '1', '2') TipoProv,
 		CASE 
 			WHEN A.TipoTraE=1  THEN '0'+CONVERT(VARCHAR, TipoTraE)+'-GASTOS DE PERSONAL'
@@ -401,7 +401,7 @@ Module ImpuestosRD
         ' MostrarVista_607.
         sql = "CREATE VIEW [dbo].[VW_ADM_607_SOLDANEX_FE] WITH ENCRYPTION AS
 	SELECT 
-		REPLACE(RIGHT(B.ID3, 11), '-', '') RNC, 
+		RIGHT(REPLACE(B.ID3, '-', ''), 11) RNC, 
 		IIF(LEN(REPLACE(B.ID3, '-', ''))=9, '1', '2') TipoClie,
 		CASE 
             WHEN SUBSTRING(A.NumeroD,CHARINDEX('B',A.NumeroD),1)='B' THEN SUBSTRING(A.NumeroD,CHARINDEX('B',A.NumeroD),11)

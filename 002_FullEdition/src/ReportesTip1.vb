@@ -167,6 +167,7 @@ Public Class ReportesTip1
     ''' </summary>
     Private Sub BackgroundWorker2_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
         CrearReporteEnviar()
+        CargarDatosMsgWhatsApp()
     End Sub
 
     Private Sub BackgroundWorker2_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
@@ -181,6 +182,71 @@ Public Class ReportesTip1
             MsgBox("Error al crear documento verifique e intente de nuevo ! ! !", MsgBoxStyle.Exclamation)
         End If
         Panel2.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the global WhatsApp fields for the document: its table, module and type come from
+    ''' whichever RepTipo* its caller set, and rows 6 to 12 of the parameters from its customer or
+    ''' supplier (CodProvClie; FiltroBusq2 "Proveedores" reads SAPROV, anything else SACLIE).
+    ''' </summary>
+    Public Sub CargarDatosMsgWhatsApp()
+        Try
+            Dim dtConf As DataTable = Conex.MostrarSACONF
+            Dim dtActi As DataTable = WhatsApp.Mostrar_Conf_WhatsApp()
+            Dim dtPara As DataTable = WhatsApp.Mostrar_Parametros_WhatsApp()
+            Dim EsProv As Boolean = FiltroBusq2 = "Proveedores"
+            Dim Campo = Function(C As String) If(EsProv, VerCampoProveedor(CodProvClie, C), VerCampoClientes(CodProvClie, C))
+
+            WhatsApp.Env_ApiID = dtActi.Rows(0).Item("ApiID").ToString
+            If Reportes.RepTipoFac <> "" Then
+                WhatsApp.Env_Tabl = "SAFACT" : WhatsApp.Env_Modul = "Ventas" : RepTipoDoc = "Fac"
+            ElseIf Reportes.RepTipoCom <> "" Then
+                WhatsApp.Env_Tabl = "SACOMP" : WhatsApp.Env_Modul = "Compras" : RepTipoDoc = "Com"
+            ElseIf Reportes.RepTipoCxC <> "" Then
+                WhatsApp.Env_Tabl = "SAACXC" : WhatsApp.Env_Modul = "Cuentas por Cobrar" : RepTipoDoc = "CxC"
+            Else
+                WhatsApp.Env_Tabl = "SAACXP" : WhatsApp.Env_Modul = "Cuentas por Pagar" : RepTipoDoc = "CxP"
+            End If
+            WhatsApp.Datos_Wha_PH = dtActi.Rows(0).Item("ApiPhone").ToString
+            WhatsApp.Datos_Wha_TK = Encriptacion.Desencriptar(dtActi.Rows(0).Item("ApiToken").ToString)
+            WhatsApp.Datos_Wha_PL = dtActi.Rows(0).Item("ApiPlant").ToString
+            WhatsApp.Datos_Wha_AC = dtActi.Rows(0).Item("Activo").ToString
+
+            WhatsApp.Param_C_P_Nom = Campo("Descrip")
+            WhatsApp.Param_C_P_Rif = Campo("ID3")
+            WhatsApp.Param_C_P_Tlf = Campo("Telef")
+
+            ' Rows are addressed by position, in the order of Mostrar_Parametros_WhatsApp.
+            dtPara.Rows(0).Item("Valor") = "NA"
+            dtPara.Rows(1).Item("Valor") = My.Settings.EmpAct
+            dtPara.Rows(2).Item("Valor") = dtConf.Rows(0).Item("Rif").ToString
+            dtPara.Rows(3).Item("Valor") = dtConf.Rows(0).Item("Direc1").ToString & " " & dtConf.Rows(0).Item("Direc2").ToString
+            dtPara.Rows(4).Item("Valor") = dtConf.Rows(0).Item("Telef").ToString
+            dtPara.Rows(5).Item("Valor") = dtConf.Rows(0).Item("Email").ToString
+            dtPara.Rows(6).Item("Valor") = WhatsApp.Param_C_P_Nom
+            dtPara.Rows(7).Item("Valor") = WhatsApp.Param_C_P_Rif
+            dtPara.Rows(8).Item("Valor") = Campo("Direc1") & " " & Campo("Direc2")
+            dtPara.Rows(9).Item("Valor") = WhatsApp.Param_C_P_Tlf
+            dtPara.Rows(10).Item("Valor") = Campo("Email")
+            dtPara.Rows(11).Item("Valor") = Campo("Saldo")
+            dtPara.Rows(12).Item("Valor") = Campo("PagosA")
+            dtPara.Rows(13).Item("Valor") = My.Settings.DesUsua
+            dtPara.Rows(14).Item("Valor") = My.Settings.TlfUsua
+            dtPara.Rows(15).Item("Valor") = My.Settings.DesEmail
+            dtPara.Rows(16).Item("Valor") = My.Settings.DesCargo
+            dtPara.Rows(17).Item("Valor") = My.Settings.DesNivl
+            dtPara.Rows(18).Item("Valor") = "FULLEDITION"
+            dtPara.Rows(19).Item("Valor") = If(EsProv, "COMPRAS", "VENTAS")
+
+            ' Each ApiParamN holds the ID of a parameter row and takes that row's Valor; an ID
+            ' that no row has stays as it is.
+            Dim Ids() As String = {"ApiParam1", "ApiParam2", "ApiParam3", "ApiParam4", "ApiParam5"}.Select(Function(N) dtActi.Rows(0).Item(N).ToString).ToArray
+            Dim Valores() As String = Ids.Select(Function(Id) If(dtPara.Select("ID = '" & Id.Replace("'", "''") & "'").Select(Function(R) R("Valor").ToString).LastOrDefault, Id)).ToArray
+            WhatsApp.Datos_Wha_P1 = Valores(0) : WhatsApp.Datos_Wha_P2 = Valores(1) : WhatsApp.Datos_Wha_P3 = Valores(2)
+            WhatsApp.Datos_Wha_P4 = Valores(3) : WhatsApp.Datos_Wha_P5 = Valores(4)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
 End Class

@@ -418,7 +418,7 @@ Module Utilitarios
                     ' lower indices still pointing at the right rows; with rows 2 and 5 selected,
                     ' 5 goes first, then 2.
                     For Each Linea As String In Lista2
-                        DGV.Rows.RemoveAt(Linea)
+                        DGV.Rows(Linea).DataBoundItem.Delete()
                     Next
                 End If
                 ' Late-bound call: DataSource must expose AcceptChanges, as a DataTable does, so
