@@ -205,27 +205,31 @@ Public Class VentasTests
         Assert.Null(F.SubModificar("DevRetIVA"))
     End Sub
 
-    ' Form10 splits a 100 invoice into 30 by card (detailed in Form11) and 40 cash; FormasPagos.ModificarSafactInstr saves it.
-    <Fact>
-    Public Sub Form10_guarda_el_pago_con_los_instrumentos_de_Form11()
+    ''' <summary>Form10 anew on the customer's 100 invoice NumeroD, with module 11's question 2 allowed.</summary>
+    Private Shared Function Pagos(CodClie As String, NumeroD As String) As Form10
         Ambiente.Sql("INSERT INTO FullPreMod (CodNivel,CodMod,CodPre,Resp,Clave) VALUES (78,11,2,1,0)")
-        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip) VALUES ('V10C1','CLIENTE PAGOS')")
-        Ambiente.Sql("INSERT INTO SATARJ (CodTarj,Descrip,Activo,TipoIns,Impuesto,Monto,TipoTra,ImpuestoD) VALUES ('TDB10','TARJETA DEBITO',1,2,0,0,0,0)")
-        Factura("V10C1", "V10F1")
+        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip) VALUES (@p0,'CLIENTE PAGOS')", CodClie)
+        Factura(CodClie, NumeroD)
         ' Form11 shows the company's reference currency factor, which the stand-in's company row leaves empty.
         Ambiente.Sql("UPDATE SACONF SET FactorM=ISNULL(FactorM,1), UsaFactorM=ISNULL(UsaFactorM,0)")
         FullEdition.My.MyProject.Forms.Form10 = Nothing
         Dim F = FullEdition.My.MyProject.Forms.Form10
         F.Show()
-        F.TextBox1.Text = "V10F1"
+        F.TextBox1.Text = NumeroD
         F.Button1.PerformClick()
         Application.DoEvents()
+        Return F
+    End Function
+
+    ' Form10 splits a 100 invoice into 30 by card (detailed in Form11) and 40 cash; FormasPagos.ModificarSafactInstr saves it.
+    <Fact>
+    Public Sub Form10_guarda_el_pago_con_los_instrumentos_de_Form11()
+        Ambiente.Sql("INSERT INTO SATARJ (CodTarj,Descrip,Activo,TipoIns,Impuesto,Monto,TipoTra,ImpuestoD) VALUES ('TDB10','TARJETA DEBITO',1,2,0,0,0,0)")
+        Dim F = Pagos("V10C1", "V10F1")
         Assert.Equal(1, F.Fact.Rows.Count)
         Assert.Equal("V10F1", F.Label9.Text)
         Assert.Equal("A", F.Label10.Text)
         ' Form11 takes the card amount; its instrument's code is typed in the empty row, which then takes the whole 30.
-        ' (Its search button does not serve under Mono: DataGridView.Rows.RemoveAt leaves the bound table's row, and
-        ' Form11.Button3 then reads a row past the grid's end.)
         F.TextBox3.Text = "30"
         Dim Abiertos As New List(Of String)
         Dim Fallo As Exception = Nothing
@@ -273,17 +277,9 @@ Public Class VentasTests
     ' picked in Form32 with the amount left, and "Aceptar" saves what stays (SAIPAVTA).
     <Fact>
     Public Sub Form11_cambia_un_instrumento_por_otro()
-        Ambiente.Sql("INSERT INTO FullPreMod (CodNivel,CodMod,CodPre,Resp,Clave) VALUES (78,11,2,1,0)")
-        Ambiente.Sql("INSERT INTO SACLIE (CodClie, Descrip) VALUES ('V11C1','CLIENTE INSTRUMENTOS')")
         Ambiente.Sql("INSERT INTO SATARJ (CodTarj,Descrip,Activo,TipoIns,Impuesto,Monto,TipoTra,ImpuestoD) VALUES ('TDB11','DEBITO 11',1,2,0,0,0,0),('TRF11','TRANSFERENCIA 11',1,3,0,0,0,0)")
-        Factura("V11C1", "V11F1")
         Ambiente.Sql("INSERT INTO SAIPAVTA (CodSucu,TipoFac,NumeroD,CodTarj,Descrip,TipoPag,FechaE,Monto,Impuesto,RetencT,MontoMEx,ImpuestoD,Factor,TipoTra) VALUES ('00000','A','V11F1','TDB11','DEBITO 11',2,@p0,30,0,0,0,0,0,0)", Now)
-        Ambiente.Sql("UPDATE SACONF SET FactorM=ISNULL(FactorM,1), UsaFactorM=ISNULL(UsaFactorM,0)")
-        FullEdition.My.MyProject.Forms.Form10 = Nothing
-        Dim F = FullEdition.My.MyProject.Forms.Form10
-        F.Show()
-        F.TextBox1.Text = "V11F1"
-        F.Button1.PerformClick()
+        Dim F = Pagos("V11C1", "V11F1")
         F.TextBox3.Text = "30"
         Dim Montos As New List(Of String), Fallo As Exception = Nothing
         Ambiente.Dialogos(Sub() F.Button3.PerformClick(),
