@@ -228,10 +228,15 @@ Public Class AdminTests
         ' Level 19 is new to the modules: the Load gives it every module, not allowed.
         Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 19, 'Modulos' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=19)")
         Ambiente.Sql("DELETE FROM FullPerMod WHERE CodNivel=19")
+        Ambiente.Sql("DELETE FROM FullPerMod WHERE CodNivel=47 AND CodMod=18")
+        Ambiente.Sql("INSERT INTO FullPerMod(CodNivel, CodMod, Resp) VALUES (47, 18, 1)")
         FullEdition.My.Settings.ConxSQL = Ambiente.CadenaPrueba
         Dim F = FullEdition.My.MyProject.Forms.Form19
         Try
-            Ambiente.Dialogos(Sub() F.Show())
+            ' As the menu's "Usuarios y Roles" (Form22) opens it.
+            FullEdition.My.MyProject.Forms.Form22.Show()
+            Ambiente.Dialogos(Sub() FullEdition.My.MyProject.Forms.Form22.Button2.PerformClick())
+            Assert.True(F.Visible)
             Dim Nivel = F.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "47 Administracion")
             Assert.Contains(Nivel.Nodes.Cast(Of TreeNode), Function(N) N.Text = Usuario & " - Admin prueba")
             F.TreeView1.SelectedNode = F.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "19 Modulos")
