@@ -238,6 +238,7 @@ Class Interpreter
             Case TypeOf st Is ViewStatementBody
                 Dim s = CType(st, ViewStatementBody), n As String = ObjName(s.SchemaObjectName, fr)
                 If TypeOf st Is AlterViewStatement OrElse TypeOf st Is CreateOrAlterViewStatement Then Q("DROP VIEW IF EXISTS " & n, fr) Else Absent(s.SchemaObjectName)
+                ColTypes.Clear()
                 Q("CREATE VIEW " & n & If(s.Columns.Count > 0, " (" & String.Join(", ", s.Columns.Select(Function(c) Quote(c.Value))) & ")", "") & " AS " & Emit(s.SelectStatement, fr), fr)
             Case TypeOf st Is ProcedureStatementBody
                 Dim s = CType(st, ProcedureStatementBody)
@@ -492,6 +493,7 @@ Class Interpreter
             While s.ScriptTokenStream(k).TokenType <> TSqlTokenType.Into : k -= 1 : End While
             Q("CREATE " & If(s.Into.BaseIdentifier.Value.StartsWith("#"), "TEMP ", "") & "TABLE " & ObjName(s.Into, fr) & " AS " & Emit(s, fr, Nothing, k, s.Into.LastTokenIndex), fr)
             RowCount = CLng(Q("SELECT COUNT(*) FROM " & ObjName(s.Into, fr), fr).Rows(0)(0))
+            ColTypes.Clear()
         Else
             Dim r As Result = Q(Emit(s, fr), fr, ResultTypes(s.QueryExpression, fr))
             RowCount = r.Rows.Count
@@ -519,8 +521,8 @@ Class Interpreter
         Dim ids = c.MultiPartIdentifier.Identifiers, qual As String = If(ids.Count > 1, ids(ids.Count - 2).Value, Nothing)
         For Each t In NamedRefs(qs.FromClause.TableReferences)
             If qual IsNot Nothing AndAlso Not If(t.Alias?.Value, t.SchemaObject.BaseIdentifier.Value).Equals(qual, StringComparison.OrdinalIgnoreCase) Then Continue For
-            Dim m = Columns(ObjName(t.SchemaObject, fr)).FirstOrDefault(Function(x) CStr(x(0)).Equals(ids.Last().Value, StringComparison.OrdinalIgnoreCase))
-            If m IsNot Nothing AndAlso CStr(m(1)) <> "" Then Return CStr(m(1))
+            Dim v As Var = Nothing
+            If ColumnTypes(ObjName(t.SchemaObject, fr)).TryGetValue(ids.Last().Value, v) AndAlso v.Type <> "" Then Return v.Type
         Next
         Return Nothing
     End Function
@@ -545,16 +547,21 @@ Class Interpreter
         Return Eng.Sqlite("SELECT name, type, pk = 1 AND type = 'INTEGER' FROM pragma_table_info(@t)", New Dictionary(Of String, Object) From {{"t", table.Trim("["c, "]"c)}}).Rows
     End Function
 
+    ' The declared type of each column of a table or view, kept until a statement changes tables or views.
+    Function ColumnTypes(table As String) As Dictionary(Of String, Var)
+        Dim d As Dictionary(Of String, Var) = Nothing
+        If Not ColTypes.TryGetValue(table, d) Then
+            d = Columns(table).ToDictionary(Function(c) CStr(c(0)), Function(c) TypeInfo(CStr(c(1))), StringComparer.OrdinalIgnoreCase)
+            ColTypes(table) = d
+        End If
+        Return d
+    End Function
+
     ' A value given for a date or number column takes the column's type, as SQL Server converts it on the way in
     ' ('' becomes 0 in an INT column and fails in a DECIMAL one).
     Function ToColumn(table As String, col As String, sql As String) As String
-        Dim d As Dictionary(Of String, Var) = Nothing
-        If Not ColTypes.TryGetValue(table, d) Then
-            d = Columns(table).Where(Function(c) Regex.IsMatch(CStr(c(1)), "DATE|TIME|INT|BIT|DEC|NUM|MONEY|FLOAT|REAL", RegexOptions.IgnoreCase)).ToDictionary(Function(c) CStr(c(0)), Function(c) TypeInfo(CStr(c(1))), StringComparer.OrdinalIgnoreCase)
-            ColTypes(table) = d
-        End If
         Dim v As Var = Nothing
-        If Not d.TryGetValue(col, v) Then Return sql
+        If Not ColumnTypes(table).TryGetValue(col, v) OrElse Not Regex.IsMatch(v.Type, "DATE|TIME|INT|BIT|DEC|NUM|MONEY|FLOAT|REAL") Then Return sql
         Return "T_CAST(" & sql & ", '" & If(v.Type.StartsWith("DATE") OrElse v.Type.EndsWith("TIME"), "DATETIME", v.Type) & "', -1, " & v.Scale & ", NULL)"
     End Function
 
