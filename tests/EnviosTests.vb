@@ -137,12 +137,8 @@ Public Class EnviosTests
         Sql("INSERT INTO SAACXC(CodClie, TipoCxc, NumeroD, Document, FechaE, Monto, MontoNeto, Saldo, FromTran) VALUES (@p0, 10, @p1, 'FACT', @p2, 25, 25, 25, 0)", "W" & Clave, "N" & Clave, Now)
         FullEdition.My.Settings.EmpAct = "EMPRESA DE PRUEBA"
         FullEdition.Reportes.RutReportEmail = Path.Combine(Path.GetTempPath(), "wa9-" & Clave) & Path.DirectorySeparatorChar
-        FullEdition.My.MyProject.Forms.Form9 = Nothing
-        Dim F = FullEdition.My.MyProject.Forms.Form9
+        Dim F = VentasTests.Estado("W" & Clave)
         Try
-            F.Show()
-            F.TextBox1.Text = "W" & Clave
-            F.Button2.PerformClick()
             Dim Textos = Dialogos(Sub() F.Button7.PerformClick(),
                 Sub(D)
                     If TypeOf D Is FullEdition.ReportesTip1 Then

@@ -62,7 +62,7 @@ Public Class VentasTests
     End Sub
 
     ''' <summary>Form9 anew (its Load sets module 10, which Form48 or Form10 may have changed since) with the customer's statement.</summary>
-    Private Shared Function Estado(CodClie As String) As Form9
+    Friend Shared Function Estado(CodClie As String) As Form9
         FullEdition.My.MyProject.Forms.Form9 = Nothing
         Dim F = FullEdition.My.MyProject.Forms.Form9
         F.Show()
