@@ -77,7 +77,8 @@ Public Module Ambiente
                         Textos.Add(If(Campo Is Nothing, F.Text, CStr(Campo.GetValue(F))))
                         Vistos.Add(F)
                         Dim Boton = F.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
-                        If Si AndAlso Boton IsNot Nothing Then Boton.PerformClick() Else F.Close()
+                        ' Answered on the box's own thread: the program shows some from a BackgroundWorker.
+                        F.BeginInvoke(Sub() If Si AndAlso Boton IsNot Nothing Then Boton.PerformClick() Else F.Close())
                     ElseIf AlAbrir IsNot Nothing Then
                         Vistos.Add(F)
                         ' Later, from the window's own loop, so a message box that the answer opens is closed too.

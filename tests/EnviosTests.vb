@@ -71,6 +71,7 @@ Public Class EnviosTests
 
     Function WhatsAppConfigurado(Token As String) As Process
         ConEmpresa()
+        FullEdition.My.Settings.CodUsua = "ENVI1"
         If Tabla("SELECT COUNT(*) FROM FullConfWhatsApp WHERE ApiID=1").Rows(0)(0) = 0 Then Sql("INSERT INTO FullConfWhatsApp(ApiID) VALUES(1)")
         Sql("UPDATE FullConfWhatsApp SET ApiPhone='10999', ApiToken=@p0, ApiPlant='envio_documento', ApiParam1=1, ApiParam2=0, ApiParam3=0, ApiParam4=0, ApiParam5=0, Activo=1 WHERE ApiID=1", FullEdition.Encriptacion.Encriptar(Token))
         Reporte()
