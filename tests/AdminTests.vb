@@ -271,6 +271,31 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub Form63_desde_el_inicio_del_programa_guarda_valor_prefijo_y_fecha_tope_del_correlativo()
+        Ambiente.Sql("DELETE FROM SACORRELSIS WHERE FieldName='PrxFact'")
+        Ambiente.Sql("INSERT INTO SACORRELSIS(CodSucu, FieldName, ValueInt, Prefijo, ValHasta) VALUES ('00000', 'PrxFact', 40, 'A-', '20261231')")
+        FullEdition.My.Settings.CodSucu = "00000"
+        Permitir(12, 1)
+        Dim Cultura = Threading.Thread.CurrentThread.CurrentCulture, CulturaUI = Threading.Thread.CurrentThread.CurrentUICulture
+        Try
+            Dim Programa As New FullEdition.My.MyApplication() ' the program's start (es-ES)
+            Dim F63 = FullEdition.My.MyProject.Forms.Form63
+            Ambiente.Dialogos(Sub() F63.Show())
+            F63.Correl.CurrentCell = F63.Correl.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("FieldName").Value.ToString = "PrxFact").Cells(0)
+            Assert.Equal("31/12/2026", F63.TextBox5.Text)
+            F63.TextBox1.Text = "41" : F63.TextBox4.Text = "B-" : F63.TextBox5.Text = "30/06/2027"
+            Assert.Empty(Ambiente.Dialogos(Sub() F63.Button1.PerformClick())) ' Modificar
+            Dim Fila = Ambiente.Tabla("SELECT ValueInt, Prefijo, ValHasta FROM SACORRELSIS WHERE FieldName='PrxFact'").Rows(0)
+            Assert.Equal({"41", "B-", "20270630"}, {CStr(Fila(0)), CStr(Fila(1)), CDate(Fila(2)).ToString("yyyyMMdd")})
+        Finally
+            FullEdition.My.MyProject.Forms.Form63 = Nothing
+            Ambiente.Sql("DELETE FROM SACORRELSIS WHERE FieldName='PrxFact'") ' Form56's test lays out its own
+            Threading.Thread.CurrentThread.CurrentCulture = Cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = CulturaUI
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Form40_cambia_el_codigo_del_cliente_en_sus_documentos()
         Ambiente.Sql("INSERT INTO SACLIE(CodClie, Descrip, ID3, TipoPVP, TipoCli, Activo, EsCredito, EsToleran, EsMoneda, LimiteCred, DiasCred, DiasTole, Descto, FechaE) VALUES ('ADM40', 'Cliente a renombrar', 'J-40', 0, 0, 1, 0, 0, 0, 0, 0, 0, 0, @p0)", Today)
         Ambiente.Sql("INSERT INTO SAACXC(CodClie, TipoCxc, NumeroD, FechaE, Monto, MontoNeto, Saldo) VALUES ('ADM40', 10, 'ADM40F', @p0, 50, 50, 50)", Today)

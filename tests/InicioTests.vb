@@ -243,6 +243,31 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub Form4_no_elimina_un_usuario_con_ventas_aunque_no_tenga_compras()
+        Ambiente.UsarBaseDatos()
+        Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 5, 'Nivel cinco' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=5)")
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(5, 17, 3, 1, 0)")
+        FullEdition.My.MyProject.Forms.Form4 = Nothing
+        GuardarUsuario("INI6", "CLAVE6", "5")
+        GuardarUsuario("INI3", "CLAVE3") ' a cashier with one sale and no purchases
+        Ambiente.Sql("INSERT INTO SAFACT(CodSucu, TipoFac, NumeroD, CodUsua) VALUES ('00000', 'A', 'INI3F', 'INI3')")
+        FullEdition.My.Settings.CodUsua = "INI6"
+        Dim F4 = FullEdition.My.MyProject.Forms.Form4
+        Try
+            F4.Show()
+            F4.TextBox1.Text = "INI3"
+            F4.FiltrarUsuarios()
+            F4.DataUser.CurrentCell = F4.DataUser.Rows(0).Cells(0)
+            Assert.Equal({"El Usuario posee: " & vbCrLf & "(1) Ventas y (0) Compras" & vbCrLf & "en sus movimientos no se puede eliminar!"},
+                         Ambiente.Dialogos(Sub() F4.Button2.PerformClick(), Si:=True)) ' Eliminar, any question answered Yes
+            Assert.Equal(1, Ambiente.Tabla("SELECT CodUsua FROM SSUSRS WHERE CodUsua='INI3'").Rows.Count)
+        Finally
+            F4.Hide()
+            Ambiente.Sql("DELETE FROM SAFACT WHERE NumeroD='INI3F'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Desde_el_inicio_del_programa_Form23_lee_sus_fechas_dia_primero()
         Ambiente.UsarBaseDatos()
         Ambiente.Sql("INSERT INTO SBBANC(CodBanc, Descripcion, NoCuenta) VALUES ('INI23', 'Banco 23', '')")

@@ -236,7 +236,7 @@ Public Class Form4
                     Dim CantUltRegt As String() = Strings.Split(Veces, " ")
                     If CantUltRegt(0) = "Error" Then
                         MsgBox(Veces, MsgBoxStyle.Critical)
-                    ElseIf CantUltRegt(0) <> "0" And CantUltRegt(1) <> "0" Then
+                    ElseIf CantUltRegt(0) <> "0" Or CantUltRegt(1) <> "0" Then
                         MsgBox("El Usuario posee: " & vbCrLf & "(" & CantUltRegt(0) & ") Ventas y (" & CantUltRegt(1) & ") Compras" & vbCrLf & "en sus movimientos no se puede eliminar!", MsgBoxStyle.Exclamation)
                     Else
                         Beep()

@@ -18,7 +18,9 @@ Public Class Form63
         TextBox2.Text = Celda("Desde")
         TextBox3.Text = Celda("Hasta")
         TextBox4.Text = Celda("Prefijo")
-        TextBox5.Text = Celda("ValHasta")
+        ' Shown day first, as the program's culture reads it back.
+        Dim ValHasta As String = Celda("ValHasta")
+        TextBox5.Text = If(IsDate(ValHasta), Format(CDate(ValHasta), "dd/MM/yyyy"), ValHasta)
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -27,7 +29,9 @@ Public Class Form63
         If Resp = "Si" Then
             Autorizado = "2"
             Dim Campo As String = Celda("FieldName")
-            ModificarCorrelativos(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, Campo, TextBox5.Text, TextBox6.Text)
+            ' yyyyMMdd is read the same way by SQL Server under any language or DATEFORMAT setting.
+            Dim ValHasta As String = If(IsDate(TextBox5.Text), Format(CDate(TextBox5.Text), "yyyyMMdd"), TextBox5.Text)
+            ModificarCorrelativos(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, Campo, ValHasta, TextBox6.Text)
             Correl.DataSource = MostrarSACORRELSIS("")
             PosicionarFilaDG_1("FieldName", Campo, Correl)
         ElseIf Resp = "No" And Autorizado = "0" Then
