@@ -220,19 +220,26 @@ Public Class InicioTests
         FullEdition.My.MyProject.Forms.Form5.Close()
     End Sub
 
-    <Fact>
-    Public Sub Form4_Modificar_conserva_el_nivel_del_usuario()
+    ''' <summary>A fresh Form4 of a signed-in level-5 user (Supervisor) whose level may do question CodPre of
+    ''' module 17, showing the user Buscado.</summary>
+    Private Shared Function AbrirForm4(Supervisor As String, CodPre As Integer, Buscado As String) As FullEdition.Form4
         Ambiente.UsarBaseDatos()
         Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 5, 'Nivel cinco' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=5)")
-        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(5, 17, 2, 1, 0)")
+        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(5, 17, @p0, 1, 0)", CodPre)
         FullEdition.My.MyProject.Forms.Form4 = Nothing
-        GuardarUsuario("INI7", "CLAVE7", "5")
-        FullEdition.My.Settings.CodUsua = "INI7"
+        GuardarUsuario(Supervisor, "CLAVE" & Supervisor, "5")
+        FullEdition.My.Settings.CodUsua = Supervisor
         Dim F4 = FullEdition.My.MyProject.Forms.Form4
         F4.Show()
-        F4.TextBox1.Text = "INI7"
+        F4.TextBox1.Text = Buscado
         F4.FiltrarUsuarios()
         F4.DataUser.CurrentCell = F4.DataUser.Rows(0).Cells(0)
+        Return F4
+    End Function
+
+    <Fact>
+    Public Sub Form4_Modificar_conserva_el_nivel_del_usuario()
+        Dim F4 = AbrirForm4("INI7", 2, "INI7")
         Assert.Equal("Nivel cinco", F4.ComboBox1.Text)
         Ambiente.Dialogos(Sub() F4.Button3.PerformClick()) ' Modificar
         F4.TextB_Nomb.Text = "Usuario INI7 modificado"
@@ -244,20 +251,10 @@ Public Class InicioTests
 
     <Fact>
     Public Sub Form4_no_elimina_un_usuario_con_ventas_aunque_no_tenga_compras()
-        Ambiente.UsarBaseDatos()
-        Ambiente.Sql("INSERT INTO SSNIVL(CodNivl, Descrip) SELECT 5, 'Nivel cinco' WHERE NOT EXISTS (SELECT 1 FROM SSNIVL WHERE CodNivl=5)")
-        Ambiente.Sql("INSERT INTO FullPreMod(CodNivel, CodMod, CodPre, Resp, Clave) VALUES(5, 17, 3, 1, 0)")
-        FullEdition.My.MyProject.Forms.Form4 = Nothing
-        GuardarUsuario("INI6", "CLAVE6", "5")
         GuardarUsuario("INI3", "CLAVE3") ' a cashier with one sale and no purchases
         Ambiente.Sql("INSERT INTO SAFACT(CodSucu, TipoFac, NumeroD, CodUsua) VALUES ('00000', 'A', 'INI3F', 'INI3')")
-        FullEdition.My.Settings.CodUsua = "INI6"
-        Dim F4 = FullEdition.My.MyProject.Forms.Form4
+        Dim F4 = AbrirForm4("INI6", 3, "INI3")
         Try
-            F4.Show()
-            F4.TextBox1.Text = "INI3"
-            F4.FiltrarUsuarios()
-            F4.DataUser.CurrentCell = F4.DataUser.Rows(0).Cells(0)
             Assert.Equal({"El Usuario posee: " & vbCrLf & "(1) Ventas y (0) Compras" & vbCrLf & "en sus movimientos no se puede eliminar!"},
                          Ambiente.Dialogos(Sub() F4.Button2.PerformClick(), Si:=True)) ' Eliminar, any question answered Yes
             Assert.Equal(1, Ambiente.Tabla("SELECT CodUsua FROM SSUSRS WHERE CodUsua='INI3'").Rows.Count)
