@@ -96,7 +96,7 @@ Module ApiDGII
             request.Credentials = CredentialCache.DefaultCredentials
 
             ' Obtienes la respuesta
-            Dim response As WebResponse = request.GetResponse()
+            Using response As WebResponse = request.GetResponse()
 
             Dim dataStream As Stream = response.GetResponseStream()
             Dim reader As New StreamReader(dataStream)
@@ -170,6 +170,7 @@ Module ApiDGII
 
                 Throw New Exception("No se encontraron datos registrados de este contribuyente.!!!" & vbCrLf)
             End If
+            End Using
 
             Return Result
 
@@ -263,10 +264,10 @@ Module ApiDGII
 
                 If linea Is Nothing Then Exit While
 
-                ' The digits may appear anywhere in the line, not only in the RNC field. The
+                ' Only a line whose first field equals the digits counts. The
                 ' search ends at the first such line. If that line does not have 11 fields,
                 ' Result stays empty and the taxpayer is reported as not found.
-                If linea.Contains(RNC_F) Then  'Si la línea leída contiene el RNC
+                If linea.Contains(RNC_F) AndAlso Trim(Split(linea, "|")(0)) = RNC_F Then  'Si la línea leída contiene el RNC
 
                     Dim words() As String = Split(linea, "|")
 
@@ -404,6 +405,7 @@ Module ApiDGII
                         ' API_RNC_DET still holds it while the caller gets only "Error: RNC
                         ' con estatus ...".
                         If Trim(API_RNC_DET.ESTADO) <> "ACTIVO" Then
+                            sr.Close()
                             Throw New Exception("RNC con estatus: " + API_RNC_DET.ESTADO + " !!!")
                         End If
 
@@ -563,13 +565,13 @@ Module ApiDGII
             ' Both dates are expected as yyyyMMdd text, e.g. "20241231". In that form text
             ' order equals date order, so the expiry test below compares the raw strings.
             ' Vence is rebuilt as "31/12/2024" only for the message, and that text becomes a
-            ' Date using the current culture's date format. An empty PERIODO skips the expiry
+            ' Date read as day/month/year. An empty PERIODO skips the expiry
             ' check.
             If API_NCF_DET.STATUS = "NCF Valido..." AndAlso Not API_NCF_DET.PERIODO = "" Then
                 Dim Vencimiento As String = API_NCF_DET.PERIODO
                 Dim FechaFactura As String = FechaFac_F
-                Dim Emision As Date = Mid(FechaFactura, 7, 2) & "/" & Mid(FechaFactura, 5, 2) & "/" & Mid(FechaFactura, 1, 4)
-                Dim Vence As Date = Mid(Vencimiento, 7, 2) & "/" & Mid(Vencimiento, 5, 2) & "/" & Mid(Vencimiento, 1, 4)
+                Dim Emision As Date = Date.ParseExact(Mid(FechaFactura, 7, 2) & "/" & Mid(FechaFactura, 5, 2) & "/" & Mid(FechaFactura, 1, 4), "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
+                Dim Vence As Date = Date.ParseExact(Mid(Vencimiento, 7, 2) & "/" & Mid(Vencimiento, 5, 2) & "/" & Mid(Vencimiento, 1, 4), "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
 
                 'Si la fecha de la factura es mayor que la del NCF (esta vencido)
                 If FechaFactura > Vencimiento Then
