@@ -655,6 +655,10 @@ LEFT JOIN SAVEND B ON B.CodVend=A.CodeMesero'
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar correos Annual!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -681,6 +685,10 @@ LEFT JOIN SAVEND B ON B.CodVend=A.CodeMesero'
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar reportes Annual!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -688,13 +696,13 @@ LEFT JOIN SAVEND B ON B.CodVend=A.CodeMesero'
         Try
             Conexion()
             cmd = New SqlClient.SqlCommand("SELECT * FROM VW_ADM_TURNOS_APP_DMX_FE 
-                                  WHERE FechaE BETWEEN @Desde AND @Hasta
+                                  WHERE FechaE >= @Desde AND FechaE < DATEADD(DAY, 1, CAST(@Hasta AS DATETIME))
                                   ORDER BY NroTurno DESC")
             ' The dates go as text with a time added and are converted by the server. Desde starts
-            ' at 00:00 of the first day and Hasta ends at 23:59:59 of the last, so a shift opened
-            ' at 23:59:59.5 on the last day is left out.
+            ' at 00:00 of the first day and the range ends before 00:00 of the day after the last,
+            ' so the whole last day is included.
             cmd.Parameters.AddWithValue("@Desde", Fdesde.Fdesde & " 00:00")
-            cmd.Parameters.AddWithValue("@Hasta", Fhasta.Fhasta & " 23:59:59")
+            cmd.Parameters.AddWithValue("@Hasta", Fhasta.Fhasta & " 00:00")
             cmd.Connection = cnn
             ' ExecuteNonQuery runs the view query here and only its row count is used. A SELECT
             ' reports -1, which VB converts to True, so the adapter below always runs the same
@@ -711,6 +719,10 @@ LEFT JOIN SAVEND B ON B.CodVend=A.CodeMesero'
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar Vista Turnos App Terceros!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
