@@ -78,7 +78,7 @@ Module Auditoria
         ' The date filter applies only when both dates are given. The appended times make the
         ' range cover whole days at both ends.
         If Fdesde_F <> "" And Fhasta_F <> "" Then
-            FechasTmp_F = "AND A.FechaCaso BETWEEN @Fdesde + ' 00:00:00' AND @Fhasta + ' 23:59:59' "
+            FechasTmp_F = "AND A.FechaCaso BETWEEN @Fdesde + ' 00:00:00' AND @Fhasta + ' 23:59:59.997' "
         End If
         If Filtro_F <> "" Then
             ' NroCaso is an int matched with LIKE, so it is compared as text. A filter of 12
@@ -107,6 +107,10 @@ Module Auditoria
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ejecutar Query Mostrar Auditoria!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
