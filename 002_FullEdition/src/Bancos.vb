@@ -118,6 +118,10 @@ Module Bancos
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ejecutar Query Mostrar conciliaciones!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -216,6 +220,10 @@ FROM SBCTAS WHERE (1=1) " + FiltroTmp_F)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar SBTRAN ! ! !", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
