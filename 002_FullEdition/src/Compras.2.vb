@@ -53,12 +53,12 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
 INSERT INTO  dbo.UpdateExistencias (Codigo, Cantidad, Deposito, Costo, Precio, NroLote, NroUnicoL, NroSerial, DEsLote, DEsSeri, EsUnid, HECHO) (
 SELECT CodItem Codigo, Cantidad, CodUbic Deposito, Costo, Precio, ISNULL(NroLote,'') NroLote, CASE WHEN DEsLote=1 THEN NroUnicoL ELSE '' END, '' NroSerial, DEsLote, DEsSeri, EsUnid, '' HECHO  
 FROM SAITEMCOM 
-WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom
+WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom AND CodProv=@CodProv
 UNION ALL
 SELECT A.CodItem, 1, B.CodUbic, A.Costo, A.Precio, '', '', B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  
 FROM SAITEMCOM A
-INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom
-WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom )
+INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom AND B.CodProv=A.CodProv AND B.CodItem=A.CodItem
+WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom AND A.CodProv=@CodProv )
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')
 BEGIN
@@ -103,9 +103,9 @@ SET @NROSERIAL = (SELECT NroSerial FROM UpdateExistencias WHERE Codigo=@CODPROD 
   END; --LOTE
   IF @DESSERI=1
   BEGIN
-   IF NOT EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
+   IF EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
    BEGIN 
-     INSERT INTO SASERI (CodProd,CodUbic,NroSerial) VALUES (@CODPROD,@CODUBIC,@NROSERIAL)
+     DELETE FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL
 	 SET @NUMERRORS=@NUMERRORS+@@ERROR
    END;
    	 UPDATE SAEXIS SET Existen=(SELECT COUNT(*) FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC) WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC
@@ -167,7 +167,10 @@ END; --WHILE
 DROP TABLE dbo.UpdateExistencias
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 IF @NUMERRORS>0
+BEGIN
 ROLLBACK TRANSACTION OPERACIONCXP;
+RAISERROR('No se pudo borrar la factura, la operacion fue revertida.',16,1);
+END
 ELSE
 COMMIT TRANSACTION OPERACIONCXP;"
         Dim Operacion As New SqlCommand(query, cnn)

@@ -265,6 +265,7 @@ Class Interpreter
                 If Q("SELECT 1 FROM sysdatabases WHERE name = " & Literal(n), fr).Rows.Count = 0 Then Throw New SqlError(911, "Database '" & n & "' does not exist. Make sure that the name is entered correctly.")
             Case TypeOf st Is BackupDatabaseStatement : Backup(CType(st, BackupDatabaseStatement), fr)
             Case TypeOf st Is PrintStatement : Program.Log("    PRINT " & Convert.ToString(Eval(CType(st, PrintStatement).Expression, fr)))
+            Case TypeOf st Is RaiseErrorStatement : Throw New SqlError(50000, Convert.ToString(Eval(CType(st, RaiseErrorStatement).FirstParameter, fr)))
             Case TypeOf st Is SetOnOffStatement, TypeOf st Is SetCommandStatement, TypeOf st Is SetTransactionIsolationLevelStatement, TypeOf st Is ReconfigureStatement, TypeOf st Is SaveTransactionStatement
                 ' Session options, SET IDENTITY_INSERT, RECONFIGURE: nothing to do on SQLite.
             Case Else : Throw Unsupported(st)
