@@ -58,7 +58,7 @@ WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom
 UNION ALL
 SELECT A.CodItem, 1, B.CodUbic, A.Costo, A.Precio, '', '', B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  
 FROM SAITEMCOM A
-INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom
+INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom AND B.CodItem=A.CodItem
 WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom )
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')
@@ -223,8 +223,8 @@ COMMIT TRANSACTION OPERACIONCXP;"
     Public Sub BorrarPag()
         Conexion()
         ' Every SAPAGCXP line under payment @NumReg adds its amount back to the Saldo of the
-        ' payable it settled. In the same statement, the foreign-currency columns become amount
-        ' divided by Factor when Factor is above 1, and 0 otherwise.
+        ' payable it settled. In the same statement, the foreign-currency columns become Monto and
+        ' the restored Saldo divided by Factor when Factor is above 1, and 0 otherwise.
         Dim Query As String = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
 	BEGIN TRANSACTION OPERACIONCXP
 	SET DATEFORMAT YMD
@@ -247,7 +247,7 @@ IF EXISTS(SELECT TOP 1 * FROM SAPAGCXP WHERE NroPpal=@NumReg)
 					UPDATE SAACXP SET 
 									Saldo= Saldo + @MtoPago,
 									MontoMEx= IIF(Factor>1,Monto/Factor,0),
-									SaldoMEx= IIF(Factor>1,@MtoPago/Factor,0)
+									SaldoMEx= IIF(Factor>1,(Saldo + @MtoPago)/Factor,0)
 								WHERE NroUnico=@NroRegiD AND TipoCxP=@TipoCxP AND CodProv=@CodProv
 								SET @NUMERRORS=@NUMERRORS+@@ERROR
                     IF @TipoCxP= 10
