@@ -237,9 +237,9 @@ Partial Module Compras
         Conexion()
         ' For each payment row under this debit note, the cursor adds the payment's Monto back to
         ' the Saldo of the SAACXP row whose NroUnico equals the payment's NroRegi, then deletes
-        ' that payment. MontoMEx and SaldoMEx become the value divided by Factor only when Factor
-        ' exceeds 1, otherwise 0; for example Monto 1000, a payment of 200 and Factor 4 give
-        ' MontoMEx 250 and SaldoMEx 50.
+        ' that payment. MontoMEx and SaldoMEx become Monto and the restored Saldo divided by Factor
+        ' only when Factor exceeds 1, otherwise 0; for example Monto 1000, a restored Saldo of 200
+        ' and Factor 4 give MontoMEx 250 and SaldoMEx 50.
         Dim queryStr As String = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
 	BEGIN TRANSACTION OPERACIONCXP
 	SET DATEFORMAT YMD
@@ -262,7 +262,7 @@ IF EXISTS(SELECT TOP 1 * FROM SAPAGCXP WHERE NroPpal=@NumReg)
 					UPDATE SAACXP SET 
 									Saldo= Saldo + @MtoPago,
 									MontoMEx= IIF(Factor>1,Monto/Factor,0),
-									SaldoMEx= IIF(Factor>1,@MtoPago/Factor,0)
+									SaldoMEx= IIF(Factor>1,(Saldo + @MtoPago)/Factor,0)
 								WHERE NroUnico=@NroRegiD AND TipoCxP=@TipoCxP AND CodProv=@CodProv
 								SET @NUMERRORS=@NUMERRORS+@@ERROR
                     IF @TipoCxP= 10
@@ -358,7 +358,7 @@ IF EXISTS(SELECT TOP 1 * FROM SAPAGCXP WHERE NroPpal=@NumReg)
 					UPDATE SAACXP SET 
 									Saldo= Saldo + @MtoPago,
 									MontoMEx= IIF(Factor>1,Monto/Factor,0),
-									SaldoMEx= IIF(Factor>1,@MtoPago/Factor,0)
+									SaldoMEx= IIF(Factor>1,(Saldo + @MtoPago)/Factor,0)
 								WHERE NroUnico=@NroRegiD AND CodProv=@CodProv
 								SET @NUMERRORS=@NUMERRORS+@@ERROR
                     IF @TipoCxP= 10 OR @TipoCxP= 31
