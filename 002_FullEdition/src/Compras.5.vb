@@ -19,7 +19,7 @@ Partial Module Compras
         ' every change in the batch. When TextBox3 is empty, the description becomes 'ISLR DOC:.'
         ' plus NumeroN, a comma and every NumeroD paid under this register. The COALESCE step
         ' joins two rows A1 and A2 as "A1, A2". If no payment row matches, @FacAfec stays NULL,
-        ' and under default NULL concatenation so does the composed text.
+        ' and the composed text ends after the comma.
         Cadena = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
     BEGIN TRANSACTION OPERACIONCXP
         SET DATEFORMAT YMD
@@ -48,7 +48,7 @@ Partial Module Compras
             SET @TipoTraE=@ParTipoTraE 
         SELECT @FacAfec = COALESCE(@FacAfec + ', ', '') + NumeroD FROM SAPAGCXP WHERE NroPpal=@NumReg AND TipoCxP IN('10','31','21') AND EsReten=1
             IF  @Document = ''
-                SET @Document='ISLR DOC:.' + @NumeroN +','+ @FacAfec
+                SET @Document='ISLR DOC:.' + @NumeroN +','+ COALESCE(@FacAfec, '')
             ELSE
                 SET @Document='" + CadSQL(Form7.TextBox3.Text) + "';
             UPDATE SAACXP SET 
