@@ -63,9 +63,7 @@ Partial Module Compras
                    BEGIN  
 				   DECLARE @CDOPROV AS VARCHAR(20)
 				   DECLARE @NROUNICO AS VARCHAR(20)
-					SET @NROUNICO=(SELECT NroPpal FROM INSERTED)
-					SET @CDOPROV=(SELECT CodProv FROM SAACXP WHERE NroUnico=@NROUNICO)
-						UPDATE SAPAGCXP	SET CodProv=ISNULL(@CDOPROV,'') WHERE NroPpal=@NROUNICO;
+						UPDATE P SET CodProv=ISNULL(A.CodProv,'') FROM SAPAGCXP P JOIN (SELECT DISTINCT NroPpal FROM INSERTED) I ON P.NroPpal=I.NroPpal LEFT JOIN SAACXP A ON A.NroUnico=I.NroPpal;
                    END;"
 
         Dim cmd1 As New SqlCommand(CrearTR, cnn)
@@ -112,9 +110,9 @@ Partial Module Compras
                               ON A.NROUNICO = B.NROUNICO   
                               WHERE A.MONTO = 0 AND A.TIPOCXP=41) 
                    BEGIN  
-                   DELETE SAACXP   WHERE NROUNICO=(SELECT NROUNICO FROM inserted);
-                   DELETE SAPAGCXP WHERE NROPPAL =(SELECT NROUNICO FROM inserted);
-                   DELETE SAIPACXP WHERE NROPPAL =(SELECT NROUNICO FROM inserted);
+                   DELETE SAACXP   WHERE NROUNICO IN (SELECT NROUNICO FROM inserted WHERE MONTO = 0 AND TIPOCXP=41);
+                   DELETE SAPAGCXP WHERE NROPPAL IN (SELECT NROUNICO FROM inserted WHERE MONTO = 0 AND TIPOCXP=41);
+                   DELETE SAIPACXP WHERE NROPPAL IN (SELECT NROUNICO FROM inserted WHERE MONTO = 0 AND TIPOCXP=41);
                    END;"
 
         Dim cmd1 As New SqlCommand(CrearTriggerSQL, cnn)
@@ -290,6 +288,8 @@ Partial Module Compras
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar EdoCuentaProv!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>
@@ -300,7 +300,7 @@ Partial Module Compras
     Public Function MostrarTiposCompra(ByRef Filtro_F As String) As DataTable
         Dim StringFiltro As String = ""
         If Filtro_F <> "" Then
-            StringFiltro = "TipoTraE LIKE'" & Filtro_F & "%' OR Descrip LIKE'" & Filtro_F & "%'"
+            StringFiltro = "TipoTraE LIKE'" & Filtro_F.Replace("'", "''") & "%' OR Descrip LIKE'" & Filtro_F.Replace("'", "''") & "%'"
         End If
         Try
             Dim DT1 As New DataTable
@@ -398,6 +398,8 @@ SELECT ID NumeroD  FROM VW_ADM_RETDISPON_SOLDANEX_FE WHERE ID BETWEEN @DESDE AND
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar correlativ faltante", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
