@@ -205,13 +205,13 @@ Module Conex
 
     Sub GuardarTablaEnTxT(ByRef DataTable As DataTable)
         Try
-            If DataTable.Rows.Count > 0 Then
+            If DataTable.Columns.Count > 0 Then
                 Using writer As New StreamWriter(Dir_ConexApp)
                     ' Escribir los nombres de las columnas en la primera línea
                     For col As Integer = 0 To DataTable.Columns.Count - 2
                         writer.Write(Encriptar(DataTable.Columns(col).ColumnName) & "|")
                     Next
-                    writer.Write(Encriptar(DataTable.Columns(DataTable.Columns.Count - 1).ColumnName) & Environment.NewLine)
+                    writer.Write(Encriptar(DataTable.Columns(DataTable.Columns.Count - 1).ColumnName) & If(DataTable.Rows.Count > 0, Environment.NewLine, ""))
 
                     ' Escribir los datos de cada fila en líneas subsiguientes
                     For row As Integer = 0 To DataTable.Rows.Count - 2
@@ -222,10 +222,12 @@ Module Conex
                     Next
 
                     ' Escribir los datos de la última fila sin el separador de línea al final
-                    For col As Integer = 0 To DataTable.Columns.Count - 2
-                        writer.Write(Encriptar(DataTable.Rows(DataTable.Rows.Count - 1)(col).ToString()) & "|")
-                    Next
-                    writer.Write(Encriptar(DataTable.Rows(DataTable.Rows.Count - 1)(DataTable.Columns.Count - 1).ToString()))
+                    If DataTable.Rows.Count > 0 Then
+                        For col As Integer = 0 To DataTable.Columns.Count - 2
+                            writer.Write(Encriptar(DataTable.Rows(DataTable.Rows.Count - 1)(col).ToString()) & "|")
+                        Next
+                        writer.Write(Encriptar(DataTable.Rows(DataTable.Rows.Count - 1)(DataTable.Columns.Count - 1).ToString()))
+                    End If
                 End Using
             End If
 
@@ -495,6 +497,10 @@ Module Conex
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error mostrando SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -549,6 +555,10 @@ Module Conex
         Catch ex As Exception
             MsgBox("Error al mostrar regiones de SACONF", vbInformation, "Alerta de comando")
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -620,11 +630,18 @@ Module Conex
             If dr.Read = True Then
                 Dim imageBytes As Byte() = DirectCast(dr("Imagen"), Byte())
                 Using Stream As New MemoryStream(imageBytes)
-                    ImagEmp = Image.FromStream(Stream)
+                    Using Img As Image = Image.FromStream(Stream)
+                        ImagEmp = New Bitmap(Img)
+                    End Using
                 End Using
             End If
+            dr.Close()
         Catch ex As Exception
             ImagEmp = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Sub
@@ -675,6 +692,10 @@ Module Conex
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar estaciones", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -720,6 +741,8 @@ Module Conex
                     Else
                         CadenaConex = Nothing
                     End If
+                    Dr.Close()
+                    Cnn.Close()
                 End If
             Else
                 CadenaConex = Nothing
@@ -763,7 +786,7 @@ Module Conex
 
                 ' Procesar cada línea y agruparlas en filas de la tabla temporal
                 For Each line As String In lines
-                    If Not line.ToUpper Like "GO*" Then
+                    If Not (line.ToUpper Like "GO" OrElse line.ToUpper Like "GO[!A-Z0-9_@#$]*") Then
                         scriptString &= line & vbCrLf
                     Else
                         If scriptString <> "" Then
