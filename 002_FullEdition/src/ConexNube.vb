@@ -57,6 +57,10 @@ Module ConexNube
         Catch ex As Exception
             Form2.ProgressBar2.Visible = False
             Return Nothing
+        Finally
+            If cnnMysql.State = ConnectionState.Open Then
+                cnnMysql.Close()
+            End If
         End Try
     End Function
     Function VerCampoProdNube(ByRef Campo As String) As String
@@ -144,7 +148,7 @@ Module ConexNube
 
             Return ncl
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Error al verificar cliente en nube", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         Finally
             If cnnMysql.State = ConnectionState.Open Then
@@ -155,7 +159,9 @@ Module ConexNube
     End Function
     Sub InsertarClienteNube()
 
-        Dim existe As Integer = ExisteCliente()
+        Dim resCliente As String = ExisteCliente()
+        If resCliente Is Nothing Then Exit Sub
+        Dim existe As Integer = resCliente
         ConexMysql()
 
         Dim sacon_info As DataTable = MostrarSACONF()
