@@ -303,6 +303,8 @@ IF NOT EXISTS (SELECT * FROM sysobjects WHERE name='VW_ADM_SACORRELSIS_RD_SOLDAN
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar Vista correlativos", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -329,6 +331,8 @@ IF NOT EXISTS (SELECT * FROM sysobjects WHERE name='VW_ADM_SACORRELSIS_RD_SOLDAN
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar Vista correlativos RD", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -367,6 +371,8 @@ IF NOT EXISTS (SELECT * FROM sysobjects WHERE name='VW_ADM_SACORRELSIS_RD_SOLDAN
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar SACORRELSIS", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -411,7 +417,7 @@ IF NOT EXISTS (SELECT * FROM sysobjects WHERE name='VW_ADM_SACORRELSIS_RD_SOLDAN
         ' at 42. A number longer than the width makes REPLICATE return NULL, and that comes back
         ' here as "".
         ConsultaproxNumero = "SET DATEFORMAT YMD;
-    DECLARE @NUMEROCORREL AS VARCHAR(20)
+    DECLARE @NUMEROCORREL AS VARCHAR(25)
         EXEC SP_SOLDANEX_PROXCORREL @CodSucu,@FieldName,@NUMEROCORREL OUTPUT;
     SELECT ISNULL(@NUMEROCORREL,'') AS NumeroD"
         '=========================================================
@@ -522,6 +528,8 @@ IF NOT EXISTS (SELECT * FROM sysobjects WHERE name='VW_ADM_SACORRELSIS_RD_SOLDAN
             My.Settings.MesCurso = MC
             My.Settings.Save()
         End If
+        Resp.Close()
+        If cnn.State = ConnectionState.Open Then cnn.Close()
     End Sub
 
     Public Sub ModMesCurso()
