@@ -445,17 +445,17 @@ SELECT @NUMERRORS AS ERROR,@NROFACT AS NROFACT;"
                   DECLARE @CodProd Varchar (20)
                   DECLARE @Cantidad DECIMAL (12,2)
                   SET @TipoCom='L'
-                  CREATE TABLE dbo.UpdateExistencias (Codigo Varchar (20), Cantidad DECIMAL (12,2),EsUnid INT)
-                  INSERT INTO dbo.UpdateExistencias (Codigo, Cantidad, EsUnid)(SELECT CodItem, Cantidad, EsUnid FROM SAITEMCOM WHERE NumeroD=@NumDoc AND TipoCom=@TipoCom AND EsServ='0')
+                  CREATE TABLE dbo.UpdateExistencias (Codigo Varchar (20), Cantidad DECIMAL (12,2),Deposito Varchar (20),EsUnid INT)
+                  INSERT INTO dbo.UpdateExistencias (Codigo, Cantidad, Deposito, EsUnid)(SELECT CodItem, Cantidad, CodUbic, EsUnid FROM SAITEMCOM WHERE NumeroD=@NumDoc AND CodProv=@CodProv AND TipoCom=@TipoCom AND EsServ='0')
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
                   UPDATE A SET A.Pedido=A.Pedido-B.Cantidad FROM SAPROD A 
                   INNER JOIN dbo.UpdateExistencias B ON A.CodProd=B.Codigo AND B.EsUnid=0; 
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
 				  UPDATE A SET A.CantPed=A.CantPed-B.Cantidad FROM SAEXIS A 
-                  INNER JOIN dbo.UpdateExistencias B ON A.CodProd=B.Codigo AND B.EsUnid=0; 
+                  INNER JOIN dbo.UpdateExistencias B ON A.CodProd=B.Codigo AND B.EsUnid=0 AND A.CodUbic=B.Deposito; 
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
  			      UPDATE A SET A.UnidPed=A.UnidPed-B.Cantidad FROM SAEXIS A 
-                  INNER JOIN dbo.UpdateExistencias B ON A.CodProd=B.Codigo AND B.EsUnid=1; 
+                  INNER JOIN dbo.UpdateExistencias B ON A.CodProd=B.Codigo AND B.EsUnid=1 AND A.CodUbic=B.Deposito; 
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
                   DROP TABLE dbo.UpdateExistencias
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
@@ -535,12 +535,16 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
 INSERT INTO  dbo.UpdateExistencias (Codigo, Cantidad, Deposito, Costo, Precio, NroLote, NroUnicoL, NroSerial, DEsLote, DEsSeri, EsUnid, HECHO) (
 SELECT CodItem Codigo, Cantidad, CodUbic Deposito, Costo, Precio, ISNULL(NroLote,'') NroLote, CASE WHEN DEsLote=1 THEN NroUnicoL ELSE '' END, '' NroSerial, DEsLote, DEsSeri, EsUnid, '' HECHO  
 FROM SAITEMCOM 
-WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom
+WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom AND CodProv=@CodProv
 UNION ALL
 SELECT A.CodItem, 1, B.CodUbic, A.Costo, A.Precio, '', '', B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  
 FROM SAITEMCOM A
-INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom
-WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom )
+INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom AND B.CodProv=A.CodProv AND B.CodItem=A.CodItem
+WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom AND A.CodProv=@CodProv
+UNION ALL
+SELECT CodItem Codigo, -Cantidad, CodUbic Deposito, Costo, Precio, ISNULL(NroLote,'') NroLote, CASE WHEN DEsLote=1 THEN NroUnicoL ELSE '' END, '' NroSerial, DEsLote, DEsSeri, EsUnid, '' HECHO
+FROM SAITEMCOM
+WHERE EsServ='0' AND DEsSeri=0 AND TipoCom='K' AND CodProv=@CodProv AND NumeroD IN (SELECT NumeroD FROM SACOMP WHERE NumeroN=@NumDoc AND CodProv=@CodProv AND TipoCom='K') )
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')
 BEGIN
@@ -585,9 +589,9 @@ SET @NROSERIAL = (SELECT NroSerial FROM UpdateExistencias WHERE Codigo=@CODPROD 
   END; --LOTE
   IF @DESSERI=1
   BEGIN
-   IF NOT EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
+   IF EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
    BEGIN 
-     INSERT INTO SASERI (CodProd,CodUbic,NroSerial) VALUES (@CODPROD,@CODUBIC,@NROSERIAL)
+     DELETE FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL
 	 SET @NUMERRORS=@NUMERRORS+@@ERROR
    END;
    	 UPDATE SAEXIS SET Existen=(SELECT COUNT(*) FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC) WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC
@@ -616,6 +620,8 @@ END; --WHILE
                   DELETE FROM SACOMP WHERE NumeroN=@NumDoc AND CodProv=@CodProv AND TipoCom='K'
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
                   DELETE FROM SAITEMCOM WHERE NumeroD=@NumeroD AND TipoCom='K' AND CodProv=@CodProv;
+                  DELETE FROM SATAXCOM WHERE NumeroD=@NumeroD AND TipoCom='K' AND CodProv=@CodProv;
+                  SET @NUMERRORS=@NUMERRORS+@@ERROR
                   DELETE FROM SACOMP WHERE NumeroD=@NumDoc And CodProv=@CodProv AND TipoCom=@TipoCom
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
                   DELETE FROM SATAXCOM WHERE NumeroD=@NumDoc And CodProv=@CodProv AND TipoCom=@TipoCom
@@ -627,20 +633,23 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
 IF @NUMERRORS>0
 ROLLBACK TRANSACTION OPERACIONCXP;
 ELSE
-COMMIT TRANSACTION OPERACIONCXP;"
+COMMIT TRANSACTION OPERACIONCXP;
+SELECT @NUMERRORS AS ERROR;"
         Dim cmnddelvista As New SqlCommand(consdelvista, cnn)
         Try
             ' Each selected grid row runs the script once as its own transaction. If a later row
             ' throws, rows already processed stay deleted and the exception ends the loop.
             ' Parameters are cleared on every pass, because AddWithValue would otherwise add a
-            ' second @NumDoc and @CodProv. A rollback decided inside the script raises nothing
-            ' here, so the success message still shows.
+            ' second @NumDoc and @CodProv. A rollback decided inside the script is reported
+            ' through the returned error count and ends the loop.
             For i As Integer = 0 To Form17.EdoCuenta.SelectedRows.Count - 1
                 Dim selectrow As DataGridViewRow = Form17.EdoCuenta.SelectedRows(i)
                 cmnddelvista.Parameters.Clear()
                 cmnddelvista.Parameters.AddWithValue("@NumDoc", Convert.ToString(selectrow.Cells("NumeroD").Value))
                 cmnddelvista.Parameters.AddWithValue("@CodProv", Convert.ToString(selectrow.Cells("CodProv").Value))
-                cmnddelvista.ExecuteNonQuery()
+                If CInt(cmnddelvista.ExecuteScalar()) > 0 Then
+                    Throw New ArgumentException("Error borrando registros revise e intente nuevamente")
+                End If
             Next
             MsgBox("Nota de Entrega Eliminada con Exito", MsgBoxStyle.Information)
         Catch ex As Exception
@@ -974,7 +983,7 @@ COMMIT TRANSACTION OPERACIONCXP;"
         ' Document headers keep their own copy of the supplier's Descrip, ID3, addresses, Telef
         ' and ZipCode, so these are reloaded from SAPROV for the new code. If @CodProvN matches no
         ' supplier, SELECT assigns nothing and those header fields are written as NULL. A note
-        ' ('J') also moves its returns ('K') whose NumeroR is the note number. A return on its own
+        ' ('J') also moves its returns ('K') whose NumeroN is the note number. A return on its own
         ' matches neither branch and is left unchanged.
         Dim consdelvista As String = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
     BEGIN TRANSACTION OPERACIONCOM
@@ -996,7 +1005,7 @@ COMMIT TRANSACTION OPERACIONCXP;"
                                 SET @NUMERRORS=@NUMERRORS+@@ERROR 
                   UPDATE SACOMP SET 
                             CodProv=@CodProvN,ID3=@ID3,Descrip=@Descrip,Direc1=@DIREC1,Direc2=@DIREC2,
-                            Telef=@TELEF,ZipCode=@ZIPCODE WHERE CodProv=@CodProv AND NumeroR=@NumDoc AND TipoCom='K'
+                            Telef=@TELEF,ZipCode=@ZIPCODE WHERE CodProv=@CodProv AND NumeroN=@NumDoc AND TipoCom='K'
                                 SET @NUMERRORS=@NUMERRORS+@@ERROR 
                   UPDATE SAITEMCOM SET CodProv=@CodProvN WHERE CodProv=@CodProv AND NumeroD=@NumDoc AND TipoCom=@TipoCom
                                 SET @NUMERRORS=@NUMERRORS+@@ERROR 
