@@ -181,7 +181,7 @@ Module DocumentosVentas
 				 'RET. IVA DOC.: ' + A.NumeroD AS Document,
 				 A.CodClie,C.Descrip DesClie,
                  A.FechaE,
-                 CAST(A.MtoTotal AS DECIMAL(28,4)) AS MtoTotal,
+                 CAST(A.RetenIVA AS DECIMAL(28,4)) AS MtoTotal,
 				 A.NroUnico,
                  '' TipoFac,
                  '81' AS TipoCxc,'' TipoCom,
@@ -197,7 +197,7 @@ Module DocumentosVentas
 				 'RET. IMPUESTO.: ' + A.NumeroD AS Document,
 				 A.CodClie,C.Descrip DesClie,
                  A.FechaE,
-                 CAST(A.MtoTotal AS DECIMAL(28,4)) AS MtoTotal,
+                 CAST(A.CancelI AS DECIMAL(28,4)) AS MtoTotal,
 				 A.NroUnico,
                  '' TipoFac,
                  '31' AS TipoCxc,'' TipoCom,
@@ -539,7 +539,7 @@ WHERE EsServ='0' AND DEsSeri=0 AND DEsComp<>1 AND NumeroD=@NumDoc AND TipoFac=@T
 UNION ALL
 SELECT A.CodItem, A.CantMayor Cantidad, B.CodUbic, A.Costo, A.Precio, ISNULL(NroLote,'') NroLote, B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  
 FROM SAITEMFAC A
-INNER JOIN SASEPRFAC B ON B.NumeroD=A.NumeroD AND B.TipoFac=A.TipoFac
+INNER JOIN SASEPRFAC B ON B.NumeroD=A.NumeroD AND B.TipoFac=A.TipoFac AND B.CodItem=A.CodItem
 WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc AND A.TipoFac=@TipoFac)
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')
@@ -627,7 +627,7 @@ WHERE EsServ='0' AND DEsSeri=0 AND DEsComp<>1 AND NumeroD=@NumDoc AND TipoFac=@T
 UNION ALL
 SELECT A.CodItem, A.CantMayor Cantidad, B.CodUbic, A.Costo, A.Precio, ISNULL(NroLote,'') NroLote, B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  
 FROM SAITEMFAC A
-INNER JOIN SASEPRFAC B ON B.NumeroD=A.NumeroD AND B.TipoFac=A.TipoFac
+INNER JOIN SASEPRFAC B ON B.NumeroD=A.NumeroD AND B.TipoFac=A.TipoFac AND B.CodItem=A.CodItem
 WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc AND A.TipoFac=@TipoFac)
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')
@@ -708,8 +708,8 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
                   ELSE
                   COMMIT TRANSACTION OPERACIONVTA;"
         ' Staged quantities: a non-serial line stages Cantidad*CantMayor, so 3 with CantMayor 12
-        ' stages 36. A serialized line stages one row per SASEPRFAC serial matched on NumeroD and
-        ' TipoFac. Lines with EsServ other than '0' and non-serial lines with DEsComp=1 are not
+        ' stages 36. A serialized line stages one row per SASEPRFAC serial matched on NumeroD,
+        ' TipoFac and CodItem. Lines with EsServ other than '0' and non-serial lines with DEsComp=1 are not
         ' staged.
         Dim cmd = New SqlCommand(sql, cnn)
 
