@@ -92,10 +92,10 @@ DECLARE @CODSUCU AS VARCHAR(10)
 				        PRECIO1=PI.PRECIO1" & PreAnt & "@FACTOR, 
 				        PRECIO2=PI.PRECIO2" & PreAnt & "@FACTOR, 
 				        PRECIO3=PI.PRECIO3" & PreAnt & "@FACTOR
-	        FROM (SELECT TOP 1 CODPROD, PRECIO1, PRECIO2, PRECIO3, ROW_NUMBER() OVER (ORDER BY FECHAE DESC) AS ROWNUM
+	        FROM (SELECT CODPROD, PRECIO1, PRECIO2, PRECIO3, ROW_NUMBER() OVER (PARTITION BY CODPROD ORDER BY FECHAE DESC) AS ROWNUM
                   FROM SAPRIM ) PI
 	        WHERE	(SAPROD.ESIMPORT>0) 
-			        AND (SAPROD.CODPROD=PI.CODPROD)
+			        AND (SAPROD.CODPROD=PI.CODPROD) AND (PI.ROWNUM=1)
 	        UPDATE SAPROD SET  
 				        Precio1=IIF(PrecioI1>0,PrecioI1" & PreAct & "@FACTOR,Precio1), 
 				        Precio2=IIF(PrecioI2>0,PrecioI2" & PreAct & "@FACTOR,Precio2), 
@@ -115,9 +115,9 @@ DECLARE @CODSUCU AS VARCHAR(10)
     IF @ACTCOST=1
         BEGIN
 	        UPDATE SAPROD SET  
-				        CostAct=IIF(CostActI>0,CostActI" & SerAct & "@FACTOR,CostAct), 
-				        CostPro=IIF(CostProI>0,CostProI" & SerAct & "@FACTOR,CostPro), 
-				        CostAnt=IIF(CostAntI>0,CostAntI" & SerAct & "@FACTOR,CostAnt)
+				        CostAct=IIF(CostActI>0,CostActI" & SerAnt & "@FACTOR,CostAct), 
+				        CostPro=IIF(CostProI>0,CostProI" & SerAnt & "@FACTOR,CostPro), 
+				        CostAnt=IIF(CostAntI>0,CostAntI" & SerAnt & "@FACTOR,CostAnt)
 	        WHERE EsImport=0  
         END;"
         Dim Orden As New SqlClient.SqlCommand(Consultar, cnn)
@@ -210,6 +210,10 @@ DECLARE @CODSUCU AS VARCHAR(10)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar FullTasasDia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarHistorialTasas = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 End Module
