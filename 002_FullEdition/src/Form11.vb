@@ -126,6 +126,7 @@ Public Class Form11
             ' separator.
             If e.KeyChar = "." Or e.KeyChar = "," Then
                 e.KeyChar = ","
+                key = ","
             End If
 
             If Char.IsNumber(key) Or key = ChrW(Keys.Back) Or key = "." And Not txtbox.Text.Contains(".") Then
@@ -272,8 +273,8 @@ Public Class Form11
 
             If SoloDivisas = 0 And FactorC > 1 Then
 
-                ' The foreign amount is always Monto / FactorC, whatever TipoConv is.
-                Fila.Cells("MontoMEx").Value = Monto / FactorC
+                ' The foreign amount is Monto / FactorC, or Monto * FactorC when TipoConv is 1.
+                Fila.Cells("MontoMEx").Value = If(TipoConv = 1, Monto * FactorC, Monto / FactorC)
 
                 If TipoConv = 0 Then
                     Fila.Cells("Descrip").Value = Format(Monto / FactorC, "#,##0.00") + " " + DesTarj + " x " + Format(FactorC, "#,##0.00")
