@@ -8,8 +8,7 @@ Public Class Form16
 
         Label1.Text = "Serv:. " + NombreServSQL() + "   Ruta:. " + CarpResp
         PictureBox2.Visible = False
-        ' HacerRespaldo sets control properties from the worker thread, and with this check on,
-        ' the debugger throws InvalidOperationException on those calls.
+        ' HacerRespaldo passes its control updates from the worker thread to the UI thread through Invoke.
         Control.CheckForIllegalCrossThreadCalls = False
     End Sub
 
@@ -34,39 +33,63 @@ Public Class Form16
     ''' </summary>
     Sub HacerRespaldo()
         Dim RPTAD As String = ""
-        PictureBox2.Visible = True
-        Button1.Enabled = False
-        PictureBox4.Enabled = False
-        RichTextBox1.Refresh()
+        EnUI(Sub()
+                 PictureBox2.Visible = True
+                 Button1.Enabled = False
+                 PictureBox4.Enabled = False
+                 RichTextBox1.Refresh()
+             End Sub)
 
         RPTAD = CrearCarpetaRespaldos() + vbNewLine
-        RichTextBox1.Text = RPTAD
-        RichTextBox1.Refresh()
+        EnUI(Sub()
+                 RichTextBox1.Text = RPTAD
+                 RichTextBox1.Refresh()
+             End Sub)
 
         Dim RPTAdmin As String = RespaldosAdmin(DesBD_ADM)
-        RichTextBox1.Refresh()
-        RichTextBox1.Visible = True
+        EnUI(Sub()
+                 RichTextBox1.Refresh()
+                 RichTextBox1.Visible = True
+             End Sub)
         RPTAD += RPTAdmin + vbNewLine
 
-        RichTextBox1.Text = RPTAD + vbNewLine
-        RichTextBox1.Refresh()
+        EnUI(Sub()
+                 RichTextBox1.Text = RPTAD + vbNewLine
+                 RichTextBox1.Refresh()
+             End Sub)
 
         Dim RPTNom As String = RespaldosNomina()
-        RichTextBox1.Refresh()
-        RichTextBox1.Visible = True
+        EnUI(Sub()
+                 RichTextBox1.Refresh()
+                 RichTextBox1.Visible = True
+             End Sub)
         RPTAD += RPTNom + vbNewLine
 
-        RichTextBox1.Text = RPTAD + vbNewLine
-        RichTextBox1.Refresh()
+        EnUI(Sub()
+                 RichTextBox1.Text = RPTAD + vbNewLine
+                 RichTextBox1.Refresh()
+             End Sub)
 
         Dim RPTContab As String = RespaldosContab()
-        RichTextBox1.Refresh()
-        RichTextBox1.Visible = True
+        EnUI(Sub()
+                 RichTextBox1.Refresh()
+                 RichTextBox1.Visible = True
+             End Sub)
         RPTAD += RPTContab + vbNewLine
 
-        RichTextBox1.Text = RPTAD + vbNewLine
-        RichTextBox1.Refresh()
+        EnUI(Sub()
+                 RichTextBox1.Text = RPTAD + vbNewLine
+                 RichTextBox1.Refresh()
+             End Sub)
 
+    End Sub
+
+    Private Sub EnUI(accion As MethodInvoker)
+        If Me.InvokeRequired Then
+            Me.Invoke(accion)
+        Else
+            accion()
+        End If
     End Sub
 
     Sub CargarDirectorio()
@@ -89,7 +112,7 @@ Public Class Form16
 
     ''' <summary>
     ''' Runs on the UI thread after DoWork ends, even if HacerRespaldo threw (the exception goes to
-    ''' e.Error), so the controls are always re-enabled and the audit entry is always written.
+    ''' e.Error), so the controls are always re-enabled; the audit entry is written only on success.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         PictureBox2.Visible = False
@@ -98,7 +121,11 @@ Public Class Form16
         CargarDirectorio()
         ' Must follow the backup, since the audit text is read from RichTextBox1 and holds each
         ' step's result.
-        RegistroAudi()
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+        Else
+            RegistroAudi()
+        End If
     End Sub
 
     Sub RegistroAudi()
