@@ -211,6 +211,9 @@ Public Class Form19
     Private Sub TreeView_DragDrop(sender As Object, e As DragEventArgs) Handles TreeView1.DragDrop
         Dim Resp As String
         Dim Tam As Integer = 1
+        Dim ArbolDrop As TreeView = CType(sender, TreeView)
+        Dim NodoDrop As TreeNode = ArbolDrop.GetNodeAt(ArbolDrop.PointToClient(New Point(e.X, e.Y)))
+        If NodoOrigen Is Nothing OrElse NodoDrop Is Nothing OrElse Not (NodoOrigen.Level > NodoDrop.Level And NodoDrop.Level > 0) Then Exit Sub
         Resp = RespPreguntaOtros(Tam)
         If Resp = "Si" Then
             Autorizado = "2"
@@ -411,7 +414,7 @@ Public Class Form19
     Private Sub TreeView2_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView2.NodeMouseClick
 
         If Not IsNothing(TreeView2.SelectedNode) Then
-            Dim Nivel As Integer = TreeView2.SelectedNode.Level
+            Dim Nivel As Integer = e.Node.Level
             TreeView2.SelectedNode = e.Node
             If e.Button.ToString = "Right" Then
                 ' Access can be changed on modules and submodules, never on the root.
@@ -567,8 +570,8 @@ Public Class Form19
     End Sub
     ''' <summary>
     ''' Nothing is logged when ResulAudi is empty. The date is sent as eight digits, year, month,
-    ''' day. NivelOrigen is set only by a drag move, so other entry types pass whatever the last
-    ''' move left, or Nothing.
+    ''' day. NivelOrigen is set only by a drag move and is cleared after each entry, so other
+    ''' entry types pass Nothing.
     ''' </summary>
     Sub RegistroAudi()
         Modulo = "Roles"
@@ -576,6 +579,7 @@ Public Class Form19
         If Not ResulAudi = "" Then
             InsertarRegAudi(Caso, NivelOrigen, NivelDestino, Format(Now, "yyyyMMdd"), Modulo)
         End If
+        NivelOrigen = Nothing
 
     End Sub
 End Class
