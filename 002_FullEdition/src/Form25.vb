@@ -11,6 +11,8 @@ Public Class Form25
     Private RIF As String
 
     Private NH As Integer
+    Private XmlCreado As Boolean
+    Private CorreoOk As Boolean
 
     Private ex As Integer
     Private ey As Integer
@@ -22,7 +24,7 @@ Public Class Form25
         ' use its formats, including the decimal comma.
         Application.CurrentCulture = New CultureInfo("es-ES")
         Configuracion_Regional_Personalizado()
-        ' This lets ReportCorreo touch PanelMail and the grid from the BackgroundWorker thread.
+        ' Cross-thread checks are turned off for this form.
         CheckForIllegalCrossThreadCalls = False
 
         PanelMail.Visible = False
@@ -217,11 +219,13 @@ Public Class Form25
                         Dim Ruta As String = SaveFileDialog1.FileName
 
                         ' DATAGRIDVIEW_TO_XML shows its own errors and does not rethrow them.
-                        ' Limpiar and the audit record still run when writing the file failed.
+                        ' Limpiar and the audit record run only when the file was written.
                         DATAGRIDVIEW_TO_XML(TransRet, Ruta)
-                        Limpiar()
-                        TipoReg = "Crear XML"
-                        RegistroAudi()
+                        If XmlCreado Then
+                            Limpiar()
+                            TipoReg = "Crear XML"
+                            RegistroAudi()
+                        End If
                     Else
 
                     End If
@@ -445,6 +449,12 @@ Public Class Form25
             ApagPrendDateTimePicker(Me, True)
         Catch ex As Exception
 
+            If Libro IsNot Nothing Then
+                Libro.DisplayAlerts = False
+                Libro.Quit()
+                Libro = Nothing
+            End If
+
             '*Si ocurrion un error se lo comunicamos
             Boton1.Visible = True
             Label3.Text = "Error" & vbNewLine & ex.Message
@@ -582,6 +592,7 @@ Public Class Form25
 
     Private Sub DATAGRIDVIEW_TO_XML(ByVal DGV As DataGridView, ByVal Ruta As String)
         '*Intentamos crear el documento XML
+        XmlCreado = False
         Try
 
             ' RifAgente carries the company RIF from CargarDatosEmpresa with its hyphens removed.
@@ -673,6 +684,7 @@ Public Class Form25
             Next
             DataWriter.Close()
 
+            XmlCreado = True
             MsgBox("Archivo Generado correctamente en la siguiente dirección:" & Chr(13) & Ruta, MsgBoxStyle.Information)
 
         Catch ex As Exception
@@ -806,22 +818,25 @@ Public Class Form25
         ReportCorreo()
     End Sub
     Public Sub ReportCorreo()
+        CorreoOk = False
         Try
 
             'Siempre que se invoke se muestra el progress
-            PanelMail.Visible = True
-            If TransRet.RowCount > 0 Then
+            Me.Invoke(New MethodInvoker(Sub() PanelMail.Visible = True))
+            If CInt(Me.Invoke(New Func(Of Integer)(Function() TransRet.RowCount))) > 0 Then
 
-                Dim FilaImp As DataGridViewRow = TransRet.CurrentRow
+                Dim FilaImp As DataGridViewRow = CType(Me.Invoke(New Func(Of DataGridViewRow)(Function() TransRet.CurrentRow)), DataGridViewRow)
                 If FilaImp IsNot Nothing Then
 
                     'Asignando el nombre del reporte segun la opcion
                     RepNombre = ReportName("Retención de impuesto")
-                    RepNroUnico = FilaImp.Cells("NroUnico").FormattedValue
-                    RepNumeroD = FilaImp.Cells("NumeroFactura").FormattedValue
+                    Me.Invoke(New MethodInvoker(Sub()
+                                                    RepNroUnico = FilaImp.Cells("NroUnico").FormattedValue
+                                                    RepNumeroD = FilaImp.Cells("NumeroFactura").FormattedValue
 
-                    CodProvClie = FilaImp.Cells("CodProv").FormattedValue
-                    RepEmail = FilaImp.Cells("Email").FormattedValue
+                                                    CodProvClie = FilaImp.Cells("CodProv").FormattedValue
+                                                    RepEmail = FilaImp.Cells("Email").FormattedValue
+                                                End Sub))
 
                     My.Computer.FileSystem.CreateDirectory(RutReportEmail)
 
@@ -839,6 +854,7 @@ Public Class Form25
 
                 End If
             End If
+            CorreoOk = True
 
         Catch x As Exception
             MessageBox.Show(x.Message, "Error report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -846,12 +862,14 @@ Public Class Form25
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        ' This runs on the UI thread after ReportCorreo. Report_Email opens even when ReportCorreo
-        ' caught an error and made no PDF.
+        ' This runs on the UI thread after ReportCorreo. Report_Email opens only when ReportCorreo
+        ' finished without an error.
         FiltroBusq2 = "Proveedores"
         PanelMail.Visible = False
-        Report_Email.ShowDialog()
-        Report_Email.Close()
+        If CorreoOk Then
+            Report_Email.ShowDialog()
+            Report_Email.Close()
+        End If
     End Sub
 
 End Class

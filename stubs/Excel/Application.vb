@@ -8,6 +8,13 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Workbooks As New Workbooks()
         ' No window is shown; the value is only kept.
         Public Property Visible As Boolean
+        ' There are no prompts to show; the value is only kept.
+        Public Property DisplayAlerts As Boolean
+
+        ' Ends the instance: its workbooks are dropped from memory unsaved.
+        Public Sub Quit()
+            Workbooks.Cerrar()
+        End Sub
     End Class
 
     Public Class Workbooks
@@ -26,6 +33,13 @@ Namespace Microsoft.Office.Interop.Excel
             _libros.Add(libro)
             Return libro
         End Function
+
+        Friend Sub Cerrar()
+            For Each libro In _libros
+                libro.Libro.Dispose()
+            Next
+            _libros.Clear()
+        End Sub
     End Class
 
     Public Class Workbook
