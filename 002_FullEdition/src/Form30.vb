@@ -16,6 +16,7 @@ Public Class Form30
     ''' </summary>
     Dim ex, ey As Integer
     Dim Arrastre As Boolean
+    Dim ErrorCorreo As Boolean
 
     Private Sub Form30_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The es-ES culture is set first because every amount shown and written depends on it.
@@ -374,6 +375,7 @@ Public Class Form30
             ' IsBusy keeps a second click from restarting a running check. Cancellation support is
             ' switched on so BtnAcep1 can stop it.
             If Not BackgroundWorker2.IsBusy Then
+                TransRet.Enabled = False
                 BackgroundWorker2.WorkerSupportsCancellation = True
                 BackgroundWorker2.RunWorkerAsync()
             End If
@@ -386,6 +388,7 @@ Public Class Form30
 
         If TransRet.RowCount > 0 Then
             If Not BackgroundWorker3.IsBusy Then
+                TransRet.Enabled = False
                 BackgroundWorker3.WorkerSupportsCancellation = True
                 BackgroundWorker3.RunWorkerAsync()
             End If
@@ -421,8 +424,8 @@ Public Class Form30
             Panel1.Top = (Me.Height - Panel1.Height) / 2
             Panel1.Refresh()
 
-            ' Without the local RNC file nothing is checked and the closing steps below are
-            ' skipped. RunWorkerCompleted still hides the panel.
+            ' Without the local RNC file nothing is checked; the controls are enabled again and
+            ' RunWorkerCompleted hides the panel.
             If IO.File.Exists(RutaArchRNC) Then
                 For i = 0 To TransRet.Rows.Count - 1
                     Dim fila As DataGridViewRow = Me.TransRet.Rows(i)
@@ -462,6 +465,10 @@ Public Class Form30
                 Texto3.Refresh()
                 Panel1.Visible = False
                 BtnAcep1.Visible = True
+                ApagPrendButton(Me, True)
+                ApagPrendComboBox(Me, True)
+                ApagPrendDateTimePicker(Me, True)
+            Else
                 ApagPrendButton(Me, True)
                 ApagPrendComboBox(Me, True)
                 ApagPrendDateTimePicker(Me, True)
@@ -546,6 +553,10 @@ Public Class Form30
                 ApagPrendButton(Me, True)
                 ApagPrendComboBox(Me, True)
                 ApagPrendDateTimePicker(Me, True)
+            Else
+                ApagPrendButton(Me, True)
+                ApagPrendComboBox(Me, True)
+                ApagPrendDateTimePicker(Me, True)
             End If
         End If
     End Sub
@@ -557,6 +568,7 @@ Public Class Form30
         ' The writer replaces any existing file at Ruta. By the StreamWriter default it writes
         ' UTF-8 without a byte-order mark.
         Dim escribir As New System.IO.StreamWriter(Ruta)
+        Try
         Dim LineaCab As String
         Dim LineaDet As String
         Dim Delimit As String = "|"
@@ -619,7 +631,9 @@ Public Class Form30
 
             escribir.WriteLine(LineaDet)
         Next
-        escribir.Close()
+        Finally
+            escribir.Close()
+        End Try
         MsgBox("Formato  " & Formato & "  Creado con exito", vbInformation)
     End Sub
     Private Sub FORMATO_607_TXT_DGV(DGV As DataGridView, Ruta As String)
@@ -806,6 +820,10 @@ Public Class Form30
         Catch ex As Exception
             Dim Mensage As String = ""
             Boton1.Visible = True
+            If MiExcel IsNot Nothing Then
+                MiExcel.DisplayAlerts = False
+                MiExcel.Quit()
+            End If
             Mensage = "Error" & vbCrLf & ex.Message
             Label3.Text = Mensage
             Label3.Refresh()
@@ -1122,21 +1140,26 @@ Public Class Form30
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         PanelMail.Visible = False
-        Report_Email.ShowDialog()
-        Report_Email.Close()
+        If Not ErrorCorreo Then
+            Report_Email.ShowDialog()
+            Report_Email.Close()
+        End If
         BotonPres = ""
     End Sub
     Private Sub BackgroundWorker2_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
         Panel1.Visible = False
+        TransRet.Enabled = True
         BotonPres = ""
     End Sub
     Private Sub BackgroundWorker3_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker3.RunWorkerCompleted
         Panel1.Visible = False
+        TransRet.Enabled = True
         BotonPres = ""
     End Sub
 
     Sub ReportCorreo()
         Try
+            ErrorCorreo = False
             PanelMail.Visible = True
             If TransRet.RowCount > 0 Then
                 ActulizaParamReporte()
@@ -1155,6 +1178,7 @@ Public Class Form30
                 Call ImprimirRPT("0", RepNombre, RutaPrimerDoc, "1", "NumeroD,TipoCom,TipoFac,CodProv,CodClie", "'" & RepNumeroD & "','" & RepTipoCom & "','" & RepTipoFac & "','" & RepCodProv & "','" & RepCodClie & "'", "=,=,=,=,=", "PDF")
             End If
         Catch ex As Exception
+            ErrorCorreo = True
             MessageBox.Show(ex.Message, "Error report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
