@@ -22,8 +22,8 @@ Public Class Form34
         ' being set first.
         Application.CurrentCulture = New System.Globalization.CultureInfo("es-ES")
         Configuracion_Regional_Personalizado()
-        ' ReportCorreo runs on the BackgroundWorker thread, where it reads TransRet and shows
-        ' PanelMail. This setting stops those calls from throwing.
+        ' ReportCorreo runs on the BackgroundWorker thread and reaches TransRet and PanelMail
+        ' through Invoke. This setting turns off the cross-thread check for the form's controls.
         Control.CheckForIllegalCrossThreadCalls = False
         PanelMail.Visible = False
         Permisologia.CodMod = "20"
@@ -121,7 +121,7 @@ Public Class Form34
     ''' characters. An existing file at Ruta is overwritten.
     ''' </summary>
     Private Sub RETENIVA_TXT_DGV(DGV As DataGridView, Ruta As String)
-        Dim Escribir As New System.IO.StreamWriter(Ruta)
+        Using Escribir As New System.IO.StreamWriter(Ruta)
         Dim Linea As String
         Dim Tab As String = vbTab
         ' The company RIF from Label1 loses its hyphens and is cut to 10 characters. It opens
@@ -150,7 +150,7 @@ Public Class Form34
             Linea = RetenRif + Periodo + FechaRet + TransAdq + TipoDoc + NumProvCli + NumDoc + NumCtrol + TotFactAdq + BaseImp + MontoRet + DocAfec + ComprRet + MtoExento + AlicIVA + "0"
             Escribir.WriteLine(Linea)
         Next
-        Escribir.Close()
+        End Using
         MsgBox("Formato Creado con exito", MsgBoxStyle.Information)
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -301,6 +301,11 @@ Public Class Form34
             ApagPrendComboBox(Me, True)
             ApagPrendDateTimePicker(Me, True)
         Catch ex As Exception
+            If x IsNot Nothing Then
+                x.DisplayAlerts = False
+                x.Quit()
+                x = Nothing
+            End If
             Boton1.Visible = True
             Label3.Text = "Error" + vbCrLf + ex.Message
             Label3.Refresh()
@@ -424,15 +429,20 @@ Public Class Form34
 
     Sub ReportCorreo()
         Try
-            PanelMail.Visible = True
-            If TransRet.RowCount > 0 Then
-                Dim selectedRow As DataGridViewRow = TransRet.CurrentRow
+            Dim selectedRow As DataGridViewRow = Nothing
+            Me.Invoke(Sub()
+                          PanelMail.Visible = True
+                          If TransRet.RowCount > 0 Then selectedRow = TransRet.CurrentRow
+                          If selectedRow IsNot Nothing Then
+                              RepNombre = ReportName("Retención de I.V.A.")
+                              RepNroUnico = selectedRow.Cells("NroUnico").FormattedValue
+                              RepNumeroD = selectedRow.Cells("NroReten").FormattedValue
+                              CodProvClie = selectedRow.Cells("CodProv").FormattedValue
+                              RepEmail = selectedRow.Cells("Email").FormattedValue
+                          End If
+                      End Sub)
+            If True Then
                 If selectedRow IsNot Nothing Then
-                    RepNombre = ReportName("Retención de I.V.A.")
-                    RepNroUnico = selectedRow.Cells("NroUnico").FormattedValue
-                    RepNumeroD = selectedRow.Cells("NroReten").FormattedValue
-                    CodProvClie = selectedRow.Cells("CodProv").FormattedValue
-                    RepEmail = selectedRow.Cells("Email").FormattedValue
                     ' Every PDF in RutReportEmail is removed, so only the report generated below
                     ' remains there. RutReportEmail must end with a path separator for the file
                     ' name built next.
