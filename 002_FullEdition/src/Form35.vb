@@ -230,6 +230,11 @@ Public Class Form35
             ApagPrendComboBox(Me, True)
             ApagPrendDateTimePicker(Me, True)
         Catch ex As Exception
+            If ExcelApp IsNot Nothing Then
+                ExcelApp.DisplayAlerts = False
+                ExcelApp.Quit()
+                ExcelApp = Nothing
+            End If
             Boton1.Visible = True
             Label3.Text = "Error" & vbCrLf & ex.Message
             Label3.Refresh()
