@@ -261,6 +261,8 @@ Public Class Form40
             TextBox7.Enabled = False
             TextBox8.Enabled = False
             CheckBox3.Enabled = False
+        ElseIf CheckBox3.Checked = False Then
+            TextBox8.Enabled = False
         End If
     End Sub
 
@@ -528,7 +530,7 @@ Public Class Form40
                 MsgBox("El nivel de este Usuario no permite autorizar cambios", MsgBoxStyle.Critical)
             Else
                 MsgBox("No tiene permiso para modificar datos de clientes", MsgBoxStyle.Critical)
-                End
+                Exit Sub
             End If
         End If
     End Sub
@@ -591,7 +593,9 @@ Public Class Form40
 
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             Dim selectedFile As String = OpenFileDialog1.FileName
-            PictureBox2.Image = System.Drawing.Image.FromFile(selectedFile)
+            Dim ImagenAnt As System.Drawing.Image = PictureBox2.Image
+            PictureBox2.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(selectedFile)))
+            If ImagenAnt IsNot Nothing Then ImagenAnt.Dispose()
         End If
 
     End Sub
