@@ -135,8 +135,9 @@ Public Class Form46
     End Sub
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         ' Import replaces the whole grid source, so rows typed in earlier are dropped. A cancelled
-        ' or failed import returns Nothing and leaves the grid without rows.
-        MultiData.DataSource = ImportarExcel()
+        ' or failed import returns Nothing and leaves the grid as it was.
+        Dim Importado As DataTable = ImportarExcel()
+        If Importado IsNot Nothing Then MultiData.DataSource = Importado
         If MultiData.Rows.Count > 0 Then
             For Each FL As DataGridViewRow In MultiData.Rows
                 If FL.Cells("MontoOperacion").FormattedValue = "" Then
@@ -193,6 +194,7 @@ Public Class Form46
                 System.Diagnostics.Process.Start("http://www.downloads-host.example/file/AccessDatabaseEngine_2007_X64.exe")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, vbExclamation)
         End Try
     End Sub
     Function ImportarExcel() As DataTable
@@ -208,9 +210,9 @@ Public Class Form46
                 RutaExcel = OpenFileDialog1.FileName
             End If
             If RutaExcel <> "" Then
-                Dim extension As String = Path.GetExtension(RutaExcel)
+                Dim extension As String = Path.GetExtension(RutaExcel).ToLowerInvariant()
                 conn = "Data Source=" & RutaExcel
-                ' The extension check is case-sensitive, so ".XLSX" is rejected.
+                ' The extension is compared in lower case, so ".XLSX" is accepted too.
                 If extension = ".xls" Then
                     ' HDR=YES reads the first row as column names, which are the names
                     ' ExportarExcel writes, so an exported workbook can be imported again. IMEX=1
@@ -328,6 +330,11 @@ Public Class Form46
             Boton1.Visible = True
             ApagPrendButton(Me, True)
         Catch ex As Exception
+            If xlApp IsNot Nothing Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+                xlApp = Nothing
+            End If
             Boton1.Visible = True
             Button7.Visible = True
             Label3.Text = "Error" & vbCrLf & ex.Message
