@@ -3,6 +3,7 @@ Public Class Form56
     Dim ex, ey As Integer
     Dim Arrastre As Boolean
     Dim NombVista As String
+    Dim FuenteCelda As Font
 
     Private Sub Form56_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -47,7 +48,10 @@ Public Class Form56
 
     Private Sub Correlativos_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataCorrel.CellFormatting
         ' This overrides the 12-point default cell style from the designer with 8 points.
-        e.CellStyle.Font = New Font(e.CellStyle.Font.Name, 8, FontStyle.Regular)
+        If FuenteCelda Is Nothing OrElse FuenteCelda.Name <> e.CellStyle.Font.Name Then
+            FuenteCelda = New Font(e.CellStyle.Font.Name, 8, FontStyle.Regular)
+        End If
+        e.CellStyle.Font = FuenteCelda
     End Sub
 
     'Cerramos el form
@@ -177,6 +181,7 @@ Public Class Form56
 
     Private Sub DataCorrel_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DataCorrel.EditingControlShowing
         Dim tx As TextBox = CType(e.Control, TextBox)
+        RemoveHandler tx.KeyPress, AddressOf Validar_Keypress
         AddHandler tx.KeyPress, AddressOf Validar_Keypress
     End Sub
 
