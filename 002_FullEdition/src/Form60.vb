@@ -2,6 +2,7 @@ Imports System.Drawing.Printing
 
 Public Class Form60
     Private Param1, Param2 As String
+    Private FuenteCelda As Font
 
     Private Sub Form60_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The es-ES culture makes the rate columns use a dot for thousands and a comma for
@@ -26,6 +27,7 @@ Public Class Form60
         FecFin = Format(DateTimePicker2.Value, "yyyyMMdd")
 
         Me.HistData.DataSource = Factor.MostrarHistorialTasas(Doc, FecIni, FecFin)
+        If Me.HistData.DataSource IsNot Nothing Then VerHistoricos()
         TextBox1.SelectAll()
     End Sub
 
@@ -65,7 +67,10 @@ Public Class Form60
     Private Sub ServProd_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles HistData.CellFormatting
         Dim fontSize As Integer = 8
         ' Every cell is drawn at 8 points, which overrides the 9-point grid style.
-        e.CellStyle.Font = New Font(e.CellStyle.Font.Name, fontSize, FontStyle.Regular)
+        If FuenteCelda Is Nothing Then
+            FuenteCelda = New Font(e.CellStyle.Font.Name, fontSize, FontStyle.Regular)
+        End If
+        e.CellStyle.Font = FuenteCelda
     End Sub
 
     Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
