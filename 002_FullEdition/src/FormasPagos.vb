@@ -46,6 +46,7 @@ Module FormasPagos
         End Try
     End Sub
     Sub Crear_VW_ADM_TRANS_VENTAS_INST_PAGO_FE()
+        Dim CodTarj As String = VerCampCodTarj()
         Conexion()
         ' Every sales payment appears as one row per document, instrument, description and day.
         ' Invoice payments come from SAIPAVTA (only TipoFac 'A'), and receivable payments come
@@ -62,7 +63,7 @@ WITH FormasPago AS(
 	--SELECT '-EFE-' CodTarj,'EFECTIVO'Descrip,'EFECTIVO' DesTarj,CancelE + Cambio Monto,0 IGTF,Factor,NumeroD,TipoFac,NroTurno FROM SAFACT UNION ALL
 	SELECT
 		'PAG' TipoDoc,F.CodClie,F.Descrip Cliente,
-		A.NumeroD,A.TipoFac,A.CodTarj,B.Descrip DesTarj,
+		A.NumeroD,A.TipoFac,A." & CodTarj & " CodTarj,B.Descrip DesTarj,
 		CASE WHEN 
 		ISNULL(B.Descrip,A.Descrip)=ISNULL(A.Descrip,'') THEN A.Descrip ELSE
 		ISNULL(B.Descrip,A.Descrip) + IIF(ISNULL(A.Descrip,'')='','',' - ' + ISNULL(A.Descrip,'')) END Descrip,
@@ -71,7 +72,7 @@ WITH FormasPago AS(
 		A.ImpuestoD,A.Factor,A.TipoTra,F.MtoTotal MtoFac,
 		CAST(FLOOR(CAST(ISNULL(A.FechaE,F.FechaE) AS FLOAT)) AS DATETIME) FechaE
 	FROM SAIPAVTA A
-		LEFT JOIN SATARJ B ON B.CodTarj=A.CodTarj
+		LEFT JOIN SATARJ B ON B.CodTarj=A." & CodTarj & "
 		INNER JOIN SAFACT F ON F.NumeroD=A.NumeroD AND F.TipoFac=A.TipoFac
 	WHERE A.TipoFac='A'
 UNION ALL
@@ -365,7 +366,7 @@ IF NOT EXISTS(SELECT * FROM SAACXC WHERE CodClie=@CodClie AND NumeroN=@NumeroD A
                 CancelI,CancelA,CancelE,CancelC,CancelT,CancelG,CancelP
 		        FROM SAFACT WHERE TipoFac='A' AND CodClie=@CodClie AND NumeroD=@NumeroD
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
-                SET @NROUNICOCXC=IDENT_CURRENT('SAACXC');
+                SET @NROUNICOCXC=SCOPE_IDENTITY();
         INSERT INTO SAPAGCXC 
             (CodSucu,NroPpal,NroRegi,CodClie,TipoCxc,MontoDocA,Monto,NumeroD,Descrip,FechaE,FechaO,BaseImpo)
             VALUES (@CODSUCU,@NROUNICOCXC,@NumReg,@CodClie,'10',@Contado, @MTOPAGADO,@NumeroD,'PAGO FACTURA NRO. '+ @NumeroD,@FechaE,@FechaE,@MTOPAGADO);
@@ -404,7 +405,7 @@ IF NOT EXISTS(SELECT * FROM SAACXC WHERE CodClie=@CodClie AND NumeroN=@NumeroD A
         BEGIN
             DELETE FROM SAIPAVTA WHERE NumeroD = @NumeroD AND TipoFac=@TipoFac AND " & CodTarj & "='-EFE-'
             SET @NUMERRORS=@NUMERRORS+@@ERROR
-		    INSERT INTO SAIPAVTA (CodSucu,TipoFac,NumeroD,CodTarj,Descrip,TipoPag,TipoTra,FechaE,Monto,Factor)
+		    INSERT INTO SAIPAVTA (CodSucu,TipoFac,NumeroD," & CodTarj & ",Descrip,TipoPag,TipoTra,FechaE,Monto,Factor)
 		                   VALUES('00000',@TipoFac,@NumeroD,'-EFE-','EFECTIVO',0,0,@FechaE,@CancelE,1)
             SET @NUMERRORS=@NUMERRORS+@@ERROR
         END
@@ -419,7 +420,7 @@ IF NOT EXISTS(SELECT * FROM SAACXC WHERE CodClie=@CodClie AND NumeroN=@NumeroD A
         BEGIN
             DELETE FROM SAIPAVTA WHERE NumeroD = @NumeroD AND TipoFac=@TipoFac AND TipoPag='5'
             SET @NUMERRORS=@NUMERRORS+@@ERROR
-		    INSERT INTO SAIPAVTA (CodSucu,TipoFac,NumeroD,CodTarj,Descrip,TipoPag,TipoTra,FechaE,Monto,Factor)
+		    INSERT INTO SAIPAVTA (CodSucu,TipoFac,NumeroD," & CodTarj & ",Descrip,TipoPag,TipoTra,FechaE,Monto,Factor)
 		                   VALUES('00000',@TipoFac,@NumeroD,IIF(ISNULL(@CODTARJ,'')='','-CHE-',@CODTARJ),'CHEQUE',5,0,@FechaE,@CancelC,1)
             SET @NUMERRORS=@NUMERRORS+@@ERROR
         END
@@ -957,10 +958,13 @@ SELECT @NUMERRORS AS ERROR,@CodTarj AS CodTarj,@NumeroT AS NumeroD,@CODBANC AS C
                     cmd.Parameters.AddWithValue("@Monto", Convert.ToDecimal(Row.Cells("Monto").Value))
                     Label3.Text = "Guardando Información espere un momento por favor..."
                     Label3.Refresh()
-                    ' ExecuteNonQuery discards the closing SELECT. A row rolled back with 1005,
-                    ' 1006 or 1007 therefore raises nothing here, and the loop moves on. Only SQL
-                    ' exceptions stop the loop, and they leave the earlier rows committed.
-                    cmd.ExecuteNonQuery()
+                    ' ExecuteScalar reads ERROR from the closing SELECT. A row rolled back with 1005,
+                    ' 1006 or 1007 raises an error here that stops the loop, as SQL exceptions do,
+                    ' and both leave the earlier rows committed.
+                    Dim ErrorFila As Integer = Convert.ToInt32(cmd.ExecuteScalar())
+                    If ErrorFila > 0 Then
+                        Throw New ArgumentException("Error ejecutando acción en base de datos!!!" & vbCrLf & "ERROR: " & ErrorFila.ToString)
+                    End If
                     y = (100 / x) * (i + 1)
                     'Moviendo ProgresBar
                     Label1.Text = Row.Cells("Nombre").Value & " CARGADO..."
@@ -1210,7 +1214,7 @@ SELECT @NUMERRORS AS ERROR,@CodTarj AS CodTarj,@NUMEROT AS NumeroD,@CODBANC AS C
 											VALUES(@CodBanc,@NOpe,0, @CodUsua,@CodEsta,3,@NUMEROT,@FechaE,@FechaF,@TIPODES,1, @CodTarj,@DesTarj,'',GETDATE(),GETDATE(),-@Monto,-@Monto,@NumeroB)
 									SET @NUMERRORS=@NUMERRORS+@@ERROR;
 								--------------------------------------------------------------------------------------------------------------------
-								UPDATE SBBANC SET SaldoAct=SaldoAct+@Monto WHERE CodBanc=@CODBANC
+								UPDATE SBBANC SET SaldoAct=SaldoAct-@Monto WHERE CodBanc=@CODBANC
 									SET @NUMERRORS=@NUMERRORS+@@ERROR;
 								UPDATE SBCONF SET NOpe4=@NOpe4+1
 									SET @NUMERRORS=@NUMERRORS+@@ERROR;
@@ -1254,7 +1258,10 @@ SELECT @NUMERRORS AS ERROR,@CodTarj AS CodTarj,@NUMEROT AS NumeroD,@CODBANC AS C
                     cmd.Parameters.AddWithValue("@Monto", Convert.ToDecimal(Row.Cells("Monto").Value))
                     Label3.Text = "Guardando Información espere un momento por favor..."
                     Label3.Refresh()
-                    cmd.ExecuteNonQuery()
+                    Dim ErrorFila As Integer = Convert.ToInt32(cmd.ExecuteScalar())
+                    If ErrorFila > 0 Then
+                        Throw New ArgumentException("Error ejecutando acción en base de datos!!!" & vbCrLf & "ERROR: " & ErrorFila.ToString)
+                    End If
                     y = (100 / x) * (i + 1)
                     'Moviendo ProgresBar
                     Label1.Text = Row.Cells("Nombre").Value & " CARGADO..."

@@ -60,7 +60,7 @@ Class Interpreter
     Private ReadOnly Cursors As New Dictionary(Of String, Cursor)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly Active As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly ColTypes As New Dictionary(Of String, Dictionary(Of String, Var))(StringComparer.OrdinalIgnoreCase)
-    Private Modules As List(Of Object()), TranCount As Integer, LastError As Integer, FetchStatus As Integer = -1, RowCount As Long, Seq As Integer
+    Private Modules As List(Of Object()), TranCount As Integer, LastError As Integer, FetchStatus As Integer = -1, RowCount As Long, Seq As Integer, ScopeIdentity As Object
 
     Sub New(e As Engine)
         Eng = e : Current = Me
@@ -443,6 +443,7 @@ Class Interpreter
             Case TypeOf f Is FunctionCall
                 Dim c = CType(f, FunctionCall)
                 If IsFunction(c.FunctionName.Value) Then Return "T_UDF(" & Literal(c.FunctionName.Value) & String.Concat(c.Parameters.Select(Function(p) ", " & Emit(p, fr))) & ")"
+                If c.FunctionName.Value.Equals("SCOPE_IDENTITY", StringComparison.OrdinalIgnoreCase) Then Return If(ScopeIdentity Is Nothing, "NULL", CStr(ScopeIdentity))
                 If c.CallTarget IsNot Nothing Then Throw New SqlError(4121, "Cannot find the user-defined function " & Original(c.CallTarget) & c.FunctionName.Value & " (the SQL Server stand-in has no XML methods).")
         End Select
         Return Emit(f, fr, f)
@@ -672,6 +673,7 @@ Class Interpreter
         If trs.Count = 0 Then
             Dim r As Result = Q(sql, fr)
             RowCount = r.Count : fr.Results.Add(r)
+            KeepIdentity(table, kind)
             Return
         End If
         Seq += 1
@@ -688,7 +690,8 @@ Class Interpreter
         Finally
             Q("DROP TRIGGER IF EXISTS temp." & cap, fr)
         End Try
-        Dim rc As Long = RowCount
+        KeepIdentity(table, kind)
+        Dim rc As Long = RowCount, id As Object = ScopeIdentity
         For Each tr In trs
             Dim body = CType(Parse(CStr(Eng.Sqlite("SELECT body FROM sysmodules WHERE name = @n", New Dictionary(Of String, Object) From {{"n", tr(0)}}).Rows(0)(0))).Batches(0).Statements(0), TriggerStatementBody)
             Dim tf As New Frame With {.Results = fr.Results}
@@ -701,7 +704,13 @@ Class Interpreter
             End Try
         Next
         Q("DROP TABLE IF EXISTS " & ins, fr) : Q("DROP TABLE IF EXISTS " & del, fr)
-        RowCount = rc
+        RowCount = rc : ScopeIdentity = id
+    End Sub
+
+    ' SCOPE_IDENTITY: the identity of the batch's own last insert into a table with one; its triggers' inserts don't count.
+    Sub KeepIdentity(table As String, kind As String)
+        If kind <> "INSERT" OrElse RowCount = 0 OrElse Eng.Sqlite("SELECT 1 FROM sqlite_sequence WHERE name = @n", New Dictionary(Of String, Object) From {{"n", table.Trim("["c, "]"c)}}).Rows.Count = 0 Then Return
+        ScopeIdentity = Eng.Sqlite("SELECT last_insert_rowid()", New Dictionary(Of String, Object)).Rows(0)(0)
     End Sub
 
     ' MERGE: the source rows are kept in a temporary table, paired with the target rows that the ON condition matches,
