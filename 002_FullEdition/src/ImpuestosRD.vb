@@ -89,7 +89,7 @@ Module ImpuestosRD
 		--------------------------------------------------------------------------------------------------------------------------
 		A.Monto-(A.Descto1+Descto2) Total_Compra,
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'IT%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT%' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND
@@ -99,19 +99,19 @@ Module ImpuestosRD
 		0 RetItbis_349,
 		----------------------------------------------ITBIS---------------------------------------------------------------------
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'C%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT__C' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND 
 												(T.NumeroD=A.NumeroD)),0), 0) Itbis_Costo, 
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'IT%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT%' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND 
 												(T.NumeroD=A.NumeroD)),0), 0) -
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'C%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT__C' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND 
@@ -160,9 +160,9 @@ Module ImpuestosRD
 	LEFT JOIN (SELECT
 					FAC.NumeroD,
 					FAC.CodProv,
-					RET.CodOper,
-					RET.CodRete,
-					ISNULL(SUBSTRING(ISNULL(RET.CodOper,''),1,2) +' - '+ OPE.Descrip,'') DesRetISR,
+					MAX(RET.CodOper) CodOper,
+					MAX(RET.CodRete) CodRete,
+					MAX(ISNULL(SUBSTRING(ISNULL(RET.CodOper,''),1,2) +' - '+ OPE.Descrip,'')) DesRetISR,
 					MAX(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME)) FechaE,
 					MAX(FORMAT(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME),'yyyyMM')) PeriodoISR,
 					MAX(FORMAT(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME),'dd')) DiaRetISR,
@@ -171,7 +171,7 @@ Module ImpuestosRD
 					INNER JOIN SAPAGCXP RET ON FAC.NroUnico=RET.NroRegi
 					LEFT JOIN  SAOPER   OPE ON OPE.CodOper=RET.CodOper
 				WHERE RET.EsReten=1 AND ISNULL(CodRete,'')<>'' --AND RET.TipoCxP=21 AND
-				GROUP BY FAC.NumeroD,FAC.CodProv,RET.CodOper,RET.CodRete,OPE.Descrip
+				GROUP BY FAC.NumeroD,FAC.CodProv
 				) RISR 
 				ON (RISR.NumeroD=A.NumeroD) AND (RISR.CodProv=A.CodProv) 
 	---------------------------RETENCION ITBIS----------------------------------------------------------------------
@@ -275,7 +275,7 @@ Module ImpuestosRD
 		--------------------------------------------------------------------------------------------------------------------------
 		A.Monto-(A.Descto1+Descto2) Total_Compra,
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'IT%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT%' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND
@@ -285,19 +285,19 @@ Module ImpuestosRD
 		0 RetItbis_349,
 		----------------------------------------------ITBIS---------------------------------------------------------------------
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'C%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT__C' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND 
 												(T.NumeroD=A.NumeroD)),0), 0) Itbis_Costo, 
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'IT%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT%' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND 
 												(T.NumeroD=A.NumeroD)),0), 0) -
 		IIF(A.MtoTax>0, ISNULL((SELECT SUM(T.Monto) FROM SATAXCOM T WITH (NOLOCK) 
-										WHERE	(T.CodTaxs LIKE 'C%') AND 
+										WHERE	(T.CodTaxs LIKE 'IT__C' OR T.CodTaxs LIKE 'I__SC') AND 
 												(T.CodProv=A.CodProv) AND 
 												(T.TipoCom=A.TipoCom) AND 
 												(T.CodSucu=A.CodSucu) AND 
