@@ -17,9 +17,10 @@ Module ImpuestosVZLA_ISLR
     ''' </summary>
     Public Function ConexionNom(ByRef CadenaConex_F As String) As Boolean
         Try
-            Dim sCon = New SqlConnection(CadenaConex_F)
-            sCon.Open()
-            ConexionNom = True
+            Using sCon = New SqlConnection(CadenaConex_F)
+                sCon.Open()
+                ConexionNom = True
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al conectar a la nomina", MessageBoxButtons.OK, MessageBoxIcon.Error)
