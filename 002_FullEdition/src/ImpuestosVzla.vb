@@ -120,6 +120,13 @@ Module ImpuestosVZLA
         Catch es As Exception
             MessageBox.Show(es.Message, "Error al MostrarVista Ret IVA_TXT", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+
+            If cnn.State = ConnectionState.Open Then
+
+                cnn.Close()
+
+            End If
         End Try
     End Function
 
