@@ -27,6 +27,7 @@ Module Instalacion
             ' Percentage shown beside each step, e.g. Value 10 with Maximum 100 gives "10 %".
             Dim Porc As String = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Creando base de datos " & Porc
+            Label.Refresh()
 
             'Crear base de datos SaintFE si no existe
             CrearBaseDatos()
@@ -85,6 +86,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Actualizando " & Porc
+            Label.Refresh()
 
             'Crear CajadeActualizaciones
             CajaDeActualizaciones()
@@ -95,6 +97,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Borrando Vistas " & Porc
+            Label.Refresh()
 
             'Borrar vista Edo Cta Clientes
             Compras.BorrarVistaEdoCtasCxP()
@@ -127,6 +130,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Borrando Trigger/Funciones " & Porc
+            Label.Refresh()
             ' Functions, triggers and procedures are dropped here and recreated after the views,
             ' so each one is rebuilt in the current run.
             BorrarFuncionesTrigeerVZLA()
@@ -154,6 +158,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Creando Vistas " & Porc
+            Label.Refresh()
 
             Correlativos.CrearVistaCorrelativos()
             Ventas.CrearVistaEdoCtasCxC()
@@ -185,6 +190,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Creando FN/TR/SP " & Porc
+            Label.Refresh()
             Ventas.CrearTriggerPagoCeroCXC()
             Compras.CrearTriggerPagoCeroCXP()
             Compras.Crear_TR_ADM_ACT_CODPROV_FE()
@@ -210,6 +216,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Insertando Registros " & Porc
+            Label.Refresh()
             InsertarRedeSocialesInicio()
             InsertarModulos()
             ' Form2 active means a connection record is inserted; otherwise the stored version is
@@ -231,6 +238,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Creando Reportes " & Porc
+            Label.Refresh()
 
             CrearReportes()
 
@@ -240,6 +248,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Conectando a la nube " & Porc
+            Label.Refresh()
             If FormActivo(Form2) = "Activo" Then
 
                 Dim Apiweb As String
@@ -264,6 +273,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Modificando Empresa " & Porc
+            Label.Refresh()
             If FormActivo(Form2) = "Activo" Then
                 ' Modified is True only when the user edited TextBox5, so an untouched company is
                 ' not rewritten.
@@ -280,6 +290,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Configurando Parametros " & Porc
+            Label.Refresh()
             If FormActivo(Form2) = "Activo" Then
                 'consultar parametros
                 If MostrarInstal(Estacion).Rows(0).Item("Estatus").ToString = 0 Then
@@ -306,6 +317,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Ejecutando querys de terceros " & Porc
+            Label.Refresh()
 
             EjecutarQuerysTerceros()
 
@@ -314,6 +326,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Eliminando directorios versiones anteriores " & Porc
+            Label.Refresh()
 
 
             'Eliminando directorios de versiones anteriores
@@ -326,6 +339,7 @@ Module Instalacion
 
             Porc = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Conexión Exitosa al " & Porc
+            Label.Refresh()
 
             Panel.Visible = False
             Label.Visible = False
@@ -381,9 +395,9 @@ Module Instalacion
                         End If
                     Next
 
-                    ' Only the first three digits are compared: 129 < 130 deletes that folder, and
+                    ' All collected digits are compared: 129 < 130 deletes that folder, and
                     ' the current folder (130) is kept.
-                    If CInt(Mid(Numero, 1, 3)) < IdVersLong Then
+                    If CLng(Numero) < IdVersLong Then
 
                         Dim Carpeta As String = System.IO.Path.GetFileName(Directories)
 
@@ -464,12 +478,12 @@ Module Instalacion
                 'Creando Acceso directoConsulta
                 Texto.Refresh()
                 Texto.Text = "Creando accesos directos..."
+                Texto.Refresh()
 
                 Dim Nom_PC As String = Environment.UserName
 
-                ' The desktop path is built from the user name under C:\Users, so it points
-                ' elsewhere when the profile folder has another name or location.
-                Dim NomEjecutable As String = "C:\Users\" & Nom_PC & "\Desktop\" & NombreArchivo & ".lnk"
+                ' The desktop path is the current user's desktop folder as reported by the system.
+                Dim NomEjecutable As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), NombreArchivo & ".lnk")
                 Dim WshShell = CreateObject("WScript.Shell")
                 Dim MiAcceso = WshShell.CreateShortcut(NomEjecutable)
                 ' ",0" selects the first icon embedded in the executable.
@@ -482,6 +496,7 @@ Module Instalacion
 
                 Texto.Refresh()
                 Texto.Text = "Accesos directo creado con exito . . ."
+                Texto.Refresh()
 
             End If
 
