@@ -77,6 +77,10 @@ Module Maestro_Cargos
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar cargos", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
