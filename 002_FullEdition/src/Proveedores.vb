@@ -73,7 +73,7 @@ Module Proveedores
         If CodProv_F <> "" Then Filtro = "AND A.CodProv=@CodProv "
         ' The search is a prefix match, because "%" is appended below. For example, "AB" matches
         ' "AB%" in code, ID3, name or email.
-        If Filtro_F <> "" Then Filtro1 = "AND A.CodProv LIKE @Filtro OR A.ID3 LIKE @Filtro OR A.Descrip LIKE @Filtro OR A.Email LIKE @Filtro "
+        If Filtro_F <> "" Then Filtro1 = "AND (A.CodProv LIKE @Filtro OR A.ID3 LIKE @Filtro OR A.Descrip LIKE @Filtro OR A.Email LIKE @Filtro) "
         Try
             Conexion()
 
@@ -100,6 +100,8 @@ Module Proveedores
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar SAPROV", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarProveedores = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -343,7 +345,7 @@ Module Proveedores
         Try
             Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
             If dr.Read() Then
-                Resultado = dr("CodProv")
+                Resultado = CodProv
                 Descrip = dr("Descrip")
             End If
             If Resultado = CodProv Then Resultado = "Ya existe un cliente con este codigo (" & Descrip & ")" Else Resultado = "DISPONIBLE"
