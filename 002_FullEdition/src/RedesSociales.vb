@@ -147,6 +147,7 @@ Module RedesSociales
         Catch es As Exception
             MessageBox.Show(es.Message, "Error al Mostrar Redes Sociales", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally : If cnn.State = ConnectionState.Open Then : cnn.Close() : End If
         End Try
     End Function
 
