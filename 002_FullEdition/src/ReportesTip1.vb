@@ -37,10 +37,11 @@ Public Class ReportesTip1
             Panel2.Visible = True
             ' Disabling the buttons stops a second Btn_Email click while BackgroundWorker1 is
             ' busy, since RunWorkerAsync on a busy worker throws.
-            Btn_Email.Enabled = False : Btn_Pantalla.Enabled = False : Btn_Imprimir.Enabled = False : Btn_Pdf.Enabled = False : PictureBox4.Enabled = False
+            Btn_Email.Enabled = False : Btn_Pantalla.Enabled = False : Btn_Imprimir.Enabled = False : Btn_Pdf.Enabled = False : PictureBox4.Enabled = False : Btn_Whatsapp.Enabled = False
             My.Computer.FileSystem.CreateDirectory(Reportes.RutReportEmail)
             ' Every PDF left in the folder is removed first, so the File.Exists check in
             ' RunWorkerCompleted only passes for a file made by this run.
+            Reportes.RutaPrimerDoc = ""
             For Each _FileADel As String In IO.Directory.GetFiles(Reportes.RutReportEmail, "*.pdf") : IO.File.Delete(_FileADel) : Next
             ' No separator is added, so RutReportEmail must end with one. Example: "C:\Tmp\" &
             ' "Factura" & " Nro " & "00125" & ".pdf" gives "C:\Tmp\Factura Nro 00125.pdf".
@@ -147,7 +148,7 @@ Public Class ReportesTip1
         End If
         Panel2.Visible = False
         ' The buttons come back here, on the UI thread, whether the PDF was created or not.
-        Btn_Email.Enabled = True : Btn_Pantalla.Enabled = True : Btn_Imprimir.Enabled = True : Btn_Pdf.Enabled = True : PictureBox4.Enabled = True
+        Btn_Email.Enabled = True : Btn_Pantalla.Enabled = True : Btn_Imprimir.Enabled = True : Btn_Pdf.Enabled = True : PictureBox4.Enabled = True : Btn_Whatsapp.Enabled = True
         If File.Exists(RutaPrimerDoc) = True Then
             Report_Email.ShowDialog()
             ' ShowDialog only hides the form when it returns, so Close ends it explicitly.
@@ -172,7 +173,7 @@ Public Class ReportesTip1
 
     Private Sub BackgroundWorker2_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
         Panel2.Visible = False
-        Btn_Email.Enabled = True : Btn_Pantalla.Enabled = True : Btn_Imprimir.Enabled = True : Btn_Pdf.Enabled = True : PictureBox4.Enabled = True
+        Btn_Email.Enabled = True : Btn_Pantalla.Enabled = True : Btn_Imprimir.Enabled = True : Btn_Pdf.Enabled = True : PictureBox4.Enabled = True : Btn_Whatsapp.Enabled = True
         If File.Exists(RutaPrimerDoc) = True Then
             ' This popup is hidden, not closed, while Form62 is open, and FormActual keeps its
             ' reference.
