@@ -54,16 +54,18 @@ Public Class ReportesTip2
 
     Sub CrearReporteEnviar()
         Try
-            Parametros()
+            Me.Invoke(New MethodInvoker(Sub()
+                                            Parametros()
 
-            Panel2.Visible = True
-            Utilitarios.ApagPrendTextBox(Me, False)
-            Utilitarios.ApagPrendButton(Me, False)
-            Btn_Email.Enabled = False
-            Btn_Pantalla.Enabled = False
-            Btn_Imprimir.Enabled = False
-            Btn_Pdf.Enabled = False
-            PictureBox4.Enabled = False
+                                            Panel2.Visible = True
+                                            Utilitarios.ApagPrendTextBox(Me, False)
+                                            Utilitarios.ApagPrendButton(Me, False)
+                                            Btn_Email.Enabled = False
+                                            Btn_Pantalla.Enabled = False
+                                            Btn_Imprimir.Enabled = False
+                                            Btn_Pdf.Enabled = False
+                                            PictureBox4.Enabled = False
+                                        End Sub))
 
             My.Computer.FileSystem.CreateDirectory(RutReportEmail)
 
@@ -72,10 +74,12 @@ Public Class ReportesTip2
                 IO.File.Delete(archi)
             Next
 
-            NomR = TextBox1.Text
-            If TextBox1.Text <> TextBox2.Text Then
-                NomR = TextBox1.Text + "_a_" + TextBox2.Text
-            End If
+            Me.Invoke(New MethodInvoker(Sub()
+                                            NomR = TextBox1.Text
+                                            If TextBox1.Text <> TextBox2.Text Then
+                                                NomR = TextBox1.Text + "_a_" + TextBox2.Text
+                                            End If
+                                        End Sub))
 
             Repor_Wha_Nom = RutReportEmail + RepNombre + " Nro " + NomR + ".pdf"
             RutaPrimerDoc = RutReportEmail + RepNombre + " Nro " + NomR + ".pdf"
@@ -83,6 +87,7 @@ Public Class ReportesTip2
             Call ImprimirRPT("1", RepNombre, RutaPrimerDoc, "1", ":NROCASOD,:NROCASOH,:CODUSUA,:CODESTA", "'" + Param1 + "','" + Param2 + "','" + Param3 + "','" + Param4 + "'", ">=,<=,=,=", "PDF")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         End Try
 
     End Sub
@@ -109,6 +114,7 @@ Public Class ReportesTip2
     End Sub
 
     Private Sub Btn_WhatsApp_Click(sender As Object, e As EventArgs) Handles Btn_WhatsApp.Click
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker2.RunWorkerAsync()
     End Sub
     Private Sub Btn_Pantalla_Click(sender As Object, e As EventArgs) Handles Btn_Pantalla.Click
@@ -336,8 +342,10 @@ Public Class ReportesTip2
         Btn_Pdf.Enabled = True
         PictureBox4.Enabled = True
         MultiCorreo = ""
-        Report_Email.ShowDialog()
-        Report_Email.Close()
+        If e.Error Is Nothing Then
+            Report_Email.ShowDialog()
+            Report_Email.Close()
+        End If
         Panel1.Refresh()
         Panel2.Refresh()
         Panel3.Refresh()
@@ -356,7 +364,7 @@ Public Class ReportesTip2
         Btn_Imprimir.Enabled = True
         Btn_Pdf.Enabled = True
         PictureBox4.Enabled = True
-        If File.Exists(RutaPrimerDoc) Then
+        If e.Error Is Nothing AndAlso File.Exists(RutaPrimerDoc) Then
             FormActual = Me
             Me.Hide()
             Form62.ShowDialog()
