@@ -15,9 +15,8 @@ Public Class ReportesTip3
 
     Private Sub ReportesTip3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         System.Windows.Forms.Application.CurrentCulture = New System.Globalization.CultureInfo("es-ES")
-        ' Controls are read and changed from the BackgroundWorker threads (CrearReporteEnviar and
-        ' the DoWork handlers). With this check left on, those accesses throw
-        ' InvalidOperationException under the debugger.
+        ' CrearReporteEnviar hands its control accesses to the UI thread through Invoke. This
+        ' setting is shared by every form in the application.
         Control.CheckForIllegalCrossThreadCalls = False
         Panel2.Visible = False
         TextBox1.Text = RepCodProv
@@ -69,17 +68,19 @@ Public Class ReportesTip3
         Try
 
             ' Input is locked while the worker runs. Both RunWorkerCompleted handlers undo every
-            ' step here, and they still run after a failure because the Catch below swallows the
-            ' exception.
-            Panel2.Visible = True
-            ApagPrendButton(Me, False)
-            ApagPrendCheckBox(Me, False)
-            ApagPrendTextBox(Me, False)
-            ApagPrendComboBox(Me, False)
-            PictureBox4.Enabled = False
-            DateTimePicker1.Enabled = False
+            ' step here, and they still run after a failure, which the Catch below reports and
+            ' passes on.
+            Me.Invoke(New MethodInvoker(Sub()
+                                            Panel2.Visible = True
+                                            ApagPrendButton(Me, False)
+                                            ApagPrendCheckBox(Me, False)
+                                            ApagPrendTextBox(Me, False)
+                                            ApagPrendComboBox(Me, False)
+                                            PictureBox4.Enabled = False
+                                            DateTimePicker1.Enabled = False
 
-            CargarParametrosReportes()
+                                            CargarParametrosReportes()
+                                        End Sub))
 
             My.Computer.FileSystem.CreateDirectory(RutReportEmail)
 
@@ -99,6 +100,7 @@ Public Class ReportesTip3
 
         Catch ex As Exception
             MessageBox.Show(ex.Message(), "Error Report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         End Try
 
     End Sub
@@ -129,10 +131,12 @@ Public Class ReportesTip3
 
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
         ' RunWorkerAsync throws InvalidOperationException while this worker is still busy.
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker1.RunWorkerAsync()
     End Sub
 
     Private Sub Btn_WhatsApp_Click(sender As Object, e As EventArgs) Handles Btn_WhatsApp.Click
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker2.RunWorkerAsync()
     End Sub
 
@@ -361,9 +365,11 @@ Public Class ReportesTip3
         PictureBox4.Enabled = True
         DateTimePicker1.Enabled = True
         ' RunWorkerCompleted is raised on the thread that started the worker, so the email dialog
-        ' opens only after the PDF has been written.
-        Report_Email.ShowDialog()
-        Report_Email.Close()
+        ' opens only after the PDF has been written without error.
+        If e.Error Is Nothing Then
+            Report_Email.ShowDialog()
+            Report_Email.Close()
+        End If
 
 
         Panel1.Refresh()
@@ -388,9 +394,9 @@ Public Class ReportesTip3
         ApagPrendComboBox(Me, True)
         PictureBox4.Enabled = True
         DateTimePicker1.Enabled = True
-        ' Form62 opens only if this run produced the PDF. FormActual is set before this form hides
-        ' itself.
-        If System.IO.File.Exists(RutaPrimerDoc) = True Then
+        ' Form62 opens only if this run finished without error and produced the PDF. FormActual is
+        ' set before this form hides itself.
+        If e.Error Is Nothing AndAlso System.IO.File.Exists(RutaPrimerDoc) = True Then
             FormActual = Me
             Me.Hide()
             Form62.ShowDialog()
@@ -408,7 +414,7 @@ Public Class ReportesTip3
 
 
             ' Only Rows(0) of each configuration table is used. An empty table throws here and
-            ' ends in the message box in the Catch below.
+            ' ends in the message box in the Catch below, which then passes the exception on.
             Dim dtConf As DataTable = Conex.MostrarSACONF
             Dim dtActi As DataTable = WhatsApp.Mostrar_Conf_WhatsApp()
             Dim dtPara As DataTable = WhatsApp.Mostrar_Parametros_WhatsApp()
@@ -512,6 +518,7 @@ Public Class ReportesTip3
             Next
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
     End Sub
 
