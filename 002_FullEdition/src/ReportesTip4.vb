@@ -12,8 +12,8 @@ Public Class ReportesTip4
         ' Sets the culture for the rest of the application thread. The report parameters do not
         ' depend on it, because P2 and Nom use explicit format patterns.
         Application.CurrentCulture = New CultureInfo("es-ES")
-        ' Lets CrearReporteEnviar, which runs on a BackgroundWorker thread, set Panel2 and enable
-        ' or disable controls without a cross-thread exception.
+        ' Turns off the cross-thread check on controls. CrearReporteEnviar, which runs on a
+        ' BackgroundWorker thread, passes its control access to the UI thread with Invoke.
         CheckForIllegalCrossThreadCalls = False
         Panel2.Visible = False
 
@@ -72,15 +72,17 @@ Public Class ReportesTip4
     ''' </summary>
     Public Sub CrearReporteEnviar()
         Try
-            Panel2.Visible = True
-            ApagPrendButton(Me, False)
-            ApagPrendCheckBox(Me, False)
-            ApagPrendTextBox(Me, False)
-            ApagPrendComboBox(Me, False)
-            PictureBox4.Enabled = False
-            DateTimePicker1.Enabled = False
+            Me.Invoke(New MethodInvoker(Sub()
+                                            Panel2.Visible = True
+                                            ApagPrendButton(Me, False)
+                                            ApagPrendCheckBox(Me, False)
+                                            ApagPrendTextBox(Me, False)
+                                            ApagPrendComboBox(Me, False)
+                                            PictureBox4.Enabled = False
+                                            DateTimePicker1.Enabled = False
 
-            CargarParametrosReportes()
+                                            CargarParametrosReportes()
+                                        End Sub))
             ' CreateDirectory does nothing if the folder already exists. Every existing PDF in it
             ' is then deleted, so the folder holds only the file about to be written.
             My.Computer.FileSystem.CreateDirectory(RutReportEmail)
@@ -95,8 +97,7 @@ Public Class ReportesTip4
             ImprimirRPT("3", RepNombre, RutaPrimerDoc, "1", ":ORDER,:FECHAFIN,:CODPROVD,:CODPROVH,:CODOPER,:CLASE,:TIPOCTA,:DETCTA,:CODSUCU", "'" & P1 & "','" & P2 & "','" & P3 & "','" & P4 & "','" & P5 & "','" & P6 & "','" & P7 & "','" & P8 & "','" & P9 & "'", "=,=,=,=,=,=,=,=,=", "PDF")
         Catch ex As Exception
             ' The error is caught here, so DoWork finishes normally. RunWorkerCompleted still
-            ' runs: the e-mail dialog opens anyway, while for WhatsApp the File.Exists check
-            ' decides.
+            ' runs: for both e-mail and WhatsApp the File.Exists check decides.
             MessageBox.Show(ex.Message, "Error Report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -123,9 +124,11 @@ Public Class ReportesTip4
 
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
         ' RunWorkerAsync throws if this worker is still busy from a previous click.
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker1.RunWorkerAsync()
     End Sub
     Private Sub Btn_WhatsApp_Click(sender As Object, e As EventArgs) Handles Btn_WhatsApp.Click
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker2.RunWorkerAsync()
     End Sub
 
@@ -352,8 +355,10 @@ Public Class ReportesTip4
         DateTimePicker1.Enabled = True
         ' Controls are re-enabled before the modal e-mail dialog opens, so the form is usable
         ' again once it closes.
-        Report_Email.ShowDialog()
-        Report_Email.Close()
+        If IO.File.Exists(RutaPrimerDoc) Then
+            Report_Email.ShowDialog()
+            Report_Email.Close()
+        End If
         Me.Panel1.Refresh()
         Me.Panel2.Refresh()
         Me.Panel3.Refresh()
