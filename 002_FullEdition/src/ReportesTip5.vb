@@ -15,6 +15,8 @@ Public Class ReportesTip5
     Private P10 As String
     Private P11 As String
     Private Nom As String
+    Private ReporteCreado As Boolean
+    Private DatosWhatsAppCargados As Boolean
     Private Sub ReportesTip5_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Must run before the date line below, because CDate reads "01/MM/yyyy" with the current
         ' culture, and es-ES takes the first field as the day.
@@ -80,15 +82,18 @@ Public Class ReportesTip5
     ''' enabled again in the matching RunWorkerCompleted handler.
     ''' </summary>
     Public Sub CrearReporteEnviar()
+        ReporteCreado = False
         Try
-            Panel2.Visible = True
-            ApagPrendButton(Me, False)
-            ApagPrendCheckBox(Me, False)
-            ApagPrendTextBox(Me, False)
-            ApagPrendComboBox(Me, False)
-            PictureBox4.Enabled = False
-            DateTimePicker1.Enabled = False
-            CargarParametrosReportes()
+            Me.Invoke(New MethodInvoker(Sub()
+                                            Panel2.Visible = True
+                                            ApagPrendButton(Me, False)
+                                            ApagPrendCheckBox(Me, False)
+                                            ApagPrendTextBox(Me, False)
+                                            ApagPrendComboBox(Me, False)
+                                            PictureBox4.Enabled = False
+                                            DateTimePicker1.Enabled = False
+                                            CargarParametrosReportes()
+                                        End Sub))
             ' Does nothing if the folder already exists.
             My.Computer.FileSystem.CreateDirectory(RutReportEmail)
             ' Deletes every PDF left in the send folder, so only the file created below is there.
@@ -103,8 +108,9 @@ Public Class ReportesTip5
             RutaPrimerDoc = RutReportEmail & Nom
             Repor_Wha_Nom = RutReportEmail & Nom
             ImprimirRPT("3", RepNombre, RutaPrimerDoc, "1", ":ORDER,:FECHAED,:FECHAEH,:CODPROVD,:CODPROVH,:CODOPER,:CLASE,:TIPOPRV,:SICLASE,:SIDETALLE,:SICOLOR", "'" & P1 & "','" & P2 & "','" & P3 & "','" & P4 & "','" & P5 & "','" & P6 & "','" & P7 & "','" & P8 & "','" & P9 & "','" & P10 & "','" & P11 & "'", "=,=,=,=,=,=,=,=,=,=,=", "PDF")
+            ReporteCreado = True
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error Report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "Error Report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         End Try
 
     End Sub
@@ -361,7 +367,9 @@ Public Class ReportesTip5
         PictureBox4.Enabled = True
         DateTimePicker1.Enabled = True
         ' The default instance is closed after ShowDialog so the next send opens a fresh dialog.
-        Report_Email.ShowDialog() : Report_Email.Close()
+        If ReporteCreado Then
+            Report_Email.ShowDialog() : Report_Email.Close()
+        End If
         Panel1.Refresh() : Panel2.Refresh() : Panel3.Refresh()
     End Sub
 
@@ -381,17 +389,20 @@ Public Class ReportesTip5
         ApagPrendComboBox(Me, True)
         PictureBox4.Enabled = True
         DateTimePicker1.Enabled = True
-        ' Form62 opens only if the PDF was really written. This form stays hidden until then and
-        ' is recorded in FormActual.
-        If IO.File.Exists(RutaPrimerDoc) Then
-            FormActual = Me : Me.Hide()
-            Form62.ShowDialog() : Form62.Close()
+        ' Form62 opens only if the PDF was really written and the WhatsApp data loaded. This form
+        ' stays hidden until then and is recorded in FormActual.
+        If ReporteCreado AndAlso IO.File.Exists(RutaPrimerDoc) Then
+            If DatosWhatsAppCargados Then
+                FormActual = Me : Me.Hide()
+                Form62.ShowDialog() : Form62.Close()
+            End If
         Else
             MsgBox("Error al crear documento verifique e intente de nuevo ! ! !", MsgBoxStyle.Exclamation)
         End If
         Panel1.Refresh() : Panel2.Refresh() : Panel3.Refresh()
     End Sub
     Public Sub CargarDatosMsgWhatsApp()
+        DatosWhatsAppCargados = False
         Try
             Dim dataEmp As DataTable = Conex.MostrarSACONF()
             Dim dataSACONFWHA As DataTable = Mostrar_Conf_WhatsApp()
@@ -488,8 +499,9 @@ Public Class ReportesTip5
                 End If
                 i = i + 1
             Loop Until i > 5
+            DatosWhatsAppCargados = True
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Me.Invoke(New MethodInvoker(Sub() MsgBox(ex.Message, MsgBoxStyle.Exclamation)))
         End Try
     End Sub
 End Class
