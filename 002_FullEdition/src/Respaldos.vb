@@ -117,7 +117,7 @@ Module Respaldos
     ''' The procedure backs up every database whose name starts with SWNOMMSSQL. Each dump device is
     ''' named after its database, so it is dropped and re-added so that it points at the new
     ''' timestamped file. Example: C:\BACKUP_SQL + \ + SWNOMMSSQL + the 17-character
-    ''' _dd_MM_yyyy_hh_mm stamp + .bak gives 45 characters, within VARCHAR(255). WITH INIT
+    ''' _dd_MM_yyyy_HH_mm stamp + .bak gives 45 characters, within VARCHAR(255). WITH INIT
     ''' overwrites a file of the same name, so two runs in the same minute keep only the last.
     ''' </summary>
     Public Sub CrearSPRespaldoNomina()
@@ -131,7 +131,7 @@ WITH ENCRYPTION AS
 	DECLARE @RutaBack VARCHAR(255)
 	DECLARE @FechaBack VARCHAR(30)
 	DECLARE @NameDB SYSNAME
-		SET @FechaBack=(FORMAT(GETDATE(),'_dd_MM_yyyy_hh_mm'))
+		SET @FechaBack=(FORMAT(GETDATE(),'_dd_MM_yyyy_HH_mm'))
 		DECLARE cur_back CURSOR FOR
 		SELECT Name FROM master.dbo.sysdatabases WHERE Name Like 'SWNOMMSSQL%' ORDER BY Name
 			OPEN cur_back 
@@ -171,7 +171,7 @@ WITH ENCRYPTION AS
 	DECLARE @RutaBack VARCHAR(255)
 	DECLARE @FechaBack VARCHAR(30)
 	DECLARE @NameDB SYSNAME
-		SET @FechaBack=(FORMAT(GETDATE(),'_dd_MM_yyyy_hh_mm'))
+		SET @FechaBack=(FORMAT(GETDATE(),'_dd_MM_yyyy_HH_mm'))
 		DECLARE cur_back CURSOR FOR
 		SELECT Name FROM master.dbo.sysdatabases WHERE Name =@BASEDATOS	ORDER BY Name
 		    OPEN cur_back 
@@ -212,7 +212,7 @@ WITH ENCRYPTION AS
 	DECLARE @Query     VARCHAR(MAX)
 	DECLARE @NameDB SYSNAME
 	DECLARE @FechaBack VARCHAR(30)
-		SET @FechaBack=(FORMAT(GETDATE(),'_dd_MM_yyyy_hh_mm'))
+		SET @FechaBack=(FORMAT(GETDATE(),'_dd_MM_yyyy_HH_mm'))
 		DECLARE cur_back CURSOR FOR
 		SELECT Name FROM master.dbo.sysdatabases ORDER BY Name
 		OPEN cur_back 
@@ -224,13 +224,13 @@ WITH ENCRYPTION AS
     					    DECLARE @RutaBack  VARCHAR(255)
 						    SET @NameBCK = '''+ @NameDB +'''
 						    SET @RutaBack = '''+ @CARPETA + '\'+ @NameDB + @FechaBack +'.bak''
-						    IF EXISTS( SELECT TOP 1 * FROM '+ @NameDB + '.INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME LIKE''C%Account'' AND COLUMN_NAME=''ID_AccountRef'')
+						    IF EXISTS( SELECT TOP 1 * FROM '+ QUOTENAME(@NameDB) + '.INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME LIKE''C%Account'' AND COLUMN_NAME=''ID_AccountRef'')
 							    BEGIN
 								    IF EXISTS(Select Name From master.dbo.Sysdevices Where Name = @NameBCK)
 									    EXEC sp_dropdevice @NameBCK
 								    IF NOT EXISTS(Select Name From master.dbo.Sysdevices Where Name = @NameBCK)
 									    EXEC sp_addumpdevice ''disk'', @NameBCK, @RutaBack
-								    BACKUP DATABASE '+ @NameDB +' TO @NameBCK WITH INIT
+								    BACKUP DATABASE '+ QUOTENAME(@NameDB) +' TO @NameBCK WITH INIT
 							    END';
  				    EXEC (@Query)
 				    FETCH NEXT FROM cur_back INTO @NameDB 
@@ -298,7 +298,7 @@ WITH ENCRYPTION AS
 			WHILE @@fetch_status = 0 
 				BEGIN
 					SET @Query ='
-						  IF EXISTS( SELECT TOP 1 * FROM '+ @NameDB + '.INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME LIKE''C%Account'' AND COLUMN_NAME=''ID_AccountRef'')
+						  IF EXISTS( SELECT TOP 1 * FROM '+ QUOTENAME(@NameDB) + '.INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME LIKE''C%Account'' AND COLUMN_NAME=''ID_AccountRef'')
 							 BEGIN
 								INSERT INTO TablaContarBD VALUES(1) 
 							 END;'
@@ -450,6 +450,10 @@ WITH ENCRYPTION AS
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar archivos en " + CarpResp, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
