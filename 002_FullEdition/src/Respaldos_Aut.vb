@@ -71,6 +71,10 @@ Module Respaldos_Aut
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar BD_SQL_SOLDANEX", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 End Module
