@@ -78,13 +78,13 @@ Module Utilitarios
         Dim Pos2PM As Integer
         If InStr(1, CajaTexto.Text, ".") > 0 Then
             ' Same measure as in NumerosyDecimal; here a value above 4, meaning more than three
-            ' characters after the first point, makes the key rejected.
+            ' characters after the first point, makes any key but a control key rejected.
             Pos2PM = InStrRev(StrReverse(CajaTexto.Text), ".")
         End If
         Dim Pos2PORC As Integer
         If InStr(1, CajaTexto.Text, "%") > 0 Then
-            ' A value above 1 means something already follows the first "%", and then the key is
-            ' rejected.
+            ' A value above 1 means something already follows the first "%", and then any key but a
+            ' control key is rejected.
             Pos2PORC = InStrRev(StrReverse(CajaTexto.Text), "%")
         End If
 
@@ -103,10 +103,10 @@ Module Utilitarios
         Else
             e.Handled = True
         End If
-        If Pos2PM > 4 Then
+        If Pos2PM > 4 And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
-        If Pos2PORC > 1 Then
+        If Pos2PORC > 1 And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
     End Sub
@@ -133,7 +133,7 @@ Module Utilitarios
                 ' Saves in the image's own format; any failure while saving returns Nothing rather
                 ' than throwing.
                 ImagenD.Save(MemS, ImagenD.RawFormat)
-                DevolverImagenesSQL = MemS.GetBuffer
+                DevolverImagenesSQL = MemS.ToArray
             Else
                 DevolverImagenesSQL = Nothing
             End If
@@ -539,6 +539,14 @@ Module Utilitarios
             ApagPrendComboBox(Form, True)
             ApagPrendDateTimePicker(Form, True)
         Catch ex As Exception
+            If ExcelApp IsNot Nothing Then
+                Try
+                    ExcelApp.DisplayAlerts = False
+                    ExcelApp.Quit()
+                Catch
+                End Try
+                ExcelApp = Nothing
+            End If
             Boton1.Visible = True
             Label3.Text = "Error" & vbCrLf & ex.Message
             Label3.Refresh()
