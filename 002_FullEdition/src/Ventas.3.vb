@@ -62,7 +62,7 @@ Partial Module Ventas
             "UNION ALL" & vbCrLf &
             "SELECT A.CodItem, A.CantMayor Cantidad, B.CodUbic, A.Costo, A.Precio, ISNULL(NroLote,'') NroLote, B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  " & vbCrLf &
             "FROM SAITEMFAC A" & vbCrLf &
-            "INNER JOIN SASEPRFAC B ON B.NumeroD=A.NumeroD AND B.TipoFac=A.TipoFac" & vbCrLf &
+            "INNER JOIN SASEPRFAC B ON B.NumeroD=A.NumeroD AND B.TipoFac=A.TipoFac AND B.CodItem=A.CodItem" & vbCrLf &
             "WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc AND A.TipoFac=@TipoFac)" & vbCrLf &
             "SET @NUMERRORS=@NUMERRORS+@@ERROR" & vbCrLf &
             "WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')" & vbCrLf &
@@ -106,9 +106,9 @@ Partial Module Ventas
             vbCrLf &
             "  IF @DESSERI=1" & vbCrLf &
             "  BEGIN" & vbCrLf &
-            "   IF NOT EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) " & vbCrLf &
+            "   IF EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) " & vbCrLf &
             "   BEGIN " & vbCrLf &
-            "     INSERT INTO SASERI (CodProd,CodUbic,NroSerial) VALUES (@CODPROD,@CODUBIC,@NROSERIAL)" & vbCrLf &
+            "     DELETE FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL" & vbCrLf &
             "	 SET @NUMERRORS=@NUMERRORS+@@ERROR" & vbCrLf &
             "   END;" & vbCrLf &
             "   	 UPDATE SAEXIS SET Existen=(SELECT COUNT(*) FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC) WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC" & vbCrLf &
@@ -165,7 +165,7 @@ Partial Module Ventas
             "				  A.TipoCxc,A.MontoDocA,A.Monto,B.Saldo,A.Monto + B.Saldo MtoOrig,'' Hecho" & vbCrLf &
             "                  INTO TEMP_PAGO" & vbCrLf &
             "	     		  FROM SAPAGCXC A" & vbCrLf &
-            "				  INNER JOIN SAACXC B ON B.NumeroD=A.NumeroD AND B.CodClie=@CodClie" & vbCrLf &
+            "				  INNER JOIN SAACXC B ON B.NumeroD=A.NumeroD AND B.CodClie=@CodClie AND B.NroUnico=A.NroRegi" & vbCrLf &
             "				  WHERE A.NroPpal = @NumReg AND A.TipoCxC=@TipoCXC" & vbCrLf &
             "                  SET @NUMERRORS=@NUMERRORS+@@ERROR" & vbCrLf &
             "				  WHILE  EXISTS(SELECT TOP (1) REG FROM TEMP_PAGO WHERE HECHO='')" & vbCrLf &
@@ -176,7 +176,7 @@ Partial Module Ventas
             "				  SET @MtoOrig=(SELECT MtoOrig FROM TEMP_PAGO WHERE Reg=@REG)" & vbCrLf &
             "				  UPDATE SAACXC SET Saldo=@MtoOrig WHERE NumeroD=@NumeroD AND NroUnico=@NroUnico AND CodClie=@CodClie;" & vbCrLf &
             "                  SET @NUMERRORS=@NUMERRORS+@@ERROR" & vbCrLf &
-            "	 			  UPDATE TEMP_PAGO SET Hecho='1' WHERE NumeroD=@NumeroD;" & vbCrLf &
+            "	 			  UPDATE TEMP_PAGO SET Hecho='1' WHERE Reg=@REG;" & vbCrLf &
             "                  SET @NUMERRORS=@NUMERRORS+@@ERROR" & vbCrLf &
             "				  END;" & vbCrLf &
             "        UPDATE SAACXC SET CodClie='NULO',TipoAnul=@TipoAnul, Monto=0, Debitos=0, Creditos=0, MontoNeto=0, MtoTax=0, RetenIVA=0, OrgTax=0, Saldo=0, SaldoOrg=0, SaldoAct=0, BaseImpo=0, TExento=0, CancelI=0, CancelA=0, " & vbCrLf &
@@ -209,7 +209,10 @@ Partial Module Ventas
             "DROP TABLE DBO.TEMP_PAGO" & vbCrLf &
             "SET @NUMERRORS=@NUMERRORS+@@ERROR" & vbCrLf &
             "IF @NUMERRORS>0" & vbCrLf &
+            "BEGIN" & vbCrLf &
             "ROLLBACK TRANSACTION OPERACIONCXC;" & vbCrLf &
+            "RAISERROR('No se pudieron anular los registros.',16,1);" & vbCrLf &
+            "END" & vbCrLf &
             "ELSE" & vbCrLf &
             "COMMIT TRANSACTION OPERACIONCXC;"
         ' cnn is the connection prepared by Conexion(). The Finally block closes it whether or not
