@@ -312,9 +312,9 @@ SET @NROSERIAL = (SELECT NroSerial FROM UpdateExistencias WHERE Codigo=@CODPROD 
 
   IF @DESSERI=1
   BEGIN
-   IF NOT EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
+   IF EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
    BEGIN 
-     INSERT INTO SASERI (CodProd,CodUbic,NroSerial) VALUES (@CODPROD,@CODUBIC,@NROSERIAL)
+     DELETE FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL
 	 SET @NUMERRORS=@NUMERRORS+@@ERROR
    END;
    	 UPDATE SAEXIS SET Existen=(SELECT COUNT(*) FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC) WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC
@@ -351,7 +351,7 @@ END; --WHILE
 				  A.TipoCxc,A.MontoDocA,A.Monto,B.Saldo,A.Monto + B.Saldo MtoOrig,'' Hecho
                   INTO TEMP_PAGO
 	     		  FROM SAPAGCXC A
-				  INNER JOIN SAACXC B ON B.NumeroD=A.NumeroD AND B.CodClie=@CodClie
+				  INNER JOIN SAACXC B ON B.NumeroD=A.NumeroD AND B.CodClie=@CodClie AND B.NroUnico=A.NroRegi
 				  WHERE A.NroPpal = @NumReg AND A.TipoCxC=@TipoCXC
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
 				  WHILE  EXISTS(SELECT TOP (1) REG FROM TEMP_PAGO WHERE HECHO='')
@@ -362,7 +362,7 @@ END; --WHILE
 				  SET @MtoOrig=(SELECT MtoOrig FROM TEMP_PAGO WHERE Reg=@REG)
 				  UPDATE SAACXC SET Saldo=@MtoOrig WHERE NumeroD=@NumeroD AND NroUnico=@NroUnico AND CodClie=@CodClie;
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
-	 			  UPDATE TEMP_PAGO SET Hecho='1' WHERE NumeroD=@NumeroD;
+	 			  UPDATE TEMP_PAGO SET Hecho='1' WHERE Reg=@REG;
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
 				  END;
 
