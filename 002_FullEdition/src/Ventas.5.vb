@@ -86,7 +86,7 @@ ELSE
 					UPDATE SAACXC SET 
 									Saldo= Saldo + @MtoPago,
 									MontoMEx= IIF(Factor>1,Monto/Factor,0),
-									SaldoMEx= IIF(Factor>1,@MtoPago/Factor,0)
+									SaldoMEx= IIF(Factor>1,(Saldo + @MtoPago)/Factor,0)
 								WHERE NroUnico=@NroRegiD AND TipoCxc=@TipoCxC AND CodClie=@CodClie
 								SET @NUMERRORS=@NUMERRORS+@@ERROR
                     IF @TipoCxC= 10
