@@ -87,8 +87,8 @@ ELSE
         'tiro conexion
         Conexion()
 
-        ' TEMP_PAGO is a real table built by SELECT INTO and dropped at the end, so it must not
-        ' exist when the batch starts. MtoOrig is the payment plus the current balance. For
+        ' #TEMP_PAGO is a session temp table built by SELECT INTO and dropped at the end, so each
+        ' session has its own copy. MtoOrig is the payment plus the current balance. For
         ' example, Monto 50 and Saldo 150 put the document back to Saldo 200. Rows are marked done
         ' by NumeroD, so every payment row of one document is closed after its first pass.
         Dim SqlInst = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
@@ -109,29 +109,30 @@ ELSE
 			SELECT ROW_NUMBER() OVER(ORDER BY A.NroUnico DESC) AS Reg,
 				   A.NumeroD,B.NroUnico NroUnicoCxC,A.NroPpal,A.NroUnico NroUnicoPag,
 				   A.TipoCxc,A.MontoDocA,A.Monto,B.Saldo,A.Monto + B.Saldo MtoOrig,'' Hecho
-				INTO TEMP_PAGO
+				INTO #TEMP_PAGO
 	     		FROM SAPAGCXC A
-				INNER JOIN SAACXC B ON B.NumeroD=A.NumeroD AND B.CodClie=@CodClie
+				INNER JOIN SAACXC B ON B.NumeroD=A.NumeroD AND B.CodClie=@CodClie AND B.TipoCxC=@TipoCxCO
 				WHERE A.NroPpal = @NumReg AND A.TipoCxC=@TipoCxCO
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
-		WHILE  EXISTS(SELECT TOP (1) REG FROM TEMP_PAGO WHERE HECHO='')
+		WHILE  EXISTS(SELECT TOP (1) REG FROM #TEMP_PAGO WHERE HECHO='')
 			BEGIN
-				SET @REG=(SELECT TOP (1) REG FROM TEMP_PAGO WHERE HECHO='')
-				SET @NumeroD=(SELECT NumeroD FROM TEMP_PAGO WHERE Reg=@REG)
-				SET @NroUnico=(SELECT NroUnicoCxC FROM TEMP_PAGO WHERE Reg=@REG)
-				SET @MtoOrig=(SELECT MtoOrig FROM TEMP_PAGO WHERE Reg=@REG)
+				SET @REG=(SELECT TOP (1) REG FROM #TEMP_PAGO WHERE HECHO='')
+				SET @NumeroD=(SELECT NumeroD FROM #TEMP_PAGO WHERE Reg=@REG)
+				SET @NroUnico=(SELECT NroUnicoCxC FROM #TEMP_PAGO WHERE Reg=@REG)
+				SET @MtoOrig=(SELECT MtoOrig FROM #TEMP_PAGO WHERE Reg=@REG)
 				UPDATE SAACXC SET Saldo=@MtoOrig WHERE NumeroD=@NumeroD AND NroUnico=@NroUnico AND CodClie=@CodClie;
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
-	 			UPDATE TEMP_PAGO SET Hecho='1' WHERE NumeroD=@NumeroD;
+	 			UPDATE #TEMP_PAGO SET Hecho='1' WHERE NumeroD=@NumeroD;
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
 			END;
-				DROP TABLE DBO.TEMP_PAGO
+				DROP TABLE #TEMP_PAGO
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
 				UPDATE SAFACT SET Credito=Credito+CancelI, CancelI=0 WHERE NumeroD=@NumDocO AND CodClie=@CodClie AND TipoFac=@TipoFac
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
                 DELETE FROM SAACXC WHERE EsReten = 1 AND NumeroD=@NumDoc And TipoCxC=@TipoCxC And CodClie=@CodClie
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
                 DELETE FROM SAACXC WHERE EsReten = 0 AND FromTran=0 AND EsUnPago=0 AND NumeroD=@NumDoc And TipoCxC=@TipoCxC And CodClie=@CodClie
+                SET @NUMERRORS=@NUMERRORS+@@ERROR
 				DELETE FROM SAPAGCXC WHERE NroPpal=@NumReg
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
                 DELETE FROM SAIPACXC WHERE NroPpal=@NumReg
