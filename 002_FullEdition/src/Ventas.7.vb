@@ -85,6 +85,7 @@ Partial Module Ventas
                         SET @NUMERRORS=@NUMERRORS+@@ERROR
             UPDATE SAACXC SET Document='PAG FAC:.' + @FacAfec WHERE NumeroN=@NumDocA AND TipoCxC='41' AND CodClie=@CodClie
                         SET @NUMERRORS=@NUMERRORS+@@ERROR
+    SET @FacAfec=NULL
     SELECT @FacAfec = COALESCE(@FacAfec + ', ', '') + NumeroD FROM SAPAGCXC WHERE NroPpal IN(SELECT NroUnico FROM SAACXC WHERE NumeroN=@NumDocA AND TipoCxC='31' AND CodClie=@CodClie AND EsReten=1) AND TipoCxc IN('10') AND EsReten=1
                         SET @NUMERRORS=@NUMERRORS+@@ERROR
             UPDATE SAACXC SET Document='RET ISLR:.' + @FacAfec WHERE NumeroN=@NumDocA AND TipoCxC='31' AND CodClie=@CodClie AND EsReten='1'
