@@ -226,8 +226,8 @@ Partial Module Ventas
                 cms.Parameters.AddWithValue("@pCodVend", Form9.TextBox8.Text)
                 cms.Parameters.AddWithValue("@pCodUsua", Form9.TextBox9.Text)
                 cms.Parameters.AddWithValue("@pTipoAnul", Form9.TextBox10.Text)
-                Call ActualizarSaldosCXC()
                 cms.ExecuteNonQuery()
+                Call ActualizarSaldosCXC()
                 MsgBox("Nota de Credito Modificada con Exito", vbInformation)
             End If
         Catch ex As Exception
@@ -322,8 +322,8 @@ Partial Module Ventas
                 cms.Parameters.AddWithValue("@pCodVend", Form9.TextBox8.Text)
                 cms.Parameters.AddWithValue("@pCodUsua", Form9.TextBox9.Text)
                 cms.Parameters.AddWithValue("@pTipoAnul", Form9.TextBox10.Text)
-                Call ActualizarSaldosCXC()
                 cms.ExecuteNonQuery()
+                Call ActualizarSaldosCXC()
                 MsgBox("Nota de Credito Modificada con Exito", vbInformation)
             End If
         Catch ex As Exception
