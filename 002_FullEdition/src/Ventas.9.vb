@@ -141,9 +141,7 @@ Partial Module Ventas
                 SET @CodUsua=@pCodUsua 
                 SET @TipoAnul=@pTipoAnul
         UPDATE SAFACT SET 
-                NumeroR=@NumDocN, NroCtrol=@NroCtrol, FechaE=@FechaE, FechaI=@FechaI, FechaV=@FechaV, 
-                CodOper=@CodOper, CodVend=@CodVend, CodUsua=@CodUsua, TipoAnul=@TipoAnul,
-                Notas1=@Notas1,Notas2=@Notas2,Notas3=@Notas3,Notas4=@Notas4,Notas5=@Notas5,Notas6=@Notas6,Notas7=@Notas7,Notas8=@Notas8,Notas9=@Notas9,Notas10=@Notas10
+                NumeroR=@NumDocN
             WHERE NumeroR=@NumDocA AND CodClie=@CodClie
                 SET @NUMERRORS=@NUMERRORS+@@ERROR
         UPDATE SAACXC SET 
