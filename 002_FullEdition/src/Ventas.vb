@@ -287,9 +287,9 @@ Partial Module Ventas
                               ON A.NROUNICO = B.NROUNICO   
                               WHERE A.MONTO = 0 AND A.TIPOCXC=41) 
                    BEGIN  
-                   DELETE SAACXC WHERE NROUNICO=(SELECT NROUNICO FROM inserted);
-                   DELETE SAPAGCXC WHERE NROPPAL=(SELECT NROUNICO FROM inserted);
-                   DELETE SAIPACXC WHERE NROPPAL=(SELECT NROUNICO FROM inserted);
+                   DELETE SAACXC WHERE NROUNICO IN (SELECT NROUNICO FROM inserted WHERE MONTO = 0 AND TIPOCXC=41);
+                   DELETE SAPAGCXC WHERE NROPPAL IN (SELECT NROUNICO FROM inserted WHERE MONTO = 0 AND TIPOCXC=41);
+                   DELETE SAIPACXC WHERE NROPPAL IN (SELECT NROUNICO FROM inserted WHERE MONTO = 0 AND TIPOCXC=41);
                    END;"
         Dim cmdAlt As New SqlCommand(sqlConsulta, cnn)
         Try
