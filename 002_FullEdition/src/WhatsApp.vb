@@ -178,6 +178,8 @@ Module WhatsApp
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar FullConfWhatsApp", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>
