@@ -379,7 +379,7 @@ Module ApiDGII
 
                 If linea Is Nothing Then Exit While
 
-                If linea.Contains(RNC_F) Then  'Si la línea leída contiene el RNC
+                If linea.Contains(RNC_F) AndAlso Trim(Split(linea, "|")(0)) = RNC_F Then  'Si la línea leída contiene el RNC
 
                     Dim words() As String = Split(linea, "|")
 
@@ -524,7 +524,7 @@ Module ApiDGII
                 ' Unlike the RNC search, this loop keeps going past lines of this RNC whose
                 ' prefix or range does not fit. Every authorized range of the taxpayer is
                 ' tried until one matches.
-                If linea.Contains(RNC_F) Then  'Si la línea leída contiene el RNC
+                If linea.Contains(RNC_F) AndAlso Trim(Split(linea, "|")(0)) = RNC_F Then  'Si la línea leída contiene el RNC
 
                     Dim words() As String = Split(linea, "|")
 
