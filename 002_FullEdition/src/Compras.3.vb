@@ -54,12 +54,12 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
 INSERT INTO  dbo.UpdateExistencias (Codigo, Cantidad, Deposito, Costo, Precio, NroLote, NroUnicoL, NroSerial, DEsLote, DEsSeri, EsUnid, HECHO) (
 SELECT CodItem Codigo, Cantidad, CodUbic Deposito, Costo, Precio, ISNULL(NroLote,'') NroLote, CASE WHEN DEsLote=1 THEN NroUnicoL ELSE '' END, '' NroSerial, DEsLote, DEsSeri, EsUnid, '' HECHO  
 FROM SAITEMCOM 
-WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom
+WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom AND CodProv=@CodProv
 UNION ALL
 SELECT A.CodItem, 1, B.CodUbic, A.Costo, A.Precio, '', '', B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  
 FROM SAITEMCOM A
-INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom AND B.CodItem=A.CodItem
-WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom )
+INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom AND B.CodProv=A.CodProv AND B.CodItem=A.CodItem
+WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom AND A.CodProv=@CodProv )
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')
 BEGIN
@@ -141,7 +141,7 @@ END; --WHILE
 				  A.TipoCxP,A.MontoDocA,A.Monto,B.Saldo,A.Monto + B.Saldo MtoOrig,'' Hecho
                   INTO TEMP_PAGO
 	     		  FROM SAPAGCXP A
-				  INNER JOIN SAACXP B ON B.NumeroD=A.NumeroD AND B.CodProv=@CodProv
+				  INNER JOIN SAACXP B ON B.NumeroD=A.NumeroD AND B.CodProv=@CodProv AND B.NroUnico=A.NroRegi
 				  WHERE A.NroPpal = @NumReg AND A.TipoCxP=@TipoCXP
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
 				  WHILE  EXISTS(SELECT TOP (1) REG FROM TEMP_PAGO WHERE HECHO='')
@@ -152,7 +152,7 @@ END; --WHILE
 				  SET @MtoOrig=(SELECT MtoOrig FROM TEMP_PAGO WHERE Reg=@REG)
 				  UPDATE SAACXP SET Saldo=@MtoOrig WHERE NumeroD=@NumeroD AND NroUnico=@NroUnico AND CodProv=@CodProv;
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
-	 			  UPDATE TEMP_PAGO SET Hecho='1' WHERE NumeroD=@NumeroD;
+	 			  UPDATE TEMP_PAGO SET Hecho='1' WHERE Reg=@REG;
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
 				  END;
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
@@ -187,7 +187,10 @@ END; --WHILE
 DROP TABLE dbo.UpdateExistencias
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 IF @NUMERRORS>0
+BEGIN
 ROLLBACK TRANSACTION OPERACIONCXP;
+RAISERROR('No se pudo borrar la devolución, la operacion fue revertida.',16,1);
+END
 ELSE
 COMMIT TRANSACTION OPERACIONCXP;"
 
