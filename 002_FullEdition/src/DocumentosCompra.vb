@@ -265,6 +265,8 @@ ORDER BY FechaE desc")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar VW_ADM_DOCUMENT_C_SOLDANEX_FE!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarSAACXP = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -384,6 +386,8 @@ SELECT @NUMERRORS AS ERROR,@NROFACT AS NROFACT;"
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar EdoCuentaProvDC!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarEdoCuentaProvDC = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -426,6 +430,8 @@ SELECT @NUMERRORS AS ERROR,@NROFACT AS NROFACT;"
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar Notas Doc Compras", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarNotasDocCompras = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -700,12 +706,12 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
 INSERT INTO  dbo.UpdateExistencias (Codigo, Cantidad, Deposito, Costo, Precio, NroLote, NroUnicoL, NroSerial, DEsLote, DEsSeri, EsUnid, HECHO) (
 SELECT CodItem Codigo, Cantidad, CodUbic Deposito, Costo, Precio, ISNULL(NroLote,'') NroLote, CASE WHEN DEsLote=1 THEN NroUnicoL ELSE '' END, '' NroSerial, DEsLote, DEsSeri, EsUnid, '' HECHO  
 FROM SAITEMCOM 
-WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom
+WHERE EsServ='0' AND DEsSeri=0 AND NumeroD=@NumDoc AND TipoCom=@TipoCom AND CodProv=@CodProv
 UNION ALL
 SELECT A.CodItem, 1, B.CodUbic, A.Costo, A.Precio, '', '', B.NroSerial, A.DEsLote, DEsSeri, A.EsUnid, '' HECHO  
 FROM SAITEMCOM A
-INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom
-WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom )
+INNER JOIN SASEPRCOM B ON B.NumeroD=A.NumeroD AND B.TipoCom=A.TipoCom AND B.CodProv=A.CodProv AND B.CodItem=A.CodItem
+WHERE A.EsServ='0' AND A.DEsSeri=1 AND A.NumeroD=@NumDoc  AND A.TipoCom=@TipoCom AND A.CodProv=@CodProv )
 SET @NUMERRORS=@NUMERRORS+@@ERROR
 WHILE  EXISTS (SELECT TOP (1) REG FROM UpdateExistencias WHERE HECHO='')
 BEGIN
@@ -788,7 +794,8 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
 IF @NUMERRORS>0
 ROLLBACK TRANSACTION OPERACIONCXP;
 ELSE
-COMMIT TRANSACTION OPERACIONCXP;"
+COMMIT TRANSACTION OPERACIONCXP;
+SELECT @NUMERRORS AS ERROR;"
         Dim cmnddelvista As New SqlCommand(consdelvista, cnn)
         Try
             ' One transaction per selected return. Parameters are cleared so each pass binds only
@@ -798,7 +805,9 @@ COMMIT TRANSACTION OPERACIONCXP;"
                 cmnddelvista.Parameters.Clear()
                 cmnddelvista.Parameters.AddWithValue("@NumDoc", Convert.ToString(selectrow.Cells("NumeroD").Value))
                 cmnddelvista.Parameters.AddWithValue("@CodProv", Convert.ToString(selectrow.Cells("CodProv").Value))
-                cmnddelvista.ExecuteNonQuery()
+                If CInt(cmnddelvista.ExecuteScalar()) > 0 Then
+                    Throw New ArgumentException("Error borrando registros revise e intente nuevamente")
+                End If
             Next
             MsgBox("Devolución de Nota de Entrega Eliminada con Exito", MsgBoxStyle.Information)
         Catch ex As Exception
