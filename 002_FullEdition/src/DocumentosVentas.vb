@@ -351,6 +351,8 @@ ORDER BY FechaE desc")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar VW_ADM_DOCUMENT_V_SOLDANEX_FE!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -486,6 +488,8 @@ SELECT @NUMERRORS AS ERROR,@NROFACT AS NROFACT;"
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar EdoCuentaClieDV!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -669,9 +673,9 @@ SET @NROSERIAL = (SELECT NroSerial FROM UpdateExistencias WHERE Codigo=@CODPROD 
   END; --LOTE
   IF @DESSERI=1
   BEGIN
-   IF NOT EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
+   IF EXISTS(SELECT * FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL) 
    BEGIN 
-     INSERT INTO SASERI (CodProd,CodUbic,NroSerial) VALUES (@CODPROD,@CODUBIC,@NROSERIAL)
+     DELETE FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC AND NroSerial=@NROSERIAL
 	 SET @NUMERRORS=@NUMERRORS+@@ERROR
    END;
    	 UPDATE SAEXIS SET Existen=(SELECT COUNT(*) FROM SASERI WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC) WHERE CodProd=@CODPROD AND CodUbic=@CODUBIC
@@ -704,7 +708,10 @@ SET @NUMERRORS=@NUMERRORS+@@ERROR
                   DELETE FROM SAITEMFAC WHERE NumeroD=@NumDoc AND TipoFac=@TipoFac;
                   SET @NUMERRORS=@NUMERRORS+@@ERROR
                   IF @NUMERRORS>0
+                  BEGIN
                   ROLLBACK TRANSACTION OPERACIONVTA;
+                  RAISERROR('No se pudo borrar el documento, la operacion fue revertida.',16,1);
+                  END
                   ELSE
                   COMMIT TRANSACTION OPERACIONVTA;"
         ' Staged quantities: a non-serial line stages Cantidad*CantMayor, so 3 with CantMayor 12
