@@ -212,7 +212,7 @@ IF EXISTS(SELECT TOP 1 * FROM SAPAGCXC WHERE NroPpal=@NumReg)
 					UPDATE SAACXC SET 
 									Saldo= Saldo + @MtoPago,
 									MontoMEx= IIF(Factor>1,Monto/Factor,0),
-									SaldoMEx= IIF(Factor>1,@MtoPago/Factor,0)
+									SaldoMEx= IIF(Factor>1,(Saldo + @MtoPago)/Factor,0)
 								WHERE NroUnico=@NroRegiD AND TipoCxc=@TipoCxC AND CodClie=@CodClie
 								SET @NUMERRORS=@NUMERRORS+@@ERROR
                     IF @TipoCxC= 10
@@ -303,7 +303,7 @@ IF EXISTS(SELECT TOP 1 * FROM SAPAGCXC WHERE NroPpal=@NumReg)
 					UPDATE SAACXC SET 
 									Saldo= Saldo + @MtoPago,
 									MontoMEx= IIF(Factor>1,Monto/Factor,0),
-									SaldoMEx= IIF(Factor>1,@MtoPago/Factor,0)
+									SaldoMEx= IIF(Factor>1,(Saldo + @MtoPago)/Factor,0)
 								WHERE NroUnico=@NroRegiD AND CodClie=@CodClie 
 								SET @NUMERRORS=@NUMERRORS+@@ERROR
                     IF @TipoCxC= 10 OR @TipoCxC= 31
