@@ -48,7 +48,7 @@ Partial Module Compras
             SET @TipoTraE=@ValTipoTraE 
         SELECT @FacAfec = COALESCE(@FacAfec + ', ', '') + NumeroD FROM SAPAGCXP WHERE NroPpal=@NumReg AND TipoCxP IN('10','31')
             IF  @Document = ''
-                SET @Document='N/D FAC:.' + @FacAfec
+                SET @Document='N/D FAC:.' + COALESCE(@FacAfec, '')
             ELSE
                 SET @Document='" + CadSQL(Form7.TextBox3.Text) + "';
             UPDATE SAACXP SET 

@@ -172,7 +172,7 @@ Partial Module Ventas
         ' already exists. If TextBox3 is empty, Document is rebuilt from the invoices this payment
         ' settles. The 10-character "PAGO FAC:." prefix leaves 30 of Document's 40 characters for
         ' that list, and SET cuts off anything longer. If no applied row matches, @FacAfec stays
-        ' NULL. Under the default CONCAT_NULL_YIELDS_NULL, the rebuilt Document is then NULL.
+        ' NULL, and the rebuilt Document is then 'PAGO FAC:.' alone.
         ' SAPAGCXC rows are found by NroPpal, not by number, so they take the new dates and
         ' operator without being renamed.
         Dim StrSql As String = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
@@ -205,7 +205,7 @@ Partial Module Ventas
                 SET @TipoCxC='41'
     SELECT @FacAfec = COALESCE(@FacAfec + ', ', '') + NumeroD FROM SAPAGCXC WHERE NroPpal=@NumReg AND TipoCxc IN('10','20')
         IF  @Document = ''
-            SET @Document='PAGO FAC:.' + @FacAfec
+            SET @Document='PAGO FAC:.' + COALESCE(@FacAfec, '')
         ELSE
             SET @Document='" + Utilitarios.CadSQL(Form9.TextBox3.Text) + "';
 

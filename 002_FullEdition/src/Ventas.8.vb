@@ -149,8 +149,8 @@ Partial Module Ventas
         ' @FacAfec joins, with ", ", the NumeroD of every payment row under @NumReg whose TipoCxc
         ' is '10' or '20'. For example, rows A1 and A2 give "A1, A2", and the result is cut to 40
         ' characters. When the Document box is blank, Document becomes 'N/C FAC:.' followed by
-        ' that list. If no rows match, @FacAfec stays NULL, and under SQL Server's default null
-        ' concatenation the Document does too. The ELSE branch assigns the same value already set
+        ' that list. If no rows match, @FacAfec stays NULL, and the Document is the prefix
+        ' alone. The ELSE branch assigns the same value already set
         ' above.
         Dim sql As String = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
     BEGIN TRANSACTION OPERACIONCXC
@@ -184,7 +184,7 @@ Partial Module Ventas
                 SET @TipoAnul=@pTipoAnul
     SELECT @FacAfec = COALESCE(@FacAfec + ', ', '') + NumeroD FROM SAPAGCXC WHERE NroPpal=@NumReg AND TipoCxc IN('10','20')
         IF  @Document = ''
-            SET @Document='N/C FAC:.' + @FacAfec
+            SET @Document='N/C FAC:.' + COALESCE(@FacAfec, '')
         ELSE
             SET @Document='" & Utilitarios.CadSQL(Form9.TextBox3.Text) & "';
         UPDATE SAACXC SET 
@@ -284,7 +284,7 @@ Partial Module Ventas
                 SET @TipoAnul=@pTipoAnul
     SELECT @FacAfec = COALESCE(@FacAfec + ', ', '') + NumeroD FROM SAPAGCXC WHERE NroPpal=@NumReg AND TipoCxc IN('31')
         IF  @Document = ''
-            SET @Document='N/C FAC:.' + @FacAfec
+            SET @Document='N/C FAC:.' + COALESCE(@FacAfec, '')
         ELSE
             SET @Document='" & Utilitarios.CadSQL(Form9.TextBox3.Text) & "';
         UPDATE SAACXC SET 

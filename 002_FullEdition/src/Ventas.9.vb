@@ -235,7 +235,7 @@ Partial Module Ventas
                 SET @TipoAnul=@pTipoAnul
     SELECT @FacAfec = COALESCE(@FacAfec + ', ', '') + NumeroD FROM SAPAGCXC WHERE NroPpal=@NumReg AND TipoCxc IN('10') AND EsReten=1
         IF  @Document = ''
-            SET @Document='RET ISLR:.' + @FacAfec
+            SET @Document='RET ISLR:.' + COALESCE(@FacAfec, '')
         ELSE
             SET @Document='" & Utilitarios.CadSQL(Form9.TextBox3.Text) & "';
         UPDATE SAACXC SET 
