@@ -344,9 +344,9 @@ Module ImpuestosRD
 	LEFT JOIN (SELECT
 					FAC.NumeroD,
 					FAC.CodProv,
-					RET.CodOper,
-					RET.CodRete,
-					ISNULL(SUBSTRING(ISNULL(RET.CodOper,''),1,2) +' - '+ OPE.Descrip,'') DesRetISR,
+					MAX(RET.CodOper) CodOper,
+					MAX(RET.CodRete) CodRete,
+					MAX(ISNULL(SUBSTRING(ISNULL(RET.CodOper,''),1,2) +' - '+ OPE.Descrip,'')) DesRetISR,
 					MAX(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME)) FechaE,
 					MAX(FORMAT(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME),'yyyyMM')) PeriodoISR,
 					MAX(FORMAT(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME),'dd')) DiaRetISR,
@@ -355,7 +355,7 @@ Module ImpuestosRD
 					INNER JOIN SAPAGCXP RET ON FAC.NroUnico=RET.NroRegi
 					LEFT JOIN  SAOPER   OPE ON OPE.CodOper=RET.CodOper
 				WHERE RET.EsReten=1 AND ISNULL(CodRete,'')<>'' --AND RET.TipoCxP=21 AND
-				GROUP BY FAC.NumeroD,FAC.CodProv,RET.CodOper,RET.CodRete,OPE.Descrip
+				GROUP BY FAC.NumeroD,FAC.CodProv
 				) RISR 
 				ON (RISR.NumeroD=A.NumeroD) AND (RISR.CodProv=A.CodProv) 
 	---------------------------RETENCION ITBIS----------------------------------------------------------------------
@@ -478,9 +478,9 @@ Module ImpuestosRD
 	LEFT JOIN (SELECT
 					FAC.NumeroD,
 					FAC.CodClie,
-					RET.CodOper,
-					RET.CodRete,
-					ISNULL(SUBSTRING(ISNULL(RET.CodOper,''),1,2) +' - '+ OPE.Descrip,'') DesRetISR,
+					MAX(RET.CodOper) CodOper,
+					MAX(RET.CodRete) CodRete,
+					MAX(ISNULL(SUBSTRING(ISNULL(RET.CodOper,''),1,2) +' - '+ OPE.Descrip,'')) DesRetISR,
 					MAX(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME)) FechaE,
 					MAX(FORMAT(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME),'yyyyMM')) PeriodoISR,
 					MAX(FORMAT(CAST(FLOOR(CAST(RET.FechaE AS FLOAT)) AS DATETIME),'dd')) DiaRetISR,
@@ -489,7 +489,7 @@ Module ImpuestosRD
 					INNER JOIN SAPAGCXC RET ON FAC.NroUnico=RET.NroRegi
 					LEFT JOIN  SAOPER   OPE ON OPE.CodOper=RET.CodOper
 				WHERE RET.EsReten=1 AND ISNULL(CodRete,'')<>'' 
-				GROUP BY FAC.NumeroD,FAC.CodClie,RET.CodOper,RET.CodRete,OPE.Descrip
+				GROUP BY FAC.NumeroD,FAC.CodClie
 				) RISR 
 				ON (RISR.NumeroD=A.NumeroD) AND (RISR.CodClie=A.CodClie) 
 	---------------------------RETENCION ITBIS----------------------------------------------------------------------
@@ -809,6 +809,10 @@ DECLARE @PERIODO AS VARCHAR(10)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarVista_606!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If (cnn.State = ConnectionState.Open) Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Function MostrarVista_6062(ByRef Periodo As String) As DataTable
@@ -860,6 +864,10 @@ DECLARE @PERIODO AS VARCHAR(10)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarVista_606!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If (cnn.State = ConnectionState.Open) Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Function MostrarVista_607(ByRef Periodo_F As String, ByVal Tipo607_F As String, ByVal Vacio_F As Boolean) As DataTable
@@ -907,6 +915,10 @@ DECLARE @PERIODO AS VARCHAR(10)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarVista_607!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If (cnn.State = ConnectionState.Open) Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Function MostrarVista_608(ByRef Periodo As String) As DataTable
@@ -932,6 +944,10 @@ DECLARE @PERIODO AS VARCHAR(10)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarVista_608!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If (cnn.State = ConnectionState.Open) Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Function MostrarVistaCnt_NFC(ByRef Periodo As String) As DataTable
@@ -954,6 +970,10 @@ DECLARE @PERIODO AS VARCHAR(10)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarVistaCnt_NFC!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If (cnn.State = ConnectionState.Open) Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Sub InsertarTipoAnulCampoErrorIF()
