@@ -161,6 +161,8 @@ Module Clientes
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ejecutar Query MostrarClientes!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -208,6 +210,8 @@ Module Clientes
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar zonas!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -229,6 +233,8 @@ Module Clientes
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar convenios!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -254,6 +260,8 @@ Module Clientes
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar convenios filtrados!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 

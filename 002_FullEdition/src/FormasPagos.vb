@@ -296,6 +296,8 @@ ORDER BY FechaE")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar formas de pago ! ! !", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarSafactPago = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     Sub ModificarSafactInstr()
@@ -507,6 +509,8 @@ COMMIT TRANSACTION OPERACIONCXC;"
         Catch ex As Exception
             MsgBox("Error al ejecutar Query Mostrar SAEMEC!", MsgBoxStyle.Exclamation, "Alerta de comando")
             MostrarPagosCancelT = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>
@@ -566,6 +570,8 @@ SELECT @CAMPO CodTarj"
         Catch XC As Exception
             MessageBox.Show(XC.Message, "Error al Mostrar SATARJ", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarInstrumentosPagos = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>
@@ -599,6 +605,8 @@ SELECT @CAMPO CodTarj"
         Catch XC As Exception
             MessageBox.Show(XC.Message, "Error al Mostrar SATARJ", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarMonedasInstPagos = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>

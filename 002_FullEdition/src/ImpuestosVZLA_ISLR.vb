@@ -411,6 +411,10 @@ ELSE
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarVista_ISLR!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
 
@@ -442,6 +446,10 @@ ELSE
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar FullManualXML!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
@@ -488,6 +496,10 @@ ELSE
         Catch ex As Exception
             MsgBox("Error al ejecutar Query Mostrar Conexion Activa!", vbExclamation, "Alerta de comando")
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -675,6 +687,10 @@ ELSE
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarTiposNomina!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Function MostrarConceptos() As DataTable
@@ -697,6 +713,10 @@ ELSE
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarConceptos!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -732,6 +752,10 @@ ELSE
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarNivelesNom!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -754,6 +778,10 @@ ELSE
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostrarDetalleNivelesNom!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 

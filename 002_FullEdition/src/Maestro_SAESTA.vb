@@ -34,6 +34,10 @@ Module Maestro_SAESTA
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ejecutar Query Mostrar estaciones!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Sub CrearEstacionSaint()

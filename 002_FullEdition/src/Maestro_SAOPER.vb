@@ -36,6 +36,8 @@ Module Maestro_SAOPER
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar TipOperc", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>
@@ -68,6 +70,8 @@ Module Maestro_SAOPER
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar TipOperc", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 End Module

@@ -88,6 +88,8 @@ ORDER BY A.TipoIns")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar SATARJ", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 End Module

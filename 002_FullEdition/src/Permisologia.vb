@@ -899,6 +899,10 @@ WITH ENCRYPTION AS
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar CodNivel!", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
@@ -941,6 +945,10 @@ WITH ENCRYPTION AS
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar CodNivel!", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
@@ -983,6 +991,10 @@ WITH ENCRYPTION AS
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar CodNivel!", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
@@ -1352,6 +1364,10 @@ UPDATE FullPreMod SET Clave=0 WHERE CodNivel=@CodNivel AND CodMod=@CodMod AND Co
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostraPermisosMod", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
@@ -1384,6 +1400,10 @@ UPDATE FullPreMod SET Clave=0 WHERE CodNivel=@CodNivel AND CodMod=@CodMod AND Co
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar SP_FULLPREMOD", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
@@ -1418,6 +1438,10 @@ UPDATE FullPreMod SET Clave=0 WHERE CodNivel=@CodNivel AND CodMod=@CodMod AND Co
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al MostraPermisosMod", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function

@@ -269,6 +269,8 @@ WITH ENCRYPTION
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ver configuracion reportes Saint", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -302,6 +304,8 @@ WITH ENCRYPTION
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error mostrando FullConfReport", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
         '-----------
     End Function 'Fin MostrarRutasReportes

@@ -50,6 +50,8 @@ Partial Module Ventas
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar Notas Doc ventas", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 #End Region
@@ -70,6 +72,8 @@ Partial Module Ventas
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar Tipo de anulaciones!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -119,6 +123,8 @@ Partial Module Ventas
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar tipos anulacioners filtradas!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 

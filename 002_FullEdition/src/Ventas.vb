@@ -345,6 +345,8 @@ Partial Module Ventas
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar SACLIE", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>
@@ -410,6 +412,8 @@ Partial Module Ventas
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar EdoCuentaClie!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 End Module
