@@ -101,6 +101,11 @@ Public Class ComprasTests
         Ambiente.Sql("INSERT INTO SAPROD(CodProd, Descrip, Existen) VALUES ('C6PR7', 'Producto C6', 10)")
         Ambiente.Sql("INSERT INTO SAEXIS(CodProd, CodUbic, Existen) VALUES ('C6PR7', 'D1', 4)")
         Ambiente.Sql("INSERT INTO SAPAGCXP(NroPpal, NroRegi, TipoCxP, NumeroD, Monto) VALUES (60702, 60701, 41, 'C6F701', 30)")
+        ' Another supplier's invoice with the same number keeps its stock.
+        Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, MtoTotal) VALUES ('H', 'C6F701', 'C6P7B', '2026-12-06 10:00:00', 50)")
+        Ambiente.Sql("INSERT INTO SAITEMCOM(TipoCom, NumeroD, CodProv, CodItem, CodUbic, Cantidad, EsServ, DEsLote, DEsSeri, EsUnid) VALUES ('H', 'C6F701', 'C6P7B', 'C6PR7B', 'D1', 2, 0, 0, 0, 0)")
+        Ambiente.Sql("INSERT INTO SAPROD(CodProd, Descrip, Existen) VALUES ('C6PR7B', 'Producto C6 B', 5)")
+        Ambiente.Sql("INSERT INTO SAEXIS(CodProd, CodUbic, Existen) VALUES ('C6PR7B', 'D1', 5)")
         Dim F = EstadoDeCuenta("C6P7")
         Try
             Elegir(F.EdoCuenta, "C6F701")
@@ -110,9 +115,10 @@ Public Class ComprasTests
             ' held document ('M', no withholding number), its payable and the payments to it go.
             Assert.Equal(7.0, CDbl(Ambiente.Tabla("SELECT Existen FROM SAPROD WHERE CodProd='C6PR7'").Rows(0)(0)))
             Assert.Equal(1.0, CDbl(Ambiente.Tabla("SELECT Existen FROM SAEXIS WHERE CodProd='C6PR7'").Rows(0)(0)))
-            Dim Compra = Ambiente.Tabla("SELECT TipoCom, NumeroR FROM SACOMP WHERE NumeroD='C6F701'").Rows(0)
+            Assert.Equal({5.0, 5.0}, {CDbl(Ambiente.Tabla("SELECT Existen FROM SAPROD WHERE CodProd='C6PR7B'").Rows(0)(0)), CDbl(Ambiente.Tabla("SELECT Existen FROM SAEXIS WHERE CodProd='C6PR7B'").Rows(0)(0))})
+            Dim Compra = Ambiente.Tabla("SELECT TipoCom, NumeroR FROM SACOMP WHERE NumeroD='C6F701' AND CodProv='C6P7'").Rows(0)
             Assert.Equal({"M", ""}, {Compra("TipoCom"), Compra("NumeroR")})
-            Assert.Equal("M", Ambiente.Tabla("SELECT TipoCom FROM SAITEMCOM WHERE NumeroD='C6F701'").Rows(0)(0))
+            Assert.Equal("M", Ambiente.Tabla("SELECT TipoCom FROM SAITEMCOM WHERE NumeroD='C6F701' AND CodProv='C6P7'").Rows(0)(0))
             Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAACXP WHERE NumeroD='C6F701'").Rows.Count)
             Assert.Equal(0, Ambiente.Tabla("SELECT * FROM SAPAGCXP WHERE NroRegi=60701").Rows.Count)
             Assert.Equal(0, F.EdoCuenta.Rows.Count)

@@ -152,7 +152,9 @@ Public Class ConsultaTests
     <Fact>
     Public Sub Consulta_local_lee_el_archivo_del_registro()
         Dim F2 = Entrar()
-        File.WriteAllText(FullEdition.ApiDGII.RutaArchRNC, "131000002|NEGOCIO LOCAL SRL|LOCAL|VENTAS|||||02/02/2021|SUSPENDIDO|NORMAL" & vbCrLf)
+        ' A cédula holding the same nine digits comes first; only the line whose RNC is them counts.
+        File.WriteAllText(FullEdition.ApiDGII.RutaArchRNC, "00131000002|PERSONA FISICA|PERSONA|SERVICIOS|||||01/01/2020|ACTIVO|NORMAL" & vbCrLf &
+                                                           "131000002|NEGOCIO LOCAL SRL|LOCAL|VENTAS|||||02/02/2021|SUSPENDIDO|NORMAL" & vbCrLf)
         Consultar(F2, "131000002", True)
         Assert.Equal("NEGOCIO LOCAL SRL", F2.LblNombre.Text)
         Assert.Equal("SUSPENDIDO", F2.LblEstado.Text)

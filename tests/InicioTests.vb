@@ -147,6 +147,15 @@ Public Class InicioTests
         Assert.True(F1.Visible)
         Assert.Equal("Empresa Inicio", F1.Label4.Text)
         F1.Close()
+
+        ' Deleting the only connection leaves none, in Form3 and in the file.
+        F3 = FullEdition.My.MyProject.Forms.Form3
+        F3.Show()
+        F3.Conexiones.Rows(0).Selected = True
+        Ambiente.Dialogos(Sub() F3.Button2.PerformClick(), Si:=True)
+        Assert.Equal(0, F3.Conexiones.Rows.Count)
+        Assert.Equal(0, Conex.MostrarConexiones().Rows.Count)
+        F3.Close()
     End Sub
 
     <Fact>
