@@ -638,6 +638,7 @@ Public Class Form30
     End Sub
     Private Sub FORMATO_607_TXT_DGV(DGV As DataGridView, Ruta As String)
         Dim escribir As New System.IO.StreamWriter(Ruta)
+        Try
         Dim LineaCab As String
         Dim LineaDet As String
         Dim Delimit As String = "|"
@@ -684,12 +685,15 @@ Public Class Form30
             LineaDet = CampD1 & CampD2 & CampD3 & CampD4 & CampD5 & CampD6 & CampD7 & CampD8 & CampD9 & CampD10 & CampD11 & CampD12 & CampD13 & CampD14 & CampD15 & CampD16 & CampD17 & CampD18 & CampD19 & CampD20 & CampD21 & CampD22 & CampD23
             escribir.WriteLine(LineaDet)
         Next
-        escribir.Close()
+        Finally
+            escribir.Close()
+        End Try
         MsgBox("Formato  " & Formato & "  Creado con exito", vbInformation)
     End Sub
 
     Private Sub FORMATO_608_TXT_DGV(DGV As DataGridView, Ruta As String)
         Dim escribir As New System.IO.StreamWriter(Ruta)
+        Try
         Dim LineaCab As String
         Dim LineaDet As String
         Dim Delimit As String = "|"
@@ -717,7 +721,9 @@ Public Class Form30
 
             escribir.WriteLine(LineaDet)
         Next
-        escribir.Close()
+        Finally
+            escribir.Close()
+        End Try
         MsgBox("Formato  " & Formato & "  Creado con exito", vbInformation)
     End Sub
     ''' <summary>
@@ -1160,9 +1166,9 @@ Public Class Form30
     Sub ReportCorreo()
         Try
             ErrorCorreo = False
-            PanelMail.Visible = True
-            If TransRet.RowCount > 0 Then
-                ActulizaParamReporte()
+            Me.Invoke(New MethodInvoker(Sub() PanelMail.Visible = True))
+            If CInt(Me.Invoke(New Func(Of Integer)(Function() TransRet.RowCount))) > 0 Then
+                Me.Invoke(New MethodInvoker(Sub() ActulizaParamReporte()))
                 My.Computer.FileSystem.CreateDirectory(RutReportEmail)
                 Dim PDFile() As String
                 ' Every PDF already in the mail folder is deleted first, so the folder holds only

@@ -16,6 +16,7 @@ Public Class Form34
     Dim Ruta As String
     Dim NH As Integer
     Dim ex As Integer, ey As Integer, Arrastre As Boolean
+    Dim ErrorCorreo As Boolean
     Private Sub Form34_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The es-ES culture makes the decimal separator a comma and the date order dd/MM/yyyy. The
         ' date parsing below and the comma-to-dot replacement in the text file depend on this
@@ -429,6 +430,7 @@ Public Class Form34
 
     Sub ReportCorreo()
         Try
+            ErrorCorreo = False
             Dim selectedRow As DataGridViewRow = Nothing
             Me.Invoke(Sub()
                           PanelMail.Visible = True
@@ -456,18 +458,21 @@ Public Class Form34
                 End If
             End If
         Catch ex As Exception
+            ErrorCorreo = True
             MessageBox.Show(ex.Message, "Error report correo", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Runs on the UI thread after DoWork, including when ReportCorreo caught an error.
+    ''' Runs on the UI thread after DoWork; the e-mail dialog opens only if ReportCorreo had no error.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         FiltroBusq2 = "Proveedores"
         PanelMail.Visible = False
-        Report_Email.ShowDialog()
-        Report_Email.Close()
+        If Not ErrorCorreo Then
+            Report_Email.ShowDialog()
+            Report_Email.Close()
+        End If
     End Sub
 
     Private Sub Label18_MouseDown(sender As Object, e As MouseEventArgs) Handles Label18.MouseDown
