@@ -7,8 +7,8 @@ Public Class ReportesTip1
 
     Private Sub Form44_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Panel2.Visible = False
-        ' Lets CrearReporteEnviar, which runs on a BackgroundWorker thread, show Panel2 and
-        ' disable the buttons without the cross-thread check throwing InvalidOperationException.
+        ' CrearReporteEnviar, which runs on a BackgroundWorker thread, shows Panel2 and disables
+        ' the buttons through Invoke. This setting turns off the cross-thread check.
         CheckForIllegalCrossThreadCalls = False
     End Sub
 
@@ -34,10 +34,12 @@ Public Class ReportesTip1
 
     Public Sub CrearReporteEnviar()
         Try
-            Panel2.Visible = True
             ' Disabling the buttons stops a second Btn_Email click while BackgroundWorker1 is
             ' busy, since RunWorkerAsync on a busy worker throws.
-            Btn_Email.Enabled = False : Btn_Pantalla.Enabled = False : Btn_Imprimir.Enabled = False : Btn_Pdf.Enabled = False : PictureBox4.Enabled = False : Btn_Whatsapp.Enabled = False
+            Me.Invoke(New MethodInvoker(Sub()
+                                            Panel2.Visible = True
+                                            Btn_Email.Enabled = False : Btn_Pantalla.Enabled = False : Btn_Imprimir.Enabled = False : Btn_Pdf.Enabled = False : PictureBox4.Enabled = False : Btn_Whatsapp.Enabled = False
+                                        End Sub))
             My.Computer.FileSystem.CreateDirectory(Reportes.RutReportEmail)
             ' Every PDF left in the folder is removed first, so the File.Exists check in
             ' RunWorkerCompleted only passes for a file made by this run.
@@ -73,6 +75,7 @@ Public Class ReportesTip1
     End Sub
 
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker1.RunWorkerAsync()
 
     End Sub
@@ -160,6 +163,7 @@ Public Class ReportesTip1
     End Sub
 
     Private Sub Btn_Whatsapp_Click(sender As Object, e As EventArgs) Handles Btn_Whatsapp.Click
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker2.RunWorkerAsync()
     End Sub
 

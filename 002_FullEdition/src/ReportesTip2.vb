@@ -110,6 +110,7 @@ Public Class ReportesTip2
     End Sub
 
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
+        If BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy Then Exit Sub
         BackgroundWorker1.RunWorkerAsync()
     End Sub
 

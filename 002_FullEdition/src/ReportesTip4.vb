@@ -83,6 +83,7 @@ Public Class ReportesTip4
 
                                             CargarParametrosReportes()
                                         End Sub))
+            RutaPrimerDoc = ""
             ' CreateDirectory does nothing if the folder already exists. Every existing PDF in it
             ' is then deleted, so the folder holds only the file about to be written.
             My.Computer.FileSystem.CreateDirectory(RutReportEmail)

@@ -137,12 +137,12 @@ Public Class ReportesTip5
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
         ' RunWorkerAsync throws if the worker is still running, so repeated clicks during a send
         ' are ignored.
-        If Not BackgroundWorker1.IsBusy Then
+        If Not (BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy) Then
             BackgroundWorker1.RunWorkerAsync()
         End If
     End Sub
     Private Sub Btn_WhatsApp_Click(sender As Object, e As EventArgs) Handles Btn_WhatsApp.Click
-        If Not BackgroundWorker2.IsBusy Then
+        If Not (BackgroundWorker1.IsBusy OrElse BackgroundWorker2.IsBusy) Then
             BackgroundWorker2.RunWorkerAsync()
         End If
     End Sub
