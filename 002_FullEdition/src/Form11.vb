@@ -114,6 +114,7 @@ Public Class Form11
     Private Sub DataPago_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DataPago.EditingControlShowing
         ' The cast requires every editable column to use a text box editor.
         Dim validar As TextBox = CType(e.Control, TextBox)
+        RemoveHandler validar.KeyPress, AddressOf Validar_Keypress
         AddHandler validar.KeyPress, AddressOf Validar_Keypress
     End Sub
 

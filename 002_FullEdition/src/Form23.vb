@@ -3,6 +3,7 @@ Imports System.ComponentModel
 Public Class Form23
     Dim TipoReg As String
     Dim CodBorr As String
+    Dim FuenteCelda As Font
     Private Sub Form23_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Application.CurrentCulture = New System.Globalization.CultureInfo("es-ES")
         CodMod = "16"
@@ -73,7 +74,10 @@ Public Class Form23
     End Sub
 
     Private Sub EdoConc_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles EdoConc.CellFormatting
-        e.CellStyle.Font = New Font(e.CellStyle.Font.Name, 8, FontStyle.Regular)
+        If FuenteCelda Is Nothing Then
+            FuenteCelda = New Font(e.CellStyle.Font.Name, 8, FontStyle.Regular)
+        End If
+        e.CellStyle.Font = FuenteCelda
     End Sub
 
     Private Sub ComboBox1_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboBox1.SelectionChangeCommitted

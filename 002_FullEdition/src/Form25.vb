@@ -13,6 +13,7 @@ Public Class Form25
     Private NH As Integer
     Private XmlCreado As Boolean
     Private CorreoOk As Boolean
+    Private FuenteCelda As Font
 
     Private ex As Integer
     Private ey As Integer
@@ -105,7 +106,10 @@ Public Class Form25
         DataOper.Columns("Descrip").Width = 150
     End Sub
     Private Sub DataOper_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataOper.CellFormatting
-        e.CellStyle.Font = New Font(e.CellStyle.Font.Name, 6, FontStyle.Regular)
+        If FuenteCelda Is Nothing Then
+            FuenteCelda = New Font(e.CellStyle.Font.Name, 6, FontStyle.Regular)
+        End If
+        e.CellStyle.Font = FuenteCelda
     End Sub
     Public Sub CargarRegistrosManualesXML()
         Dim TransManual As New DataTable

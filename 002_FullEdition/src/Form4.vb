@@ -17,6 +17,7 @@ Public Class Form4
     Dim ex, ey As Integer
     Dim Arrastre As Boolean
     Dim Comprobar As Boolean
+    Dim FuenteCelda As Font
     Private Sub Form4_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         CodMod = "17"
@@ -52,7 +53,10 @@ Public Class Form4
     End Sub
 
     Private Sub DataUser_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataUser.CellFormatting
-        e.CellStyle.Font = New Font(e.CellStyle.Font.Name, 7, FontStyle.Regular)
+        If FuenteCelda Is Nothing Then
+            FuenteCelda = New Font(e.CellStyle.Font.Name, 7, FontStyle.Regular)
+        End If
+        e.CellStyle.Font = FuenteCelda
     End Sub
 
     Sub CargarCombNiveles()
@@ -361,7 +365,9 @@ Public Class Form4
 
             If OpenFileDialog1.ShowDialog = DialogResult.OK Then
                 Dim ruta As String = OpenFileDialog1.FileName
-                PictureBox4.Image = Image.FromFile(ruta)
+                Dim ImagenAnt As System.Drawing.Image = PictureBox4.Image
+                PictureBox4.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ruta)))
+                If ImagenAnt IsNot Nothing Then ImagenAnt.Dispose()
             End If
         End With
     End Sub
@@ -377,7 +383,9 @@ Public Class Form4
 
             If OpenFileDialog1.ShowDialog = DialogResult.OK Then
                 Dim ruta As String = OpenFileDialog1.FileName
-                PictureBox3.Image = Image.FromFile(ruta)
+                Dim ImagenAnt As System.Drawing.Image = PictureBox3.Image
+                PictureBox3.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ruta)))
+                If ImagenAnt IsNot Nothing Then ImagenAnt.Dispose()
             End If
         End With
     End Sub

@@ -235,7 +235,11 @@ Public Class Form42
 
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
         Using OPF As New OpenFileDialog With {.Filter = "Imagenes|*.jpg;*.png;*.bmp"}
-            If OPF.ShowDialog() = DialogResult.OK Then PictureBox2.Image = Image.FromFile(OPF.FileName)
+            If OPF.ShowDialog() = DialogResult.OK Then
+                Dim ImagenAnt As System.Drawing.Image = PictureBox2.Image
+                PictureBox2.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(OPF.FileName)))
+                If ImagenAnt IsNot Nothing Then ImagenAnt.Dispose()
+            End If
         End Using
     End Sub
 

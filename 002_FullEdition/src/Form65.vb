@@ -12,7 +12,11 @@ Public Class Form65
 
     Private Sub Cargar(Destino As PictureBox)
         Using Dialogo As New OpenFileDialog With {.Filter = "Imágenes|*.png;*.jpg;*.jpeg;*.bmp;*.gif"}
-            If Dialogo.ShowDialog() = DialogResult.OK Then Destino.Image = Image.FromFile(Dialogo.FileName)
+            If Dialogo.ShowDialog() = DialogResult.OK Then
+                Dim ImagenAnt As System.Drawing.Image = Destino.Image
+                Destino.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(Dialogo.FileName)))
+                If ImagenAnt IsNot Nothing Then ImagenAnt.Dispose()
+            End If
         End Using
     End Sub
 
