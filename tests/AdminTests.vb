@@ -1,4 +1,4 @@
-' Issue 9: administration screens (permissions, working month, factor, settings, positions, bank dialogs).
+' Administration screens (permissions, working month, factor, settings, positions, bank dialogs).
 Public Class AdminTests
     Private Const Usuario As String = "ADM47" ' level 47: SData2 char 193 = "4", SData1 char 77 = "7"
 

@@ -1,4 +1,4 @@
-' Issue 6: supplier statement (Form7), purchase documents (Form17) and suppliers (Form42).
+' Supplier statement (Form7), purchase documents (Form17) and suppliers (Form42).
 ' The test user C6USR has level 73, whose FullPreMod answers let RespPreguntaOtros say "Si"
 ' without Form28: module 8 questions 1-4 (not 5, documents of other months), 9: 1-5, 27: 1-3.
 Public Class ComprasTests

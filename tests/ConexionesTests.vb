@@ -1,4 +1,4 @@
-' Issue 2: the connections file that both programs start from.
+' The connections file that both programs start from.
 Public Class ConexionesTests
 
     <Fact>
@@ -28,7 +28,7 @@ Public Class ConexionesTests
     End Sub
 End Class
 
-' Issue 3: the program's Conex code against the SQL Server stand-in.
+' The program's Conex code against the SQL Server stand-in.
 Public Class ConexionSqlTests
 
     <Fact>

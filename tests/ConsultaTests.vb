@@ -1,4 +1,4 @@
-' Issue 5: ConsultaRNC (its Form1 with the expiry and module-31 checks, Bienvenida, Form2 the RNC look-up)
+' ConsultaRNC (its Form1 with the expiry and module-31 checks, Bienvenida, Form2 the RNC look-up)
 ' against the SQL Server stand-in and the DGII stand-in (stubs/DGII), which this fixture starts.
 Public Class StandInDGII
     Implements IDisposable

@@ -1,7 +1,7 @@
 Imports MySql.Data.MySqlClient
 Imports Newtonsoft.Json.Linq
 
-' Issue 10: e-mail of reports, WhatsApp, the cloud registry (MariaDB) and the licence service.
+' E-mail of reports, WhatsApp, the cloud registry (MariaDB) and the licence service.
 Public Class EnviosTests
 
     ReadOnly Clave As String = Guid.NewGuid().ToString("N").Substring(0, 8)

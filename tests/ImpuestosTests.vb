@@ -1,4 +1,4 @@
-' Issue 8: the tax files (606/607 TXT, IVA TXT, ISLR XML), the Excel export, the DGII downloads (Form55) and the payroll
+' The tax files (606/607 TXT, IVA TXT, ISLR XML), the Excel export, the DGII downloads (Form55) and the payroll
 ' link (Form27 and Form26), from data laid out in the host's and the payroll program's tables.
 Imports System.Reflection
 Imports System.Security.Cryptography

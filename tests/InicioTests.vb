@@ -1,4 +1,4 @@
-' Issue 4: FullEdition's start: sign-in (Form1), main menu (Form5), connections (Form2/Form3),
+' FullEdition's start: sign-in (Form1), main menu (Form5), connections (Form2/Form3),
 ' supervisor prompt (Form28) and the Usuarios module.
 Imports FullEdition
 
@@ -185,7 +185,7 @@ Public Class InicioTests
 
     <Fact>
     Public Sub Actualizacion_al_firmar_llega_al_final()
-        ' Issue 15: the update (Programar from Form1, database older than the program) no longer stops at 55 %.
+        ' The update (Programar from Form1, database older than the program) runs to the end.
         GuardarUsuario("INI6", "CLAVE6")
         Ambiente.Sql("DELETE FROM DMXPARAM WHERE App='FULLEDITION'")
         Ambiente.Sql("INSERT INTO DMXPARAM(App, IdVersion) VALUES('FULLEDITION', 120)")

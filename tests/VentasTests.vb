@@ -1,5 +1,5 @@
 Imports FullEdition
-' Issue 7: customer statement (Form9), payment split (Form10), sales documents (Form48) and the pickers Form38/Form41.
+' Customer statement (Form9), payment split (Form10), sales documents (Form48) and the pickers Form38/Form41.
 Public Class VentasTests
     ' User VTAUSR has level 78 (SData2 char 193 = "7", SData1 char 77 = "8"): module 10 question 7 (Liberar) and
     ' module 11 question 1 (Guardar) answer yes, module 10 questions 1/2 (Eliminar) answer no.
