@@ -384,6 +384,8 @@ Public Class AdminTests
                 End Sub)
             Dim Bak = Listados.Single(Function(n) n.StartsWith("EMPRESA_" & Format(Today, "dd_MM_yyyy")) AndAlso n.EndsWith(".bak"))
             Assert.True(New FileInfo(Path.Combine(Carpeta, Bak)).Length > 0)
+            ' The server's command shell is off again once the backup and its listing are done.
+            Assert.Equal(15281, Assert.Throws(Of SqlException)(Sub() Ambiente.Sql("EXEC master..xp_cmdshell 'DIR C:\BACKUP_SQL /B'")).Number)
         Finally
             If Directory.Exists(Carpeta) Then Directory.Delete(Carpeta, True)
         End Try

@@ -17,13 +17,15 @@ Module Respaldos
             Dim Resul As String = ""
             Call Conexion()
             ' xp_cmdshell is an advanced option, so 'show advanced option' must be set and
-            ' reconfigured before it can be enabled.
+            ' reconfigured before it can be enabled. It is turned off again after the command.
             Dim Consulta As String = "USE MASTER
                                  EXEC sp_configure 'show advanced option', '1'; 
                                  RECONFIGURE WITH OVERRIDE;
                                  EXEC sp_configure 'xp_cmdshell', 1; 
                                  RECONFIGURE;
-                                 EXEC xp_cmdshell @Comando;"
+                                 EXEC xp_cmdshell @Comando;
+                                 EXEC sp_configure 'xp_cmdshell', 0; 
+                                 RECONFIGURE;"
             Dim cmd As New SqlCommand(Consulta, cnn)
             ' The quotes keep a path with spaces as a single mkdir argument.
             cmd.Parameters.AddWithValue("@Comando", "mkdir """ & CarpResp & """")
@@ -33,6 +35,8 @@ Module Respaldos
                 ' empty string, which is turned into the success text below.
                 Resul = reader("output").ToString()
             End If
+            ' Closing the reader runs the rest of the batch, which turns xp_cmdshell off.
+            reader.Close()
             If Resul = "" Then
                 Resul = "Directorio Creado con Éxito"
             End If
@@ -425,15 +429,20 @@ WITH ENCRYPTION AS
         Try
             Call Conexion()
             ' DIR /B lists bare file names, one per row. The filter drops the empty and NULL rows
-            ' that xp_cmdshell adds.
+            ' that xp_cmdshell adds. xp_cmdshell is on only for the listing ('show advanced
+            ' option' is left set by CrearCarpetaRespaldos).
             Cmd = New SqlCommand("USE MASTER
                                   DECLARE  @PathName  VARCHAR(256),
                                            @CMD       VARCHAR(512)
                                   DECLARE @CommandShell TABLE (Carpeta VARCHAR(512))
                                   SET @PathName = 'C:\BACKUP_SQL'
                                   SET @CMD = 'DIR ' + @PathName + ' /B'
+                                  EXEC sp_configure 'xp_cmdshell', 1; 
+                                  RECONFIGURE;
                                   INSERT INTO @CommandShell
                                   EXEC MASTER..xp_cmdshell   @CMD 
+                                  EXEC sp_configure 'xp_cmdshell', 0; 
+                                  RECONFIGURE;
                                   SELECT * FROM @CommandShell where Carpeta <> ''")
             ' Visual Basic is not case-sensitive, so Cmd and cmd, and Cnn and cnn, are the same
             ' variables.

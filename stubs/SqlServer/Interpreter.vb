@@ -4,6 +4,7 @@
 ' "+", comparisons, CAST/CONVERT, IIF and the program's functions mapped), which Engine.Rewrite finishes.
 Class Interpreter
     Public Shared Current As Interpreter
+    Shared CmdShell As Boolean ' the server-wide xp_cmdshell option that sp_configure sets
 
     Enum Flow
         Normal
@@ -859,7 +860,8 @@ Class Interpreter
                 Next
                 If Not IsNul(args(0).Value) Then RunScript(CStr(args(0).Value), callee) ' a NULL statement does nothing
                 For Each o In outs : Assign(o.Value, callee.Vars(o.Key).Value, fr) : Next
-            Case "sp_configure"
+            Case "sp_configure" ' only xp_cmdshell is kept: off until it is turned on, as on a new server
+                If Convert.ToString(Arg(0, "@configname")).Equals("xp_cmdshell", StringComparison.OrdinalIgnoreCase) AndAlso Not IsNul(Arg(1, "@configvalue")) Then CmdShell = CInt(Arg(1, "@configvalue")) = 1
             Case "sp_addlinkedsrvlogin" : LinkedServer(CStr(Arg(0, "@rmtsrvname")))
             Case "sp_addlinkedserver"
                 If Q("SELECT 1 FROM sysservers WHERE srvname = " & Literal(Arg(0, "@server")), fr).Rows.Count > 0 Then Throw New SqlError(15028, "The server '" & CStr(Arg(0, "@server")) & "' already exists.")
@@ -871,7 +873,9 @@ Class Interpreter
                 Q("INSERT OR REPLACE INTO sysdevices(name, phyname) VALUES (" & Literal(Arg(1, "@logicalname")) & ", " & Literal(Arg(2, "@physicalname")) & ")", fr)
             Case "sp_dropdevice"
                 Q("DELETE FROM sysdevices WHERE name = " & Literal(Arg(0, "@logicalname")), fr)
-            Case "xp_cmdshell" : results.Add(Shell(CStr(Arg(0, "@command_string"))))
+            Case "xp_cmdshell"
+                If Not CmdShell Then Throw New SqlError(15281, "SQL Server blocked access to procedure 'sys.xp_cmdshell' of component 'xp_cmdshell' because this component is turned off as part of the security configuration for this server.")
+                results.Add(Shell(CStr(Arg(0, "@command_string"))))
             Case Else
                 Dim m As TSqlStatement = LoadModule(name)
                 If m Is Nothing Then Throw New SqlError(2812, "Could not find stored procedure '" & name & "'.")
