@@ -56,6 +56,7 @@ Public Class ComprasTests
         Cxp("C6P1", 10, "C6F001", 60001, "2026-12-01 10:00:00")
         Cxp("C6P1", 50, "C6A001", 60002, "2026-12-03 09:30:00")
         Cxp("C6P1X", 10, "C6F002", 60003, "2026-12-02 10:00:00")
+        Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, NumeroN) VALUES ('I', 'C6D002', 'C6P1X', '2026-12-04 10:00:00', 'C6F002')")
         Dim F = EstadoDeCuenta("C6P1")
         Try
             Assert.Equal("Proveedor C6P1", F.Label2.Text)
@@ -63,6 +64,10 @@ Public Class ComprasTests
             Elegir(F.EdoCuenta, "C6F001")
             Assert.Equal("C6F001", F.TextBox4.Text)
             Assert.Equal(#12/1/2026 10:00:00 AM#, F.DateTimePicker3.Value)
+            ' The related-document filter finds the return of an invoice by the invoice's number.
+            Dim Dev As DataTable = Nothing
+            Ambiente.Dialogos(Sub() Dev = FullEdition.Compras.MostrarEdoCuentaProv("", "", "", "C6F002", "", "", ""))
+            Assert.Equal("C6D002", Assert.Single(Dev.Rows.Cast(Of DataRow))("NumeroD"))
         Finally
             FullEdition.My.MyProject.Forms.Form7 = Nothing
         End Try
@@ -219,9 +224,14 @@ Public Class ComprasTests
     Public Sub Documentos_de_compra_del_proveedor_y_su_modificacion()
         Proveedor("C6P4")
         Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, FechaV, MtoTotal) VALUES ('L', 'C6OC1', 'C6P4', '2026-12-04 11:00:00', '2026-12-20 11:00:00', 50)")
+        Ambiente.Sql("INSERT INTO SACOMP(TipoCom, NumeroD, CodProv, FechaE, NumeroN) VALUES ('K', 'C6DN4', 'C6P4X', '2026-12-04 12:00:00', 'C6NE4')")
         Dim F = Documentos("C6P4")
         Try
             Assert.Equal("O/C", CStr(Assert.Single(F.EdoCuenta.Rows.Cast(Of DataGridViewRow)).Cells("TipoDoc").Value))
+            ' The related-document filter finds the return of a delivery note by the note's number.
+            Dim Dev As DataTable = Nothing
+            Ambiente.Dialogos(Sub() Dev = FullEdition.DocumentosCompra.MostrarEdoCuentaProvDC("", "", "", "C6NE4", "", "", ""))
+            Assert.Equal("C6DN4", Assert.Single(Dev.Rows.Cast(Of DataRow))("NumeroD"))
             Elegir(F.EdoCuenta, "C6OC1")
             Assert.Equal(#12/20/2026#, F.DateTimePicker3.Value.Date)
             F.TextBox4.Text = "C6OC1N"

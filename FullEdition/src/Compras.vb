@@ -230,8 +230,9 @@ Partial Module Compras
             NumeroDFiltro = "AND A.NumeroD=@NumeroD "
         End If
 
+        ' The view holds the related document's number as NumeroN (DEV DE FAC + NumeroN).
         If NumeroR_F <> "" Then
-            NumeroRFiltro = "AND A.NumeroR=@NumeroR "
+            NumeroRFiltro = "AND A.NumeroN=@NumeroR "
         End If
 
         If Filtro_F <> "" Then

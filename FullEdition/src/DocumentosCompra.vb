@@ -344,7 +344,8 @@ SELECT @NUMERRORS AS ERROR,@NROFACT AS NROFACT;"
         If CodProv_F <> "" Then filtroprov = "AND A.CodProv=@CodProv "
         If TipoDoc_F <> "" Then filtrodocumento = "AND A.TipoDoc=@TipoDoc "
         If NumeroD_F <> "" Then filtroNumeroD = "AND A.NumeroD=@NumeroD "
-        If NumeroR_F <> "" Then FiltroNumeroR = "AND A.NumeroR=@NumeroR "
+        ' The view holds the related document's number as NumeroN.
+        If NumeroR_F <> "" Then FiltroNumeroR = "AND A.NumeroN=@NumeroR "
         ' Prefix match on number, supplier name or the Document label, so a search can start with
         ' the label text.
         If Filtro_F <> "" Then filtrofiltro = "AND (A.NumeroD LIKE @Filtro+'%' OR A.DesProv LIKE @Filtro+'%' OR A.Document LIKE @Filtro+'%')  "
